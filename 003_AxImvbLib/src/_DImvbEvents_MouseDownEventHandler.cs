@@ -1,0 +1,7 @@
+namespace AxImvbLib
+{
+    /// <summary>
+    /// Edits to button, shift, x and y return to the control.
+    /// </summary>
+    public delegate void _DImvbEvents_MouseDownEventHandler(object sender, _DImvbEvents_MouseDownEvent e);
+}

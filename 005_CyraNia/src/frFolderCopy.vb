@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and layout are declared in the designer half of this class.
+''' </summary>
+Public Class frFolderCopy
+
+End Class
