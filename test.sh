@@ -1,0 +1,36 @@
+#!/usr/bin/env bash
+# Builds the whole suite, starts the SQL Server stand-in, and runs every test project (folders
+# named *.Tests) under Mono and Xvfb. Closes with one line: "N passed, N failed".
+set -u
+cd "$(dirname "$0")"
+root=$(pwd)
+dotnet build CyraNia.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
+packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+runner="$packages/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe"
+work=$(mktemp -d)
+server=""
+if [ -f stubs/SqlServer/bin/Debug/SqlServer.dll ]; then
+  dotnet stubs/SqlServer/bin/Debug/SqlServer.dll --port 14333 --user sa --password cyrania \
+    --data "$work/sqldata" > "$work/sqlserver.log" 2>&1 &
+  server=$!
+  for _ in $(seq 1 60); do grep -q "listening" "$work/sqlserver.log" && break; sleep 0.5; done
+fi
+# The tests write the programs' settings; Mono keeps the registry under $HOME/.mono.
+export HOME="$work/home" MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333
+mkdir -p "$HOME"
+passed=0; failed=0
+for dll in */*.Tests/bin/Debug/*.Tests.dll; do
+  name=$(basename "$dll" .dll)
+  (cd "$(dirname "$dll")" && timeout 1200 xvfb-run -a mono "$runner" "$name.dll" -noshadow -parallel none \
+     -xml "$work/$name.xml")
+  if [ -f "$work/$name.xml" ]; then
+    p=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
+    f=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
+    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
+  else
+    echo "$name: the test run ended without results"; failed=$((failed + 1))
+  fi
+done
+[ -n "$server" ] && kill "$server" 2>/dev/null
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]
