@@ -88,7 +88,7 @@ namespace ImTwain80
 
 		public void Dispose()
 		{
-			Finalize();
+			Release();
 			GC.SuppressFinalize(this);
 		}
 	}
