@@ -14,6 +14,7 @@ if [ -f stubs/SqlServer/bin/Debug/SqlServer.dll ]; then
     --data "$work/sqldata" > "$work/sqlserver.log" 2>&1 &
   server=$!
   for _ in $(seq 1 60); do grep -q "listening" "$work/sqlserver.log" && break; sleep 0.5; done
+  grep -q "listening" "$work/sqlserver.log" || { cat "$work/sqlserver.log"; echo "the SQL Server stand-in did not start"; }
 fi
 # The tests write the programs' settings; Mono keeps the registry under $HOME/.mono.
 export HOME="$work/home" MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333

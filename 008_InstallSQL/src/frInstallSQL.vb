@@ -41,7 +41,7 @@ Public Class frInstallSQL
 
     Private Function fnSql()
         Dim ret As Integer
-        Dim OSver As Integer = GetSetting(RegSection, "Titlebar", "VER", 1)
+        Dim OSver As String = GetSetting(RegSection, "Titlebar", "Ver", 1)
         Try
             Cursor = Cursors.WaitCursor
             If OSversion >= 6 Then

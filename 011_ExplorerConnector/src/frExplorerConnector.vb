@@ -67,7 +67,7 @@ Public Class frExplorerConnector
 
         subSetCaptions()
 
-        UserID = GetSetting("cyrania14", "defaults", "EMPLOYEEID", "0000")
+        UserID = GetSetting("cyrania14", "defaults", "EmployeeID", "0000")
 
         Me.Text = arCaptions(18)
 

@@ -3,7 +3,7 @@ Module modExplorer
 
     Public Const Logo As String = "CyraNia"
     Public Const RegSection As String = "cyrania14"
-    Public VER As Integer = Left(GetSetting(RegSection, "TitleBar", "VER", "1"), 1)
+    Public VER As Integer = Left(GetSetting(RegSection, "TitleBar", "Ver", "1"), 1)
 
     Public connStr As String = fnConnectionString("SQL")
 
@@ -33,7 +33,7 @@ Module modExplorer
     Public arFolderTree(5, 50000) As String
     Public Function fnSetRTL() As Boolean
         'Set Locale and RTL values
-        Locale = GetSetting(RegSection, "defaults", "locale", "english")
+        Locale = GetSetting(RegSection, "defaults", "Locale", "english")
         If Locale.ToLower = "hebrew" Or Locale.ToLower = "arabic" Then
             Return True
         Else
@@ -270,7 +270,7 @@ Lookup:
     Public Function fnConnectionString(strType As String) As String
         'Used
         Dim DbaseName As String = GetSetting(RegSection, "Locations", "DbaseName", "")
-        Dim SQLserver As String = GetSetting(RegSection, "Locations", "SQLserver", "")
+        Dim SQLserver As String = GetSetting(RegSection, "Locations", "SQLServer", "")
         Dim UID As String = GetSetting(RegSection, "Titlebar", "UID", "")
         Dim PWD As String = GetSetting(RegSection, "Titlebar", "PWD", "")
         Dim SqlAuthentication As String = GetSetting(RegSection, "Titlebar", "SqlAuthentication", 0)

@@ -22,7 +22,7 @@ Public Class frInitialize
         If Not fnTest() Then Application.Exit()
 
         SaveSetting(RegSection, "Locations", "AppPath", appPath)
-        VER = GetSetting(RegSection, "Titlebar", "VER", 1)
+        VER = Microsoft.VisualBasic.Left(GetSetting(RegSection, "Titlebar", "Ver", 1), 1)
         OSVersion = Val(My.Computer.Info.OSVersion)
         subSetVersion()
 
@@ -60,16 +60,16 @@ Public Class frInitialize
                 End If
             Case 2
                 lblInfo.Text = "CyraNia 14 Professional"
-                cmbServer.Text = GetSetting(RegSection, "locations", "SQLserver", "")
+                cmbServer.Text = GetSetting(RegSection, "locations", "SQLServer", "")
                 cmbDbList.Text = GetSetting(RegSection, "locations", "DbaseName", "")
 
             Case 3
                 lblInfo.Text = "CyraNia 14 Corporate"
-                cmbServer.Text = GetSetting(RegSection, "locations", "SQLserver", "")
+                cmbServer.Text = GetSetting(RegSection, "locations", "SQLServer", "")
                 cmbDbList.Text = GetSetting(RegSection, "locations", "DbaseName", "")
             Case 0
                 lblInfo.Text = "CyraNia 14 Reader"
-                cmbServer.Text = GetSetting(RegSection, "locations", "SQLserver", "")
+                cmbServer.Text = GetSetting(RegSection, "locations", "SQLServer", "")
                 cmbDbList.Text = GetSetting(RegSection, "locations", "DbaseName", "")
                 btDbCollation.Enabled = False
 
@@ -134,7 +134,7 @@ Public Class frInitialize
 
             subDBIntegrity()
 
-            If Not VER = 0 Then subCreateODBC(DbaseName, cmbServer.Text, cmbDbList.Text)
+            If Not VER = 0 Then subCreateODBC(DbaseName, cmbServer.Text, cmbDbList.Text, IIf(chkSqlAuthentication.Checked, "No", "Yes"))
 
             subRecordVer()
 

@@ -30,7 +30,7 @@ Module modDbase
     ''' Read once when the module loads. If the setting is empty, the Jet path becomes
     ''' "\Locales.mdb" at the root of the current drive.
     ''' </summary>
-    Public appPath As String = GetSetting(RegSection, "locations", "appPath", "")
+    Public appPath As String = GetSetting(RegSection, "locations", "AppPath", "")
     ''' <summary>
     ''' In seconds. Only subShrinkDbase applies it; the other commands use the SqlCommand default.
     ''' </summary>
@@ -331,7 +331,7 @@ err_:
         dr = dc.ExecuteReader() 'execute the command and note its results
 
         'begin reading
-        While dr.Read()
+        While Not IsNothing(dr) AndAlso dr.Read()
             'retrieve fields from the current record
             Col(0) = dr("ID").ToString
             Col(1) = dr("english").ToString
@@ -421,7 +421,7 @@ err_:
             dr = dc.ExecuteReader() 'execute the command and note its results
 
             'begin reading
-            While dr.Read()
+            While Not IsNothing(dr) AndAlso dr.Read()
                 'retrieve fields from the current record
                 Col(0) = dr("ID").ToString
                 Col(I) = dr(TblColName(I)).ToString
@@ -1422,13 +1422,13 @@ err_:
     End Sub
 
     Public Sub subSetVersion()
-        Dim strVer As String = Left(GetSetting(RegSection, "titlebar", "ver", 1), 1)
+        Dim strVer As String = Left(GetSetting(RegSection, "titlebar", "Ver", 1), 1)
         ' My.Computer.GetHashCode changes between runs. Only the first character survives in VER,
         ' so a stored value starting with "3" gives VER = 3. A stored value whose first character
         ' is not a digit throws when assigned to VER.
         strVer = strVer & My.Computer.GetHashCode
         SaveSetting(RegSection, "Titlebar", "Ver", strVer)
-        VER = Left(GetSetting(RegSection, "titlebar", "ver", 1), 1)
+        VER = Left(GetSetting(RegSection, "titlebar", "Ver", 1), 1)
     End Sub
     Public Sub subCreateODBC(ByVal DSN As String, ByVal Server As String, ByVal Database As String, ByVal Trusted_Connection As String)
 
@@ -1853,6 +1853,25 @@ err_:
         For iCol As Integer = 0 To Count - 1
             cmd.Parameters.AddWithValue("@p" & iCol, Values(iCol))
         Next
+    End Sub
+    ''' <summary>
+    ''' Start-up test of frInitialize_Load; False ends the program. No caller shows a condition
+    ''' to test, and no licence test is made here, so it passes.
+    ''' </summary>
+    Public Function fnTest() As Boolean
+        Return True
+    End Function
+    ''' <summary>
+    ''' Last step of the integrity upgrade before the shrink. No caller shows what it sets for
+    ''' the connectors, so it does nothing.
+    ''' </summary>
+    Public Sub subSetConnectors()
+    End Sub
+    ''' <summary>
+    ''' Runs after every link. The TS value the main program reads is a licence setting that this
+    ''' program does not decide, so it writes nothing.
+    ''' </summary>
+    Public Sub subSetTS()
     End Sub
 
 End Module

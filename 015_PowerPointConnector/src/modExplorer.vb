@@ -27,7 +27,7 @@ Module modExplorer
     Public bolKeywordsRequired As Boolean
     Public Const Logo As String = "CyraNia"
     Public Const RegSection As String = "cyrania14"
-    Public VER As Integer = Left(GetSetting("cyrania14", "TitleBar", "VER", "1"), 1)
+    Public VER As Integer = Left(GetSetting("cyrania14", "TitleBar", "Ver", "1"), 1)
     Public UserID As String
     Public SectionID As Integer
     Public arCaptions(200) As String
@@ -42,7 +42,7 @@ Module modExplorer
 
 
     Public Function fnSetRTL() As Boolean
-        Locale = GetSetting(RegSection, "defaults", "locale", "english")
+        Locale = GetSetting(RegSection, "defaults", "Locale", "english")
         If Locale.ToLower = "hebrew" Or Locale.ToLower = "arabic" Then
             Return True
         ElseIf Locale = "NA" Then
@@ -377,7 +377,7 @@ Module modExplorer
         Dim strRet As String
 
         strDatabase = GetSetting(RegSection, "Locations", "DbaseName", "")
-        strServer = GetSetting(RegSection, "Locations", "SQLserver", "")
+        strServer = GetSetting(RegSection, "Locations", "SQLServer", "")
         strUID = GetSetting(RegSection, "Titlebar", "UID", "")
         strPWD = GetSetting(RegSection, "Titlebar", "PWD", "")
         strSQLAuthentication = GetSetting(RegSection, "Titlebar", "SqlAuthentication", 0)
@@ -454,7 +454,7 @@ Module modExplorer
         fnCreateUsersCollection("")
 
         'Get EmployeeID from registry
-        UserID = GetSetting(RegSection, "defaults", "EMPLOYEEID", "0000")
+        UserID = GetSetting(RegSection, "defaults", "EmployeeID", "0000")
         'Set Formheader 
         subSetHeader()
 

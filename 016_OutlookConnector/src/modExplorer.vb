@@ -66,7 +66,7 @@ Module modExplorer
     ''' 1 and 9 show the plain title, 2 and 3 add the user's name, and 3 also limits classifications
     ''' to the user's section.
     ''' </summary>
-    Public VER As Integer = CInt(Left(GetSetting(RegSection, "TitleBar", "VER", "1"), 1))
+    Public VER As Integer = CInt(Left(GetSetting(RegSection, "TitleBar", "Ver", "1"), 1))
     Public Locale As String
     Public RTL As Boolean
 
@@ -90,7 +90,7 @@ Module modExplorer
     Public arFolderTree(5, 50000) As String
 
     Public Function fnSetRTL() As Boolean
-        Locale = GetSetting(RegSection, "defaults", "locale", "english")
+        Locale = GetSetting(RegSection, "defaults", "Locale", "english")
         ' Hebrew and Arabic, in any case, switch to right-to-left. The stored value "NA" is
         ' treated as English.
         If Locale.ToLower = "hebrew" Or Locale.ToLower = "arabic" Then
@@ -472,7 +472,7 @@ Module modExplorer
     End Function
     Public Function fnConnectionString(ByVal strType As String) As String
         Dim DBName As String = GetSetting(RegSection, "Locations", "DbaseName", "")
-        Dim SQLserver As String = GetSetting(RegSection, "Locations", "SQLserver", "")
+        Dim SQLserver As String = GetSetting(RegSection, "Locations", "SQLServer", "")
         Dim UID As String = GetSetting(RegSection, "Titlebar", "UID", "")
         Dim PWD As String = GetSetting(RegSection, "Titlebar", "PWD", "")
         Dim SqlAuthentication As String = GetSetting(RegSection, "Titlebar", "SqlAuthentication", 0)
@@ -553,7 +553,7 @@ Module modExplorer
         ' setting, with section 1 and the name "admin".
         UserID = GetSetting(RegSection, "OutlookConnector", "EmployeeID", "0000")
         If UserID = "0000" Then
-            UserID = GetSetting(RegSection, "defaults", "EMPLOYEEID", "0000")
+            UserID = GetSetting(RegSection, "defaults", "EmployeeID", "0000")
         End If
         'Populate Writer info
         fnCreateUsersCollection()
