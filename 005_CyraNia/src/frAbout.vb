@@ -15,8 +15,8 @@ Public NotInheritable Class frAbout
         Me.Text = String.Format("About {0}", ApplicationTitle)
 
         lblConnStr.Text = connStr
-        lblDBpath.Text = GetSetting("cyrania14", "locations", "mdf", "") & vbNewLine & GetSetting("cyrania14", "locations", "ldf", "")
-        lblAppPath.Text = GetSetting("cyrania14", "locations", "Apppath", "")
+        lblDBpath.Text = GetSetting("cyrania14", "locations", "MDF", "") & vbNewLine & GetSetting("cyrania14", "locations", "LDF", "")
+        lblAppPath.Text = GetSetting("cyrania14", "locations", "AppPath", "")
         lblUser.Text = Environment.UserName & "  (" & Environment.UserName.GetHashCode.ToString & "-" & VER & ")"
         lblSQLservername.Text = GetSetting("cyrania14", "locations", "SQLServerMachineName", "")
 

@@ -183,7 +183,7 @@ Public Class frActivationKey
 
     Private Function fnVerDescription(intVer As Integer) As String
         Dim registryKey As Microsoft.Win32.RegistryKey, txTS As String
-        registryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("dorrenex").OpenSubKey("cyrania14")
+        registryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\dorrenex\cyrania14")
         If IsNothing(registryKey) Then
             txTS = ""
         ElseIf registryKey.GetValue("ts", 0) = 1 Then

@@ -875,7 +875,7 @@ Public Class frCabinetsAndFolders
 
         ' Reads the section through txtFolderID, so the folder ID must be set for the current
         ' folder before this runs.
-        intSectionID = objFolderCollection.Item(txtFolderID.Text).SectionID
+        intSectionID = objFolderCollection(txtFolderID.Text).SectionID
 
         '---------------------------
         ' Administrator's rights

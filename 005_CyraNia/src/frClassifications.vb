@@ -289,7 +289,7 @@ Public Class frClassifications
                 If intSectionID = 0 Then
                     cmbSection.Text = arCaptions(336)
                 Else
-                    cmbSection.Text = objSectionCollection.Item(CStr(intSectionID)).Name
+                    cmbSection.Text = objSectionCollection(CStr(intSectionID)).Name
                 End If
             End If
 

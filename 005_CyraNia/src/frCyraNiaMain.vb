@@ -19,7 +19,7 @@ Public Class frCyraNiaMain
             'Locale is initially loaded from registry into Module Locale
             'read here into frcyraniamain. If it is empty default is English otherwise 
             'The Locale read from registry
-            modPublic.Locale = GetSetting("cyrania14", "defaults", "locale", "english")
+            modPublic.Locale = GetSetting("cyrania14", "defaults", "Locale", "english")
             ' An empty value or "NA" falls back to english, as does a missing setting through the
             ' GetSetting default.
             If modPublic.Locale = String.Empty Then modPublic.Locale = "english"

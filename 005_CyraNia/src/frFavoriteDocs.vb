@@ -78,7 +78,7 @@ Public Class frFavoriteDocs
             lngDocID = Val(strDocName)                                           'номер картки    
             lngDocType = fnGetDocType(strDocName)                                'тип картки документу
             strCardDocLib = fnGetCardDocLib(lngDocID, lngDocType)                'документальная группа карточки
-            strDocPath = objDocLibCollection.Item(strCardDocLib).FullPath        'шлях до документальної групи
+            strDocPath = objDocLibCollection(strCardDocLib).FullPath        'шлях до документальної групи
         End With
 
         subOpenFile(strDocPath & "\" & strDocName, lngDocType)                   'відкрити файл на перегляд

@@ -124,7 +124,7 @@ Partial Public Class frFoldersSearch
         End If
 
         Dim intMonthsCount As Integer
-        intMonthsCount = GetSetting("cyrania14", "defaults", "period", 12) * -1
+        intMonthsCount = GetSetting("cyrania14", "defaults", "Period", 12) * -1
         DateTimeFrom.Value = DateAdd(DateInterval.Month, intMonthsCount, Date.Now)
 
 

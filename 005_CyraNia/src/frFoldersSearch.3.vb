@@ -152,7 +152,7 @@ Partial Public Class frFoldersSearch
             ' objCabinetCollection keyed by the node path. A folder shows its description only
             ' when it is not empty and differs from the path.
             If IsNothing(tvFolders.SelectedNode.Parent) Then
-                strCabinetDescription = objCabinetCollection.Item(strFolderFullPath).CabinetDescription
+                strCabinetDescription = objCabinetCollection(strFolderFullPath).CabinetDescription
                 lblFolderFullPath.Text = strFolderFullPath & "  -  " & strCabinetDescription
             ElseIf strFolderFullPath = strFolderDescription Or strFolderDescription = "" Then
                 lblFolderFullPath.Text = strFolderFullPath
@@ -455,7 +455,7 @@ L1:
 
     Private Sub btReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReset.Click
         Dim intDifference As Integer
-        intDifference = GetSetting("cyrania14", "defaults", "period", 12) * (-1)
+        intDifference = GetSetting("cyrania14", "defaults", "Period", 12) * (-1)
         bolFilter = False
         txtAddressee.Text = ""
         cmbCareOf.Text = ""

@@ -322,7 +322,7 @@ Public Class frFoldersSelect
 
             mFolderID = objFolderCollection.FullPath(tvFolders.SelectedNode.FullPath).FolderID
             ' A SectionID of 0 marks a folder as locked.
-            mSectionID = objSharedFoldersCollection.Item(mFolderID).SectionID
+            mSectionID = objSharedFoldersCollection(mFolderID).SectionID
 
             'move to main folder
 
@@ -374,7 +374,7 @@ Public Class frFoldersSelect
             Dim mSectionID As Integer
 
             mFolderID = objFolderCollection.FullPath(tvFolders.SelectedNode.FullPath).FolderID
-            mSectionID = objSharedFoldersCollection.Item(mFolderID).SectionID
+            mSectionID = objSharedFoldersCollection(mFolderID).SectionID
             ' Root, locked folders and the current main folder cannot become extra folders.
             ' Duplicates are ignored below.
             If tvFolders.SelectedNode.Name = "root" Then Exit Sub
@@ -419,9 +419,9 @@ Public Class frFoldersSelect
             sSectionID = objSectionCollection.SectionName(frImport.cmbWorkgroup.Text)
             MyUserSection = sSectionID.ID
             fnCreateSharedFolderCollection(MyUserSection)
-            mSectionID = objSharedFoldersCollection.Item(mFolderID).SectionID
+            mSectionID = objSharedFoldersCollection(mFolderID).SectionID
         Else
-            mSectionID = objSharedFoldersCollection.Item(mFolderID).SectionID
+            mSectionID = objSharedFoldersCollection(mFolderID).SectionID
         End If
 
         'lock root folder

@@ -67,7 +67,7 @@ Public Class frImport
 
                     ' AllDirectories returns every nested level, so files at all depths are listed
                     ' and counted, and each subfolder's files are preceded by a blank row.
-                    For Each subFolder In arFolders
+                    For Each subFolder As String In arFolders
                         arFiles = IO.Directory.GetFiles(subFolder)
                         lstFiles.Items.Add("      ")
 
@@ -159,7 +159,7 @@ Public Class frImport
             lblWorkgroup.Visible = False
         End If
 
-        cmbWorkgroup.Text = objSectionCollection.Item(1).Name
+        cmbWorkgroup.Text = objSectionCollection("1").Name
 
         'localize file location labels
         lblRequiredSpace.Text = " "

@@ -250,7 +250,7 @@ Public Class frOutletter
     ''' </summary>
     Private Sub cmbWriter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbWriter.Click
         If txtID.Text = "" Then
-            Dim strWriter As String = GetSetting("cyrania14", "defaults", "Lastwriter", "NA")
+            Dim strWriter As String = GetSetting("cyrania14", "defaults", "LastWriter", "NA")
             If strWriter = "NA" Or strWriter = "" Then
                 cmbWriter.Text = cmbWriter.Items(0)
             Else
@@ -384,7 +384,7 @@ Public Class frOutletter
     ''' </summary>
     Private Sub txtSubject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.Enter
         If cmbWriter.Text = "" And txtID.Text = "" Then
-            Dim strWriter As String = GetSetting("cyrania14", "defaults", "Lastwriter", "NA")
+            Dim strWriter As String = GetSetting("cyrania14", "defaults", "LastWriter", "NA")
             If strWriter = "NA" Or strWriter = "" Then
                 cmbWriter.Text = cmbWriter.Items(0)
             Else

@@ -285,7 +285,7 @@ Public Class frScan
 
         ' Non-numeric text in cmbResolution or txtMaxPages throws here, before any scanning
         ' starts. Contrast and brightness are always 50.
-        Dim PixelType_ As Long = objPixelTypeCollection.item(cmbPixelType.Text).ID
+        Dim PixelType_ As Long = objPixelTypeCollection(cmbPixelType.Text).ID
         fnScan(chkUI.Checked, cmbResolution.Text, CInt(PixelType_), True, CInt(txtMaxPages.Text), 50, 50)
 
         fnDisplayLinkedDocs(chkAddToDoc.Checked, chkPDF.Checked)
@@ -456,7 +456,7 @@ L1:
         Dim str As String = CurrentID
         Dim Ver As Integer
         Dim NewVer As Integer
-        Dim objDocLib As DocLib = objDocLibCollection.item(CurrentLib)
+        Dim objDocLib As DocLib = objDocLibCollection(CurrentLib)
 
         Dim FullPath As String = objDocLib.FullPath
         Dim strVer As String
@@ -527,7 +527,7 @@ L1:
         ' Checkbox values go through CInt, so checked is stored as -1 and unchecked as 0. CBool at
         ' load reads -1 back as True.
         Dim DPI As Integer = CInt(cmbResolution.Text)
-        Dim PixelType As PixelType = objPixelTypeCollection.item(cmbPixelType.Text)
+        Dim PixelType As PixelType = objPixelTypeCollection(cmbPixelType.Text)
         Dim intPixelType As Integer = PixelType.ID
         Dim PageSize As PageSize = objPageSizeCollection.PageSize(cmbPageSize.Text)
         Dim Pagesize_ As Integer = PageSize.ID

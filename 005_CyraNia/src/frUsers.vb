@@ -225,35 +225,35 @@ Private Sub dgUsers_RowEnter(ByVal sender As Object, ByVal e As System.Windows.F
 
         Me.SuspendLayout()
         ' The flag is compared as the string "-1", the VB value of True.
-        If objUserAccounts.Item(txtUserName.Text).Active = "-1" Then
+        If objUserAccounts(txtUserName.Text).Active = "-1" Then
             chkActive.Checked = True
         Else
             chkActive.Checked = False
         End If
-        txtID.Text = objUserAccounts.Item(txtUserName.Text).ID
-        txtFname.Text = objUserAccounts.Item(txtUserName.Text).FName
-        txtLname.Text = objUserAccounts.Item(txtUserName.Text).LName
-        txtTitle.Text = objUserAccounts.Item(txtUserName.Text).Title
-        txtEmail.Text = objUserAccounts.Item(txtUserName.Text).Email
-        txtRole.Text = objUserAccounts.Item(txtUserName.Text).Role
+        txtID.Text = objUserAccounts(txtUserName.Text).ID
+        txtFname.Text = objUserAccounts(txtUserName.Text).FName
+        txtLname.Text = objUserAccounts(txtUserName.Text).LName
+        txtTitle.Text = objUserAccounts(txtUserName.Text).Title
+        txtEmail.Text = objUserAccounts(txtUserName.Text).Email
+        txtRole.Text = objUserAccounts(txtUserName.Text).Role
 
         'Get user section name
-        strCurrentSectionID = objUserAccounts.Item(txtUserName.Text).Section
-        strCurrentSectionDesc = objSectionCollection.Item(strCurrentSectionID).Name
+        strCurrentSectionID = objUserAccounts(txtUserName.Text).Section
+        strCurrentSectionDesc = objSectionCollection(strCurrentSectionID).Name
         cmbSection.Text = strCurrentSectionDesc
 
         'Get user's password
-        If objUserAccounts.Item(txtUserName.Text).PW = "" Or objUserAccounts.Item(txtUserName.Text).PW = "48873221" Then
+        If objUserAccounts(txtUserName.Text).PW = "" Or objUserAccounts(txtUserName.Text).PW = "48873221" Then
             txtPW.PasswordChar = ""
             txtPW.ForeColor = Color.Red
             txtPW.Text = ""
         Else
             txtPW.PasswordChar = "*"
             txtPW.ForeColor = Color.Black
-            txtPW.Text = objUserAccounts.Item(txtUserName.Text).PW
+            txtPW.Text = objUserAccounts(txtUserName.Text).PW
         End If
         'Get user's security level
-        intCurrentSecurityLevel = objUserAccounts.Item(txtUserName.Text).SecurityLevel
+        intCurrentSecurityLevel = objUserAccounts(txtUserName.Text).SecurityLevel
         strCurrentSecurityLevelDesc = objSecurityLevelCollection.LevelID(intCurrentSecurityLevel).Name
         Me.cmbSecurityLevel.Text = strCurrentSecurityLevelDesc
 
@@ -685,7 +685,7 @@ Private Sub cmbSecurityLevel_Leave(ByVal sender As Object, ByVal e As System.Eve
 
     ' The security level is stored by its ID, found from the displayed name. RowEnter maps it back
     ' with LevelID.
-    strUpdateValue = objSecurityLevelCollection.Item(CStr(sender.text)).ID
+    strUpdateValue = objSecurityLevelCollection(CStr(sender.text)).ID
     strUpdateName = "SecurityLevel"
     fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text)
 

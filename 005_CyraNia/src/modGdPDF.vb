@@ -154,7 +154,7 @@ Module modGdPDF
         Dim GstImg As GdPictureStatus = GdPictureStatus.OK
         ' GetSetting returns "" when the value is missing, which leaves "\OCR". With appPath
         ' "C:\CyraNia" the folder is "C:\CyraNia\OCR".
-        Dim strTessDir As String = GetSetting("cyrania14", "locations", "appPath") & "\OCR"
+        Dim strTessDir As String = GetSetting("cyrania14", "locations", "AppPath") & "\OCR"
 
         Dim LicenseManager As New LicenseManager
         LicenseManager.RegisterKEY(gdKeyTwain9)

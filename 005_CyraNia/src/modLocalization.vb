@@ -9,7 +9,7 @@ Module modLocalization
     ''' only in exact case and is reset to "english".
     ''' </summary>
     Public Function fnIsRTL() As Boolean
-        Locale = GetSetting("cyrania14", "defaults", "locale", "english")
+        Locale = GetSetting("cyrania14", "defaults", "Locale", "english")
         If Locale.ToLower = "hebrew" Or Locale.ToLower = "arabic" Then Return True
         If Locale = "NA" Then
             Locale = "english"
@@ -98,12 +98,12 @@ Module modLocalization
     Public Sub ReadCaptions()
         Try
             Dim myfiles As String
-            myfiles = GetSetting("cyrania14", "locations", "appPath", "na")
+            myfiles = GetSetting("cyrania14", "locations", "AppPath", "na")
             Dim accessString As String = "provider = Microsoft.Jet.OLEDB.4.0; Data Source =" _
                     & myfiles & "\tbCaptions.mdb;"
             ' open the connection 
             Using conn As New System.Data.OleDb.OleDbConnection(accessString)
-                Dim strLocale As String = GetSetting("cyrania14", "defaults", "locale", "en-US")
+                Dim strLocale As String = GetSetting("cyrania14", "defaults", "Locale", "en-US")
                 strLocale = "english"
                 ' The value is joined in without brackets, so it must be a plain column name.
                 Dim sqlSelect As String = "SELECT ID, " & strLocale & " AS strCaption" & _

@@ -83,6 +83,20 @@ Partial Module modOffice
 
         Exit Function
     End Function
+    ''' <summary>
+    ''' Writes txt into the active document's bookmark of that name; a name the template lacks is
+    ''' skipped.
+    ''' </summary>
+    Function fnWordBookmark(ByVal strBookmark As String, ByVal txt As String) As Boolean
+        On Error Resume Next
+        With oWord.ActiveDocument.Bookmarks
+            If .Exists(strBookmark) Then
+                .Item(strBookmark).Range.Text = txt
+                Return True
+            End If
+        End With
+        Return False
+    End Function
     Sub subCreateBookMarks()
         subLoadBookMark()
 
@@ -156,7 +170,7 @@ Partial Module modOffice
     Public Function fnCrateWordDoc(ByVal ID As Int32, ByVal CardType As Integer, ByVal TemplateID As Integer, ByVal LibCode As String) As Boolean
 
         Try
-            Dim objLib As DocLib = objDocLibCollection.Item(LibCode)
+            Dim objLib As DocLib = objDocLibCollection(LibCode)
             Dim strLibPath As String = objLib.FullPath
 
             Dim myOriginalFullPath As String
@@ -199,7 +213,7 @@ Partial Module modOffice
                         bm(8, 2) = .cmbWriter.Text & S
                         bm(1, 2) = .cmbClassification.Text & S
 
-                        myTemplate = objTemplateCollection.Item(TemplateID)
+                        myTemplate = objTemplateCollection(TemplateID)
 
 
                         If myTemplate.strDateFormat = "Short" Then
@@ -250,7 +264,7 @@ Partial Module modOffice
                         bm(8, 2) = .cmbWriter.Text & S
                         bm(1, 2) = .cmbClassification.Text & S
 
-                        myTemplate = objTemplateCollection.Item(TemplateID)
+                        myTemplate = objTemplateCollection(TemplateID)
 
                         If myTemplate.strDateFormat = "Short" Then
                             bm(2, 2) = Format(.txtDate.Value, "d")
@@ -301,7 +315,7 @@ Partial Module modOffice
                 ' Templates always come from the templates folder of library "lib1", whatever
                 ' LibCode is. The file is matched by its ID with any extension, and the first
                 ' match wins.
-                objLib = objDocLibCollection.Item("lib1")
+                objLib = objDocLibCollection("lib1")
                 Dim templates As String = objLib.FullPath & "\templates"
                 Dim strOrigDirName As String = Dir(templates & "\" & TemplateID & ".*", FileAttribute.Normal)
 
@@ -401,7 +415,7 @@ Partial Module modOffice
 
             Cursor.Current = Cursors.WaitCursor
 
-            Dim objLib As DocLib = objDocLibCollection.Item(LibCode)
+            Dim objLib As DocLib = objDocLibCollection(LibCode)
             Dim strLibPath As String = objLib.FullPath
 
             subLoadBookMark()
@@ -428,7 +442,7 @@ Partial Module modOffice
                     oExcel.ActiveWorkbook.SaveAs(myOriginalFullPath)
 
                 Else
-                    objLib = objDocLibCollection.Item("lib1")
+                    objLib = objDocLibCollection("lib1")
                     Dim templates As String = objLib.FullPath & "\templates"
                     Dim strOrigDirName As String = Dir(templates & "\" & TemplateID & ".*", FileAttribute.Normal)
                     ' Opening the template and saving it under the new path leaves the template
@@ -440,7 +454,7 @@ Partial Module modOffice
                 bm(8, 2) = .cmbWriter.Text & S
                 bm(1, 2) = .cmbClassification.Text & S
 
-                Dim myTemplate As Template = objTemplateCollection.Item(TemplateID)
+                Dim myTemplate As Template = objTemplateCollection(TemplateID)
 
                 If myTemplate.strDateFormat = "Short" Then
                     bm(2, 2) = Format(.txtDate.Value, "d")
@@ -507,7 +521,7 @@ Partial Module modOffice
 
             Cursor.Current = Cursors.WaitCursor
 
-            Dim strLibPath As String = objDocLibCollection.Item(LibCode).FullPath
+            Dim strLibPath As String = objDocLibCollection(LibCode).FullPath
 
             With frInternalDoc
 
@@ -532,7 +546,7 @@ Partial Module modOffice
                     oPowerpoint.Presentations.Add()
                     oPowerpoint.ActivePresentation.SaveAs(myOriginalFullPath)
                 Else
-                    Dim objLib As DocLib = objDocLibCollection.Item("lib1")
+                    Dim objLib As DocLib = objDocLibCollection("lib1")
                     Dim templates As String = objLib.FullPath & "\templates"
                     Dim strOrigDirName As String = Dir(templates & "\" & TemplateID & ".*", FileAttribute.Normal)
 

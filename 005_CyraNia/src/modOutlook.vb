@@ -41,9 +41,9 @@ Module modOutlook
             'Run through the current Document Version Collection
             For Each objDocVer In objDocVersionsCollection
                 'The full path of the document
-                strFilePath = objDocVersionsCollection.Item(objDocVer.FileName).FullPath
+                strFilePath = objDocVersionsCollection(objDocVer.FileName).FullPath
                 'The new name of the document
-                strDocName = fnCheckNewName(objDocVersionsCollection.Item(objDocVer.FileName).Subject)
+                strDocName = fnCheckNewName(objDocVersionsCollection(objDocVer.FileName).Subject)
                 'The Temp Folder
                 strTempFolder = My.Computer.FileSystem.SpecialDirectories.Temp
                 'The Destination Path
@@ -133,7 +133,7 @@ Module modOutlook
             Call subDocTypeValues(DocType)
 
             'Fetch Document Path
-            objDocLib = objDocLibCollection.Item(fnGetCardDocLib(CInt(dpID), DocType))
+            objDocLib = objDocLibCollection(fnGetCardDocLib(CInt(dpID), DocType))
             strPath = objDocLib.FullPath
 
 
@@ -205,7 +205,7 @@ Module modOutlook
 
                     For Each lstItem In frInLetter.dgSendTo.Rows
                         ID = CInt(lstItem.Cells(2).Value)
-                        strUserName = objUserAccounts.UserID(CStr(objSendToCollection.Item(ID).employeeID)).Email
+                        strUserName = objUserAccounts.UserID(CStr(objSendToCollection(ID).employeeID)).Email
 
                         ' Only rows with a non-empty user address and an empty second cell are
                         ' added. Each one gets its date written before the mail is displayed, so

@@ -12,8 +12,19 @@ Module modPublic
     ''' The default "0000" applies when the registry value is missing. This key must match
     ''' RegSection.
     ''' </summary>
-    Public EmployeeID As String = GetSetting("cyrania14", "defaults", "employeeID", "0000")
+    Public EmployeeID As String = GetSetting("cyrania14", "defaults", "EmployeeID", "0000")
     Public Const RegSection As String = "cyrania14"
+    ''' <summary>Card types: in letter, out letter, internal document.</summary>
+    Public Enum enumDocType
+        [In] = 1
+        Out = 2
+        OutNail = 4
+    End Enum
+    ''' <summary>The workgroup every user sees (section 1).</summary>
+    Public Const CONST_GENERAL_SECTION As Integer = 1
+    ''' <summary>tbMessages IDs of the Outlook task messages.</summary>
+    Public Const MSG_CONFIRM_TASK_CREATION As Integer = 63
+    Public Const MSG_FAILED_TASK_CREATION As Integer = 64
     Public appPath As String = My.Application.Info.DirectoryPath
     Public RTL As Boolean = modLocalization.fnIsRTL()
     Public Department As String = "Home Computer"

@@ -355,10 +355,10 @@ err_:
         Dim strdummy0 As String
         Dim strdummy2 As String
 
-        strdummy0 = Microsoft.VisualBasic.Left(GetSetting("cyrania14", "titlebar", "ver", 1), 1)
+        strdummy0 = Microsoft.VisualBasic.Left(GetSetting("cyrania14", "titlebar", "Ver", 1), 1)
         strdummy2 = strdummy0 & My.Computer.GetHashCode()
         SaveSetting("cyrania14", "Titlebar", "Ver", strdummy2)
-        VER = CInt(Left(GetSetting("cyrania14", "titlebar", "ver", 1), 1))
+        VER = CInt(Left(GetSetting("cyrania14", "titlebar", "Ver", 1), 1))
 
     End Sub
 

@@ -87,27 +87,27 @@ Module modTALVENOR
                     If IsDBNull(drConn("intSupplier")) = True Then
                         WS.Cells(intStartRow, 6) = ""
                     Else
-                        WS.Cells(intStartRow, 6) = objTALVENORCollection.Item(drConn("intSupplier")).Description
+                        WS.Cells(intStartRow, 6) = objTALVENORCollection(drConn("intSupplier")).Description
                     End If
                     If IsDBNull(drConn("intBudget")) = True Then
                         WS.Cells(intStartRow, 7) = ""
                     Else
-                        WS.Cells(intStartRow, 7) = objTALVENORCollection.Item(drConn("intBudget")).Description
+                        WS.Cells(intStartRow, 7) = objTALVENORCollection(drConn("intBudget")).Description
                     End If
                     If IsDBNull(drConn("intMajor")) = True Then
                         WS.Cells(intStartRow, 8) = ""
                     Else
-                        WS.Cells(intStartRow, 8) = objTALVENORCollection.Item(drConn("intMajor")).Description
+                        WS.Cells(intStartRow, 8) = objTALVENORCollection(drConn("intMajor")).Description
                     End If
                     If IsDBNull(drConn("intMinor")) = True Then
                         WS.Cells(intStartRow, 9) = ""
                     Else
-                        WS.Cells(intStartRow, 9) = objTALVENORCollection.Item(drConn("intMinor")).Description
+                        WS.Cells(intStartRow, 9) = objTALVENORCollection(drConn("intMinor")).Description
                     End If
                     If IsDBNull(drConn("intInitiator")) = True Then
                         WS.Cells(intStartRow, 10) = ""
                     Else
-                        WS.Cells(intStartRow, 10) = objTALVENORCollection.Item(drConn("intInitiator")).Description
+                        WS.Cells(intStartRow, 10) = objTALVENORCollection(drConn("intInitiator")).Description
                     End If
                     ' These four columns are written as stored, without the formatting the card
                     ' applies.
@@ -122,7 +122,7 @@ Module modTALVENOR
                 intStartRow += 1
             Next
 
-            Dim strFilePath As String = Path.Combine(objDocLibCollection.Item("lib1").FullPath, "TALVENOR_Excel")
+            Dim strFilePath As String = Path.Combine(objDocLibCollection("lib1").FullPath, "TALVENOR_Excel")
             If (Directory.Exists(strFilePath) = False) Then Directory.CreateDirectory(strFilePath)
             strXlsFileName = (Path.Combine(strFilePath, Format(Now, "dd_MM_yyyy_HH_mm_ss"))).ToString()
 
@@ -188,31 +188,31 @@ Module modTALVENOR
                         If IsDBNull(DR("intSupplier")) = True Then
                             .cmbSupplier.Text = ""
                         Else
-                            .cmbSupplier.Text = objTALVENORCollection.Item(DR("intSupplier")).Description
+                            .cmbSupplier.Text = objTALVENORCollection(DR("intSupplier")).Description
                         End If
 
                         If IsDBNull(DR("intBudget")) = True Then
                             .cmbBudget.Text = ""
                         Else
-                            .cmbBudget.Text = objTALVENORCollection.Item(DR("intBudget")).Description
+                            .cmbBudget.Text = objTALVENORCollection(DR("intBudget")).Description
                         End If
 
                         If IsDBNull(DR("intMajor")) = True Then
                             .cmbFirstDomain.Text = ""
                         Else
-                            .cmbFirstDomain.Text = objTALVENORCollection.Item(DR("intMajor")).Description
+                            .cmbFirstDomain.Text = objTALVENORCollection(DR("intMajor")).Description
                         End If
 
                         If IsDBNull(DR("intMinor")) = True Then
                             .cmbSecondDomain.Text = ""
                         Else
-                            .cmbSecondDomain.Text = objTALVENORCollection.Item(DR("intMinor")).Description
+                            .cmbSecondDomain.Text = objTALVENORCollection(DR("intMinor")).Description
                         End If
 
                         If IsDBNull(DR("intInitiator")) = True Then
                             .cmbInitiator.Text = ""
                         Else
-                            .cmbInitiator.Text = objTALVENORCollection.Item(DR("intInitiator")).Description
+                            .cmbInitiator.Text = objTALVENORCollection(DR("intInitiator")).Description
                         End If
 
                         If IsDBNull(DR("intInvoiceSum")) = True Then

@@ -8,7 +8,7 @@ Module modTools
     Function fnGetCyraNiaVersion() As String
         Dim strOrg As String = fnLookup("OrgName", "employees", "ID='0000'")
         Dim key As Microsoft.Win32.RegistryKey
-        key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("do it software").OpenSubKey("cyrania14")
+        key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\dorrenex\cyrania14")
         Dim ts As Integer
         If IsNothing(key) Then
             ts = 0
@@ -626,11 +626,34 @@ Module modTools
         If Len(txt) > 0 Then txt = Replace(txt, "'", "", , , CompareMethod.Binary) Else Return String.Empty
         Return txt
     End Function
+    ''' <summary>
+    ''' Reads the connection settings again, so a form works on the database they name now.
+    ''' </summary>
+    Sub Connect()
+        connStr = fnConnectionString("SQL")
+    End Sub
+    ''' <summary>
+    ''' Adds a file to a zip archive (created when missing) under its subject and extension, or under
+    ''' its own name when the archive already holds that subject. Returns True when it was added.
+    ''' </summary>
+    Function fnZipFile(ByVal strSourceFullPath As String, ByVal strZipFullPath As String, ByVal strSubject As String) As Boolean
+        Try
+            Dim strEntry As String = fnRemoveInvalid(strSubject) & Path.GetExtension(strSourceFullPath)
+            Using archive As System.IO.Compression.ZipArchive = System.IO.Compression.ZipFile.Open(strZipFullPath, System.IO.Compression.ZipArchiveMode.Update)
+                If Trim(strSubject) = "" OrElse archive.GetEntry(strEntry) IsNot Nothing Then strEntry = Path.GetFileName(strSourceFullPath)
+                System.IO.Compression.ZipFileExtensions.CreateEntryFromFile(archive, strSourceFullPath, strEntry)
+            End Using
+            Return True
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End Try
+    End Function
     Function fnConnectionString(ByVal strType As String) As String
 
         Dim strDbase, strPath, strServer, strUID, strPWD, strAuthentication As String
         strDbase = GetSetting("cyrania14", "Locations", "DbaseName", "")
-        strServer = GetSetting("cyrania14", "Locations", "SQLserver", "")
+        strServer = GetSetting("cyrania14", "Locations", "SQLServer", "")
         strUID = GetSetting("cyrania14", "Titlebar", "UID", "")
         strPWD = GetSetting("cyrania14", "Titlebar", "PWD", "")
         strAuthentication = GetSetting("cyrania14", "Titlebar", "SqlAuthentication", 0)

@@ -16,7 +16,7 @@ Partial Friend Class MyApplication
         'reset language
         InputLanguage.CurrentInputLanguage = modPublic.myDefaultLanguage
         'Save Registry Shared lib path for the others cyrania applications to use
-        SaveSetting("cyrania14", "Locations", "SharedLibPath", objDocLibCollection.Item("Lib1").FullPath)
+        SaveSetting("cyrania14", "Locations", "SharedLibPath", objDocLibCollection("Lib1").FullPath)
         'don't write to the log file on shutdown
         subAddTrace(0, LOG_OFF, "", 0, "", "", "", "")
     End Sub
