@@ -63,11 +63,6 @@ Public Class StartupTests
 
         Using conn As New SqlConnection(fnConnectionString(strDb))
             conn.Open()
-            ' The organisation's data: a cabinet with an open folder of the admin's workgroup, and the
-            ' admin's keyword preference.
-            Call New SqlCommand("INSERT INTO FilesCategory (FileCategoryID, FileCategory) VALUES ('General', '');" &
-                                "INSERT INTO [files] (FileName, FileDescription, FileCategoryID, SectionID, Active) VALUES ('General', '', 'General', 0, -1);" &
-                                "UPDATE employees SET KeywordRequired=0 WHERE ID='0000'", conn).ExecuteNonQuery()
             Dim cmd As New SqlCommand("UPDATE employees SET PW=@PW WHERE UserName='admin'", conn)
             cmd.Parameters.AddWithValue("@PW", CyraNia.modSecurity.Hash(AdminPassword))
             cmd.ExecuteNonQuery()

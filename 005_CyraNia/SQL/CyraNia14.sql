@@ -182,6 +182,7 @@ CREATE TABLE [dbo].[employees] (
     [grade] [nvarchar](50) NULL,
     [UserName] [nvarchar](50) NULL,
     [PW] [nvarchar](50) NULL DEFAULT '',
+    [KeywordRequired] [int] NULL DEFAULT 0,
     CONSTRAINT [PK_employees] PRIMARY KEY CLUSTERED ([ID] ASC)
 )
 GO
@@ -491,6 +492,8 @@ INSERT INTO [section] ([SectionID], [SectionDescription]) VALUES (1, 'Workgroup 
 INSERT INTO [DocLib] ([LibCode], [LibDescription], [DocumentPath]) VALUES ('Lib1', 'Library 1', '')
 INSERT INTO [tbDocLibPermissions] ([LibCode], [UserID]) VALUES ('Lib1', '0000')
 INSERT INTO [classification] ([classification]) VALUES ('General')
+INSERT INTO [FilesCategory] ([FileCategoryID], [FileCategory]) VALUES ('General', '')
+INSERT INTO [files] ([FileName], [FileDescription], [FileCategoryID], [SectionID], [Active]) VALUES ('General', '', 'General', 0, -1)
 INSERT INTO [TemplateLib] ([LibDescription]) VALUES ('General')
 INSERT INTO [Templates] ([ID], [TemplateName], [TemplateLib], [Description], [TemplateDot], [dateStyle])
 VALUES (1, 'Blank', 1, 'Blank document', '', 0)

@@ -1334,8 +1334,8 @@ Module modCards
                         myReader = comm.ExecuteReader(CommandBehavior.CloseConnection)
 
                         While myReader.Read
-                            .txtDate.Text = myReader("letter date").ToString
-                            .txtReceivedDate.Text = myReader("sending date").ToString
+                            .txtDate.Value = myReader("letter date")
+                            .txtReceivedDate.Value = myReader("sending date")
                             .txtSubject.Text = myReader("subject")
                             .cmbWriter.Text = myReader("writer")
                             .txtFolder.Text = myReader("file")
@@ -1406,7 +1406,7 @@ Module modCards
 
                         While myReader.Read
 
-                            .txtDate.Text = myReader("date").ToString
+                            .txtDate.Value = myReader("date")
                             .txtSubject.Text = myReader("reference")
                             .cmbWriter.Text = objUserAccounts.UserID(myReader("writer").ToString).FullName
 
@@ -1502,7 +1502,7 @@ Module modCards
 
                         While myReader.Read
 
-                            .txtDate.Text = myReader("date").ToString
+                            .txtDate.Value = myReader("date")
                             .txtSubject.Text = myReader("reference").ToString
                             .cmbWriter.Text = objUserAccounts.UserID(myReader("writer").ToString).FullName
 

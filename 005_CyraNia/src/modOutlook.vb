@@ -225,9 +225,9 @@ Module modOutlook
                             objMyCommand.Parameters.AddWithValue("@ID", ID)
                             objMyCommand.ExecuteNonQuery()
                             objMyConnection.Close()
-                            Call subPopulateSendTo()
                         End If
                     Next
+                    Call subPopulateSendTo()
 
                     If strRecipientAddress <> String.Empty Then
                         strRecipientAddress = Mid(strRecipientAddress, 1, Len(strRecipientAddress) - 1) 'Trims last ; from string
