@@ -107,7 +107,7 @@ Public Class frKeywords
 			' The category collection is filled by fnCreateKeywordCategoriesCollection above, and
 			' it must be filled before the combo column's choices are built from it.
 			For Each objDocKeywordCategory In objKeywordCategories
-				dgCbCol.Items.Add(objDocKeywordCategory.Name)
+				dgCbCol.Items.Add(objDocKeywordCategory.Name())
 			Next objDocKeywordCategory
 			dgCbCol.Sorted = True
 			fnGetKeywordsData()
@@ -561,7 +561,7 @@ Public Class frKeywords
 		cmbSelectCategory.Items.Add("-ALL-")
 		Dim objDocKeywordCategory As KeywordCategories
 		For Each objDocKeywordCategory In objKeywordCategories
-			cmbSelectCategory.Items.Add(objDocKeywordCategory.Name)
+			cmbSelectCategory.Items.Add(objDocKeywordCategory.Name())
 		Next objDocKeywordCategory
 		cmbSelectCategory.Sorted = True
 		cmbSelectCategory.Text = "-ALL-"

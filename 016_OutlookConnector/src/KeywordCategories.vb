@@ -3,5 +3,5 @@
 ''' </summary>
 Public Structure KeywordCategories
     Dim ID As String
-    Dim Name As String
+    Property Name As String
 End Structure
