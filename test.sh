@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds the whole suite, starts the SQL Server stand-in, and runs every test project (folders
-# named *.Tests) under Mono and Xvfb. Closes with one line: "N passed, N failed".
+# named *.Tests) under Mono on one Xvfb display. Closes with one line: "N passed, N failed".
 set -u
 cd "$(dirname "$0")"
 root=$(pwd)
@@ -19,10 +19,19 @@ fi
 # The tests write the programs' settings; Mono keeps the registry under $HOME/.mono.
 export HOME="$work/home" MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333
 mkdir -p "$HOME"
+# One X display for every test project; no runner starts before it answers.
+Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3> "$work/display" 2> "$work/xvfb.log" &
+xvfb=$!
+for _ in $(seq 1 120); do
+  [ -s "$work/display" ] && DISPLAY=":$(cat "$work/display")" xdpyinfo > /dev/null 2>&1 && break
+  sleep 0.5
+done
+export DISPLAY=":$(cat "$work/display")"
+xdpyinfo > /dev/null 2>&1 || { cat "$work/xvfb.log"; echo "the X display did not answer"; }
 passed=0; failed=0
 for dll in */*.Tests/bin/Debug/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  (cd "$(dirname "$dll")" && timeout 1200 xvfb-run -a mono "$runner" "$name.dll" -noshadow -parallel none \
+  (cd "$(dirname "$dll")" && timeout 1200 mono "$runner" "$name.dll" -noshadow -parallel none \
      -xml "$work/$name.xml")
   if [ -f "$work/$name.xml" ]; then
     p=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
@@ -33,5 +42,6 @@ for dll in */*.Tests/bin/Debug/*.Tests.dll; do
   fi
 done
 [ -n "$server" ] && kill "$server" 2>/dev/null
+kill "$xvfb" 2>/dev/null
 echo "$passed passed, $failed failed"
 [ "$failed" -eq 0 ]

@@ -11,10 +11,13 @@ Public Class frInitializeTests
         If f IsNot Nothing AndAlso Not f.IsDisposed Then f.btClose.PerformClick()
     End Sub
 
-    ''' <summary>Link as the administrator; Check Integrity is forced on a database of an older grade.</summary>
+    ''' <summary>
+    ''' Link as the administrator, whose password the main program's Users screen set (the hash of
+    ''' the text); Check Integrity is forced on a database of an older grade.
+    ''' </summary>
     Private Function Link(ByVal dbName As String) As Global.DataSource.frInitialize
         AdminPassword = "secret"
-        Exec(Db(dbName), "UPDATE employees SET PW=@p0 WHERE ID='0000'", AdminPassword)
+        Exec(Db(dbName), "UPDATE employees SET PW=@p0 WHERE ID='0000'", CyraNia.modSecurity.Hash(AdminPassword))
         f = Open(dbName)
         f.btTest.PerformClick()
         Return f
@@ -39,7 +42,7 @@ Public Class frInitializeTests
     <Fact>
     Public Sub Link_with_a_wrong_admin_password_is_refused_and_saves_nothing()
         Dim name = NewDatabase("DsWrong")
-        Exec(Db(name), "UPDATE employees SET PW='secret' WHERE ID='0000'")
+        Exec(Db(name), "UPDATE employees SET PW=@p0 WHERE ID='0000'", CyraNia.modSecurity.Hash("secret"))
         AdminPassword = "guess"
         f = Open(name)
         SaveSetting("cyrania14", "Locations", "DbaseName", "")

@@ -282,7 +282,7 @@ Public Class frInitialize
                     End If
                     frPW.ShowDialog()
                     Dim tmpPW As String = strPW
-                    If adminPW = tmpPW Then
+                    If adminPW = tmpPW Or adminPW = CyraNia.modSecurity.Hash(tmpPW) Then
                         con.Close()
                         Return True
                     Else
