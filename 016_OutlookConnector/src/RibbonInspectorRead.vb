@@ -156,7 +156,6 @@ Public Class RibbonInspectorRead
 End Class
 
  Partial Class ThisRibbonCollection
-        Inherits Microsoft.Office.Tools.Ribbon.RibbonReadOnlyCollection
 
         Friend ReadOnly Property RibbonInspectorRead() As RibbonInspectorRead
             Get

@@ -545,5 +545,27 @@ Module modAddToCyraNia
             MessageBox.Show(ErrHead & ex.Message, "spOLAddToVersion14", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
         End Try
     End Sub
+    ''' <summary>
+    ''' Puts the item's attachments (those chosen in the list when one item is filed) into one zip
+    ''' file beside the saved message, "&lt;ID&gt;RRT1.zip" for incoming mail and posts and
+    ''' "&lt;ID&gt;RT1.zip" for sent mail, and registers it as the card's first version.
+    ''' </summary>
+    Public Sub subZipAttacments(ByVal CardID As Integer, ByVal DocType As Integer, ByVal strLibPath As String)
+        Dim strFileName As String = CardID.ToString & If(DocType = 2, "RT", "RRT") & "1.zip"
+        Dim objAttachments As Outlook.Attachments = If(DocType = 3, objSafePostItem.Attachments, objSafeMailItem.Attachments)
+        Dim strTemp As String = IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName)
+        IO.Directory.CreateDirectory(strTemp)
+        For Each objAttachment As Outlook.Attachment In objAttachments
+            If objOutlook.ActiveExplorer.Selection.Count <> 1 OrElse frMain.lstAttachments.SelectedItems.Contains(objAttachment.FileName) Then
+                objAttachment.SaveAsFile(IO.Path.Combine(strTemp, objAttachment.FileName))
+            End If
+        Next
+        IO.Compression.ZipFile.CreateFromDirectory(strTemp, IO.Path.Combine(strLibPath, strFileName))
+        IO.Directory.Delete(strTemp, True)
+        Using conn As New SqlConnection(connStr)
+            conn.Open()
+            subAddVersion(strFileName, strSUBJECT, 1, conn)
+        End Using
+    End Sub
 #End Region
 End Module
