@@ -94,7 +94,7 @@ Public Class frIn
         'KEYWORDS LIST WITH THOSE KEYWORDS IN THE SELECTED CATEGORY
         '------------------------------------------------------------------
         Dim i As Integer
-        Dim objKeyWordCategory As KeywordCategories = objKeywordCategories.Item(cmbKeyWordCategories.Text)
+        Dim objKeyWordCategory As KeywordCategories = objKeywordCategories(cmbKeyWordCategories.Text)
         i = objKeyWordCategory.ID
         txtSearchKeyword.Text = String.Empty
 

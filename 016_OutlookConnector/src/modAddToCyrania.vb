@@ -100,7 +100,7 @@ Module modAddToCyraNia
 
                 strDate = Format(objSafeMailItem.SentOn, "MM/dd/yyyy")
             End If
-            strSubject = strSUBJECT
+            strSubject = modExplorer.strSUBJECT
             strReference = frMain.txtRef.Text
             strClassification = frMain.cmbClassification.Text
             strFolder = frMain.txtFolder.Text
@@ -121,7 +121,7 @@ Module modAddToCyraNia
 
             Select Case DocType
                 Case 1, 3 ' In Letter
-                    strSender = strSENDER
+                    strSender = modExplorer.strSENDER
                     strWriter = frMain.cmbWriter.Text
                     If frMain.cmbCareOf.Text = "" Then
                         ' With no care-of chosen, arCaptions(70) is stored as the default text.

@@ -99,7 +99,7 @@ Module modAddToExistingDoc
             End Select
 
             LibCode = strTemp
-            fnFindDocLib = CStr(objDocLibCollection.Item(LibCode).FullPath)
+            fnFindDocLib = CStr(objDocLibCollection(LibCode).FullPath)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia14", MessageBoxButtons.OK, MessageBoxIcon.Error)

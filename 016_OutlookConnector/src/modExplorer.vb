@@ -770,10 +770,10 @@ Module modExplorer
         End Select
         ' An empty name for the stored code falls back to library "lib1". A MailType outside 1 to
         ' 4 keeps the LibCode left by the previous call.
-        If objDocLibCollection.Item(LibCode).Name = "" Then
-            fnDefaultDocLib = objDocLibCollection.Item("lib1").Name
+        If objDocLibCollection(LibCode).Name = "" Then
+            fnDefaultDocLib = objDocLibCollection("lib1").Name
         Else
-            fnDefaultDocLib = objDocLibCollection.Item(LibCode).Name
+            fnDefaultDocLib = objDocLibCollection(LibCode).Name
         End If
     End Function
 
