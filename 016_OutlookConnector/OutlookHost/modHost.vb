@@ -15,7 +15,7 @@ Public Module modHost
     ''' <summary>The ribbons Outlook has loaded: the mail list's at start, a window's when it first opens.</summary>
     Private ReadOnly lstLoaded As New List(Of RibbonBase)
 
-    Public Sub Main()
+    Public Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
         If objOutlook.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox).Items.Count = 0 Then
             Dim strDir As String = Path.Combine(Path.GetTempPath, "OutlookHost")
