@@ -83,6 +83,13 @@ Public Class AddInTests
         Return fnWaitForForm(Of OutlookConnector.frIn)()
     End Function
 
+    ''' <summary>A mail of this subject delivered into the Inbox and selected, and the mail list's button clicked: the filing form.</summary>
+    Private Function fnDeliverAndOpen(ByVal strSubject As String, ByVal ParamArray strFiles() As String) As OutlookConnector.frIn
+        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, strSubject, "Dana Levi", strFiles)
+        subSelect(Inbox, strSubject)
+        Return fnOpenFiling("btCyraNia")
+    End Function
+
     ''' <summary>Clicks a button of the filing form and waits until the form is hidden.</summary>
     Private Sub subFile(ByVal frIn As OutlookConnector.frIn, Optional ByVal strButton As String = "btAddToCyraNia")
         subClick(frIn, strButton)
@@ -105,9 +112,7 @@ Public Class AddInTests
 
     <Fact>
     Public Sub FilesTheSelectedMailWithItsAttachmentsAsAnIncomingCard()
-        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, "Offer 7", "Dana Levi", fnFile("Offer7.txt", "Twelve chairs"), fnFile("Prices7.csv", "chair;40"))
-        subSelect(Inbox, "Offer 7")
-        Dim frIn As OutlookConnector.frIn = fnOpenFiling("btCyraNia")
+        Dim frIn As OutlookConnector.frIn = fnDeliverAndOpen("Offer 7", fnFile("Offer7.txt", "Twelve chairs"), fnFile("Prices7.csv", "chair;40"))
         Assert.Equal("Offer 7", frIn.txtSubject.Text)
         Assert.Equal("Dana Levi", frIn.txtSender.Text)
         subFile(frIn)
@@ -126,9 +131,7 @@ Public Class AddInTests
     <Fact>
     Public Sub FilesTheMailInTheSavedFormatWithItsAttachmentsZipped()
         SaveSetting("cyrania14", "defaults", "olFormat", "txt")
-        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, "Contract 8", "Dana Levi", fnFile("Contract8.txt", "Terms"), fnFile("Annex8.txt", "Annex"))
-        subSelect(Inbox, "Contract 8")
-        Dim frIn As OutlookConnector.frIn = fnOpenFiling("btCyraNia")
+        Dim frIn As OutlookConnector.frIn = fnDeliverAndOpen("Contract 8", fnFile("Contract8.txt", "Terms"), fnFile("Annex8.txt", "Annex"))
         Assert.True(frIn.rbTXT.Checked)
         subOnForm(frIn, Sub() frIn.chkZip.Checked = True)
         subFile(frIn)
@@ -188,9 +191,7 @@ Public Class AddInTests
 
     <Fact>
     Public Sub LocatesTheCardFromTheSubjectTagAndAddsTheReplyToIt()
-        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, "Tender 13", "Dana Levi")
-        subSelect(Inbox, "Tender 13")
-        Dim frFirst As OutlookConnector.frIn = fnOpenFiling("btCyraNia")
+        Dim frFirst As OutlookConnector.frIn = fnDeliverAndOpen("Tender 13")
         subOnForm(frFirst, Sub() frFirst.txtFolder.Text = "General")
         subFile(frFirst)
         Dim id As Integer = fnCardID("in letters", "subject", "Tender 13")
@@ -216,9 +217,7 @@ Public Class AddInTests
 
     <Fact>
     Public Sub SendsAnAlertWithLinksToTheCardsFiles()
-        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, "Invoice 14", "Omer Katz", fnFile("Invoice14.txt", "Total 40"))
-        subSelect(Inbox, "Invoice 14")
-        Dim frIn As OutlookConnector.frIn = fnOpenFiling("btCyraNia")
+        Dim frIn As OutlookConnector.frIn = fnDeliverAndOpen("Invoice 14", fnFile("Invoice14.txt", "Total 40"))
         subClick(frIn, "btTasks")
         Dim frTasks As OutlookConnector.frTasks = fnWaitForForm(Of OutlookConnector.frTasks)()
         subOnForm(frTasks, Sub()
@@ -240,9 +239,7 @@ Public Class AddInTests
 
     <Fact>
     Public Sub FilesIntoTheFoldersChosenInTheFolderChooser()
-        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, "Lease 15", "Dana Levi")
-        subSelect(Inbox, "Lease 15")
-        Dim frIn As OutlookConnector.frIn = fnOpenFiling("btCyraNia")
+        Dim frIn As OutlookConnector.frIn = fnDeliverAndOpen("Lease 15")
         subClick(frIn, "btFolder")
         Dim frFolders As OutlookConnector.frFolders = fnWaitForForm(Of OutlookConnector.frFolders)()
         subOnForm(frFolders, Sub()
@@ -264,9 +261,7 @@ Public Class AddInTests
 
     <Fact>
     Public Sub AddsTheChosenKeywordsToTheCard()
-        modHost.fnDeliver(Outlook.OlDefaultFolders.olFolderInbox, "Tax 16", "Omer Katz")
-        subSelect(Inbox, "Tax 16")
-        Dim frIn As OutlookConnector.frIn = fnOpenFiling("btCyraNia")
+        Dim frIn As OutlookConnector.frIn = fnDeliverAndOpen("Tax 16")
         subOnForm(frIn, Sub()
                             frIn.TabControl1.SelectedTab = frIn.TabPage2
                             frIn.cmbKeyWordCategories.SelectedItem = "Tax"
