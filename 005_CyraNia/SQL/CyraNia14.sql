@@ -183,6 +183,7 @@ CREATE TABLE [dbo].[employees] (
     [UserName] [nvarchar](50) NULL,
     [PW] [nvarchar](50) NULL DEFAULT '',
     [KeywordRequired] [int] NULL DEFAULT 0,
+    [AddKeywordsToSubject] [int] NULL DEFAULT 0,
     CONSTRAINT [PK_employees] PRIMARY KEY CLUSTERED ([ID] ASC)
 )
 GO

@@ -100,7 +100,7 @@ Public Class frExplorerConnector
             Else
                 'To avoid having the wrong user calling us, which means the wrong section
                 'We undertake an early processing of SectionID
-                oUserAccount = objUserAccounts.Item(UserID)
+                oUserAccount = objUserAccounts(UserID)
                 'If not an admin, check all security and section matters
                 'Test whether this user is entitled to add to CyraNia
                 If oUserAccount.SecurityLevel = 1 Then
@@ -108,10 +108,10 @@ Public Class frExplorerConnector
                     MessageBox.Show(strMsg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Application.Exit()
                 End If
-                oUserAccount = objUserAccounts.Item(UserID)
+                oUserAccount = objUserAccounts(UserID)
                 'User is in here so assign the sectionID
                 SectionID = oUserAccount.Section
-                oUserAccount = objUserAccounts.Item(UserID)
+                oUserAccount = objUserAccounts(UserID)
                 strWriter = oUserAccount.UserName
                 cmbWriter.Text = oUserAccount.FullName
                 lblHeader.Text = lblHeader.Text & " - " & oUserAccount.FullName
@@ -151,7 +151,7 @@ Public Class frExplorerConnector
             fnCreateMyKeywordCollection(strSQL)
 
             'Load the file or folder passed from Explorer
-            strDocFullPath = Trim(Command.ToString)
+            strDocFullPath = Trim(String.Join(" ", My.Application.CommandLineArgs))
             strDocFullPath = strDocFullPath.Trim(Chr(34))
             If File.Exists(strDocFullPath) Then 'Either a file
                 bolCompressFolder = False
@@ -203,11 +203,11 @@ Public Class frExplorerConnector
                 LibCode = GetSetting("cyrania14", "defaults", "DocLibInt", "lib1")
         End Select
 
-        If objDocLibs.Item(LibCode).Name = "" Then 'Setting not found
-            Return objDocLibs.Item("lib1").Name 'Default to the first DocLib
+        If objDocLibs(LibCode).Name = "" Then 'Setting not found
+            Return objDocLibs("lib1").Name 'Default to the first DocLib
 
         Else
-            Return objDocLibs.Item(LibCode).Name
+            Return objDocLibs(LibCode).Name
         End If
 
 
@@ -296,7 +296,7 @@ Public Class frExplorerConnector
         Dim oKeyWord As KeyWord
         Dim oMyKeywords As MyKeywords
         'Get the category ID
-        oKeywordCategory = objKeywordCategories.Item(cmbKeyWordCategories.Text)
+        oKeywordCategory = objKeywordCategories(cmbKeyWordCategories.Text)
         catID = oKeywordCategory.ID
 
         txtSearchKeyword.Text = String.Empty

@@ -68,7 +68,7 @@ Module modAddToCyraNia
 
         Try
             strDate = Format(Now, "MM/dd/yyyy")
-            strClassif = GetSetting("cyrania14", "defaults", "classification", "NA")
+            strClassif = GetSetting("cyrania14", "defaults", "ClassificationInt", "NA")
             strSubject = frExplorerConnector.txtSubject.Text
             strWriter = objUserAccounts.UserFullName(frExplorerConnector.cmbWriter.Text).ID
             ' "NA" from the writer lookup is stored as "0000" so Writer always gets a value.
