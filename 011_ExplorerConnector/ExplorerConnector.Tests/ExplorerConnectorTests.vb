@@ -29,6 +29,8 @@ Public Class ConnectorDatabase
         subExec(strDb, "INSERT INTO tbCaptionConnectors(ID, english) VALUES (53, 'All categories')")
         subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('0001', 1, -1)")
         subExec(strDb, "UPDATE employees SET AddKeywordsToSubject=-1 WHERE ID='0000'")
+        subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, PW, SecurityLevel) VALUES ('0001', 'Dana', 'Levi', 1, -1, 'dana', '', 2)")
+        subExec(strDb, "INSERT INTO tbDocLibPermissions(LibCode, UserID) VALUES ('Lib1', '0001')")
     End Sub
 
     Public Function fnFolderID(ByVal strFolder As String) As Integer
@@ -135,21 +137,29 @@ Public Class ExplorerConnectorTests
     End Sub
 
     <Fact>
-    Public Sub FilesTheChosenKeywords()
-        Dim t As Thread = Nothing
-        Dim f As frExplorerConnector = fnStartConnector(t, fnNewFile("Tax return.txt", "tax"))
-        subOnForm(f, Sub()
-                         f.TabControl1.SelectedTab = f.TabPage2
-                         f.cmbKeyWordCategories.SelectedItem = "Finance"
-                         f.lstKeywords.SelectedItem = "Tax"
-                     End Sub)
-        subClick(f, "btAdd")
-        subOnForm(f, Sub() Assert.Equal({"Tax"}, f.lstDocKeywords.Items.Cast(Of String)))
-        Dim id As Integer = fnAddToCyraNia(f, t)
+    Public Sub AUserFilesTheChosenKeywords()
+        ' The user CyraNia last logged in: Dana Levi of workgroup 1.
+        SaveSetting("cyrania14", "defaults", "EmployeeID", "0001")
+        Try
+            Dim t As Thread = Nothing
+            Dim f As frExplorerConnector = fnStartConnector(t, fnNewFile("Tax return.txt", "tax"))
+            subOnForm(f, Sub()
+                             Assert.Equal("Dana Levi", f.cmbWriter.Text)
+                             f.TabControl1.SelectedTab = f.TabPage2
+                             f.cmbKeyWordCategories.SelectedItem = "Finance"
+                             f.lstKeywords.SelectedItem = "Tax"
+                         End Sub)
+            subClick(f, "btAdd")
+            subOnForm(f, Sub() Assert.Equal({"Tax"}, f.lstDocKeywords.Items.Cast(Of String)))
+            Dim id As Integer = fnAddToCyraNia(f, t)
 
-        Dim intTax As Integer = CInt(fnScalar(db.strDb, "SELECT DocKeywordID FROM tbDocKeywordList WHERE Keyword='Tax'"))
-        Assert.Equal(1, fnCount("tbDocKeywords WHERE DocID=@p0 AND DocType=4 AND DocKeywordID=@p1", id, intTax))
-        Assert.Equal("Tax", fnScalar(db.strDb, "SELECT Keywords FROM [out letters nail] WHERE ID=@p0", id))
+            Dim intTax As Integer = CInt(fnScalar(db.strDb, "SELECT DocKeywordID FROM tbDocKeywordList WHERE Keyword='Tax'"))
+            Assert.Equal(1, fnCount("[out letters nail] WHERE ID=@p0 AND Writer='0001' AND section=1 AND Keywords='Tax'", id))
+            Assert.Equal(1, fnCount("tbDocKeywords WHERE DocID=@p0 AND DocType=4 AND DocKeywordID=@p1", id, intTax))
+            Assert.Equal(1, fnCount("tbPersonalKeywords WHERE UserName='dana' AND DocKeywordID=@p0", intTax))
+        Finally
+            SaveSetting("cyrania14", "defaults", "EmployeeID", "0000")
+        End Try
     End Sub
 
     <Fact>
