@@ -246,7 +246,7 @@ Public Class frLinkedDocs
                 ' Doc types 1, 2 and 4 take the subject and ID from their card form if it is open,
                 ' otherwise from the database. Other types leave docID empty.
                 Case 1
-                    If fnIsFormOpen("frInLetters") Then
+                    If fnIsFormOpen("frInLetter") Then
                         OutlookMail.Subject = frInLetter.txtSubject.Text
                         docID = frInLetter.txtID.Text
                     Else

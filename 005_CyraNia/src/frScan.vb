@@ -291,7 +291,7 @@ Public Class frScan
         fnDisplayLinkedDocs(chkAddToDoc.Checked, chkPDF.Checked)
         txtVersionName.Text = txtMsg
 
-        subButtons(intCurrentID, fnCheckIntegrity(intCurrentDocType))
+        subButtons(intCurrentDocType, fnCheckIntegrity(intCurrentDocType))
         subPermissionPanel(intCurrentID, intCurrentDocType, "")
 
 

@@ -2656,8 +2656,8 @@ errHandler:
         End If
     End Function
     ''' <summary>
-    ''' Promotes a version to main document in place of the current main file. The first T file that
-    ''' Dir finds (directory order, not necessarily T1) takes the main name with its own extension.
+    ''' Promotes a version to main document in place of the current main file. The lowest T file
+    ''' (T1 while it exists) takes the main name with its own extension.
     ''' For example, 125RR.pdf with 125RRT1.docx becomes 125RR.docx, and 125RRT1.docx and its row
     ''' disappear while other versions keep their numbers. Returns False without changing anything
     ''' when the card has no versions.
@@ -2677,6 +2677,12 @@ errHandler:
             If strFoundVer = "" Then
                 Return False
             End If
+            ' Dir lists in the file system's order, which is not the names' order everywhere.
+            Dim strNextVer As String = Dir()
+            Do While strNextVer <> ""
+                If fnGetDocVersionID(strNextVer) < fnGetDocVersionID(strFoundVer) Then strFoundVer = strNextVer
+                strNextVer = Dir()
+            Loop
 
             Dim strFoundFullName As String = strDocLibPath & "\" & strFoundVer
             Dim strFoundVerID As Integer = Val(Mid(strFoundVer, InStr(strFoundVer, "T") + 1))

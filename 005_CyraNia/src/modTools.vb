@@ -384,7 +384,13 @@ Module modTools
                     Access = "RW"
                 End If
             End If
-            Process.Start(strFullPath)
+            ' Mono's shell execute refuses a document that is not executable instead of handing it to
+            ' the desktop's opener, so on Linux the path goes to that opener, xdg-open, itself.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & Path.GetFullPath(strFullPath) & """")
+            Else
+                Process.Start(strFullPath)
+            End If
             'Add to favorites
             subAddDocToFavorites(System.IO.Path.GetFileName(strFullPath))
             VerSubject = objDocVersionsCollection.verID(0).Subject
