@@ -48,6 +48,7 @@ Public Class DocumentFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         SaveSetting("cyrania14", "Titlebar", "GdPicture", "0")
         subClose(frMain, t)
+        Directory.Delete(strWork, True)
     End Sub
 End Class
 
