@@ -21,8 +21,9 @@ Partial Public Class frFoldersSearch
         MinimumSize = New Size(800, 600)
         Top = intTop
         Left = intLeft
-        Width = intWidth
-        Height = intHeight
+        ' Mono does not hold a form to its MinimumSize, and no saved size (the first time) is 0.
+        Width = Math.Max(intWidth, MinimumSize.Width)
+        Height = Math.Max(intHeight, MinimumSize.Height)
     End Sub
 
     Private Sub frFoldersSearch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
