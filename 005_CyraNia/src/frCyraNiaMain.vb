@@ -253,6 +253,8 @@ Public Class frCyraNiaMain
             If modPublic.StartFolder <> "" Then
                 'startup with default start searching folder
                 subStartForm(frFoldersSearch, Me, False)
+                frFoldersSearch.txtSubject.Text = modPublic.StartSubject
+                frFoldersSearch.txtWriter.Text = modPublic.StartWriter
                 subOpenFolder(modPublic.StartFolder)
             End If
             ' Replaces the title set earlier with the version text.

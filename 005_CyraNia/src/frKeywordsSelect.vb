@@ -157,7 +157,9 @@ Public Class frKeywordsSelect
                 End If
         End Select
         subSavePosition(Me)
-        ' The form is disposed, not hidden, so it cannot be shown again.
+        ' The form is disposed, not hidden, so it cannot be shown again. Closed first: under Mono a
+        ' dialog that is only disposed leaves the window it was shown from disabled.
+        Me.Close()
         Me.Dispose()
     End Sub
     Private Sub btRemove_Click(sender As System.Object, e As System.EventArgs) Handles btRemove.Click, lstDocKeywords.DoubleClick

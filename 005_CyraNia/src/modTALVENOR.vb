@@ -136,7 +136,7 @@ Module modTALVENOR
             releaseObject(WB)
             releaseObject(WS)
 
-            System.Diagnostics.Process.Start(strXlsFileName & ".xlsx")
+            Process.Start(strXlsFileName & ".xlsx")
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)

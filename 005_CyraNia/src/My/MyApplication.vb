@@ -84,9 +84,9 @@ Partial Friend Class MyApplication
 
         ' When StartFolder is empty, the second launch only brings the window to the front.
         If StartFolder <> "" Then
-            'close all open forms
-            For Each frForm In My.Application.OpenForms
-                frForm.Close()
+            'close all open forms but the main window, whose closing would end the program
+            For Each frForm In My.Application.OpenForms.Cast(Of Form).ToList()
+                If frForm IsNot MainForm Then frForm.Close()
             Next
             'open the folder search form first
             subStartForm(frFoldersSearch, frCyraNiaMain, False)
