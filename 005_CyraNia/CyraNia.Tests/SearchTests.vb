@@ -114,6 +114,13 @@ Public Module SearchDriver
         Environment.SetEnvironmentVariable("PATH", strBin & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
+    ''' <summary>The text of a workbook's sheets and shared strings (its XML parts, read as they are).</summary>
+    Public Function fnWorkbookText(ByVal strFile As String) As String
+        Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(strFile)
+            Return String.Concat(zip.Entries.Where(Function(e) e.FullName.StartsWith("xl/")).Select(Function(e) New StreamReader(e.Open()).ReadToEnd()))
+        End Using
+    End Function
+
     ''' <summary>Waits until the desktop's opener was asked to open this file, and returns its line.</summary>
     Public Function fnOpened(ByVal strLog As String, ByVal strFile As String) As String
         Dim sw As Stopwatch = Stopwatch.StartNew()
@@ -213,8 +220,14 @@ Public Class SearchTests
         Dim frSearch As frFoldersSearch = fnSearch("Tax")
         Assert.Equal({"Tax appeal", "Tax memo", "Tax return 2024"}, fnSubjects(frSearch).OrderBy(Function(s) s))
 
-        ' Filters: type, part of the subject, a similar word, writer, addressee, keyword.
+        ' The next page holds them all as well (a page is 5,000,000 rows).
+        subClick(frSearch, "btNext")
+        Assert.Equal(3, fnSubjects(frSearch).Length)
+
+        ' Filters: type and care-of, part of the subject, a similar word, writer, addressee, keyword.
         subOnForm(frSearch, Sub() frSearch.rbIn.Checked = True)
+        Assert.Equal({"Tax return 2024"}, fnSubjects(frSearch))
+        subOnForm(frSearch, Sub() frSearch.cmbCareOf.SelectedItem = "Pending")
         Assert.Equal({"Tax return 2024"}, fnSubjects(frSearch))
         Assert.Equal({"Tax appeal"}, fnFind(frSearch, Sub()
                                                               frSearch.rbAll.Checked = True
@@ -514,12 +527,15 @@ Public Class SearchTests
         subOnForm(frSearch, Sub() Assert.Single(Directory.GetFiles(strReports, "*.xlsx")))
         Dim strReport As String = Directory.GetFiles(strReports, "*.xlsx").Single
         Assert.Equal(strReport, fnOpened(Path.Combine(fx.strLib, "opened.txt"), Path.GetFileName(strReport)))
+        Dim strSheet As String = fnWorkbookText(strReport)
+        Assert.All({"Tax appeal", "Tax memo", "Tax return 2024", "Revenue Office", "Archive / Tax"}, Sub(x) Assert.Contains(x, strSheet))
 
         subOnForm(frSearch, Sub() frSearch.rbInternal.Checked = True)
         subSelectRows(frSearch, "Tax memo")
         subClick(frSearch, "btExportToExcel")
         Dim strCosts As String = Path.Combine(fx.strLib, "TALVENOR_Excel")
         subOnForm(frSearch, Sub() Assert.Single(Directory.GetFiles(strCosts, "*.xlsx")))
+        Assert.Contains("Tax memo", fnWorkbookText(Directory.GetFiles(strCosts, "*.xlsx").Single))
         DeleteSetting("cyrania14", "titlebar", "talvenor")
         subEnd(frSearch)
     End Sub
