@@ -4,8 +4,9 @@ Imports CyraNia
 
 ''' <summary>
 ''' One database and one started CyraNia for the search tests: a cabinet "Archive" with the folders
-''' Tax, Tax / 2024 and Legal, made through the program's folder routines, and cards of the three
-''' types made through their card forms from the main window, with a document each in library 1.
+''' Tax, Tax / 2024, Legal, Bills and Bills / Paid (shared with workgroup 1, where the administrator's
+''' cards go) and Projects (workgroup 2), made through the program's folder routines, and cards of the
+''' three types made through their card forms from the main window, with a document each in library 1.
 ''' </summary>
 Public Class SearchFixture
     Implements IDisposable
