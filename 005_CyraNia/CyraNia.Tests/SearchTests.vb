@@ -92,6 +92,8 @@ Public Class SearchFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         subCloseOthers()
         subClose(frMain, t)
+        Directory.Delete(strLib, True)
+        Directory.Delete(strLib & "2", True)
     End Sub
 
 End Class
