@@ -36,10 +36,7 @@ Public Class DocumentFixture
                 New W.Paragraph(New W.BookmarkStart() With {.Id = "1", .Name = "bmSubject"}, New W.BookmarkEnd() With {.Id = "1"}),
                 New W.Paragraph(New W.BookmarkStart() With {.Id = "2", .Name = "bmWriter"}, New W.BookmarkEnd() With {.Id = "2"})))
         End Using
-        Dim strOpener As String = Path.Combine(strWork, "bin", "xdg-open")
-        File.WriteAllText(strOpener, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & strOpened & "'" & vbLf)
-        Process.Start("chmod", "+x """ & strOpener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", Path.GetDirectoryName(strOpener) & ":" & Environment.GetEnvironmentVariable("PATH"))
+        subFakeOpener(strOpened)
         SaveSetting("cyrania14", "Scanner", "FeederFolder", strFeeder)
         SaveSetting("cyrania14", "Office", "OutlookFolder", Path.Combine(strWork, "Outlook"))
         frMain = fnStartCyraNia(strDb, t)
@@ -99,17 +96,6 @@ Public Class DocumentTests
     Private Function fnDescription(ByVal strDocName As String) As String
         Return CStr(fnScalar(fx.strDb, "SELECT VerDescription FROM tbDocVersions WHERE DocName=@p0", strDocName))
     End Function
-
-    ''' <summary>Waits until the program's work shows in the library or the database.</summary>
-    Private Sub subWaitUntil(ByVal fnDone As Func(Of Boolean), ByVal strWhat As String)
-        fnWaitFor(Function(f)
-                      Try
-                          Return fnDone()
-                      Catch ex As Exception
-                          Return False
-                      End Try
-                  End Function, strWhat)
-    End Sub
 
     ''' <summary>Waits until tbDocVersions describes the file so.</summary>
     Private Sub subWaitForVersion(ByVal strDocName As String, ByVal strDescription As String)

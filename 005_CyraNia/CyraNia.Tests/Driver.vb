@@ -181,6 +181,17 @@ Public Module Driver
         Return DirectCast(fnWaitFor(Function(f) TypeOf f Is T, GetType(T).Name), T)
     End Function
 
+    ''' <summary>Waits until the program's work shows (in a form, the library or the database).</summary>
+    Public Sub subWaitUntil(ByVal fnDone As Func(Of Boolean), ByVal strWhat As String)
+        fnWaitFor(Function(f)
+                      Try
+                          Return fnDone()
+                      Catch ex As Exception
+                          Return False
+                      End Try
+                  End Function, strWhat)
+    End Sub
+
     ''' <summary>Waits until the form is closed.</summary>
     Public Sub subWaitClosed(ByVal f As Form)
         Dim sw As Stopwatch = Stopwatch.StartNew()
@@ -254,6 +265,31 @@ Public Module Driver
     End Sub
 
     ''' <summary>
+    ''' The desktop's file opener (xdg-open) stood in by a script that notes each file it is asked to
+    ''' open in strLog, so a test sees which document or report the program opened.
+    ''' </summary>
+    Public Sub subFakeOpener(ByVal strLog As String)
+        Dim strBin As String = Path.Combine(Path.GetDirectoryName(strLog), "bin")
+        Directory.CreateDirectory(strBin)
+        Dim strScript As String = Path.Combine(strBin, "xdg-open")
+        File.WriteAllText(strScript, "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> '" & strLog & "'" & vbLf)
+        System.Diagnostics.Process.Start("chmod", "+x """ & strScript & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", strBin & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>Waits until the desktop's opener was asked to open this file, and returns its line.</summary>
+    Public Function fnOpened(ByVal strLog As String, ByVal strFile As String) As String
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do While sw.Elapsed.TotalSeconds < 30
+            If File.Exists(strLog) AndAlso File.ReadAllLines(strLog).Any(Function(l) l.EndsWith(strFile)) Then
+                Return File.ReadAllLines(strLog).Last(Function(l) l.EndsWith(strFile))
+            End If
+            Thread.Sleep(200)
+        Loop
+        Throw New TimeoutException(strFile & " was not opened. Messages: " & String.Join(" | ", strOtherMessages))
+    End Function
+
+    ''' <summary>
     ''' The activation dialog of a first start: "Activate later" starts the 21-day trial.
     ''' </summary>
     Public Sub subActivateLater()
@@ -278,6 +314,11 @@ Public Module Driver
     ''' </summary>
     Public Function fnStartCyraNia(ByVal strDb As String, ByRef t As Thread, ByVal ParamArray args() As String) As CyraNia.frCyraNiaMain
         strOtherMessages.Clear()
+        ' Each real start is a new process: the start arguments an earlier start of this test
+        ' process left in the program's module are not there.
+        CyraNia.modPublic.StartFolder = Nothing
+        CyraNia.modPublic.StartSubject = Nothing
+        CyraNia.modPublic.StartWriter = Nothing
         t = fnStartProgram(GetType(CyraNia.frCyraNiaMain).Assembly, args)
         subActivateLater()
         subLogIn(AdminPassword, strDb)

@@ -237,4 +237,17 @@ Public Class ExplorerConnectorTests
         Assert.False(File.Exists(Path.Combine(db.strLib, "99999M.txt")))
     End Sub
 
+    <Fact>
+    Public Sub OpenHandsTheSourceToTheDesktopsOpener()
+        Dim strOpened As String = Path.Combine(db.strSource, "opened.txt")
+        subFakeOpener(strOpened)
+        Dim strFile As String = fnNewFile("Open me.txt", "open")
+        Dim t As Thread = Nothing
+        Dim f As frExplorerConnector = fnStartConnector(t, strFile)
+        subClick(f, "btOpenDoc")
+        Assert.Equal(strFile, fnOpened(strOpened, "Open me.txt"))
+        subClick(f, "btClose")
+        Assert.True(t.Join(60000), "the connector did not end")
+    End Sub
+
 End Class

@@ -536,6 +536,6 @@ Public Class frExplorerConnector
         chkZip.Checked = chkZip1.Checked
     End Sub
     Private Sub btOpenDoc_Click(sender As Object, e As EventArgs) Handles btOpenDoc.Click
-        System.Diagnostics.Process.Start(strDocFullPath)
+        Process.Start(strDocFullPath)
     End Sub
 End Class
