@@ -64,7 +64,7 @@ Public Class frIn
     End Sub
     Private Sub cmbKeyWordCategories_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbKeyWordCategories.SelectedIndexChanged
         'fill the keyword listbox according to selected category
-        Dim KeyCat As KeywordCategories = objKeywordCategories.Item(cmbKeyWordCategories.Text)
+        Dim KeyCat As KeywordCategories = objKeywordCategories(cmbKeyWordCategories.Text)
         Dim catID As Integer = KeyCat.ID
         Dim objMyKeyWord As KeyWord, objMyKeyWordCollection As Object
         Dim objMyKeyWordsObject As MyKeywords, objMyKeyWordsCollection As Object
@@ -92,7 +92,7 @@ Public Class frIn
         ElseIf catID = -1 Then
             'my words
             lstKeywords.Items.Clear()
-            For Each objMyKeyWordsCollection In objMyKeywordsCollection
+            For Each objMyKeyWordsCollection In modExplorer.objMyKeywordsCollection
                 objMyKeyWordsObject = objMyKeyWordsCollection
                 lstKeywords.Items.Add(objMyKeyWordsObject.Keyword)
             Next

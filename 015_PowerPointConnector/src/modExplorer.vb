@@ -326,8 +326,8 @@ Module modExplorer
             strNowTime = TimeValue(Now)
             strComputerName = My.Computer.Name
             strAppName = "PowerPointConnector"
-            strUserName = objUserAccounts.get_UserID(UserID).UserName
-            strUserFullName = objUserAccounts.get_UserID(UserID).FullName
+            strUserName = objUserAccounts.UserID(UserID).UserName
+            strUserFullName = objUserAccounts.UserID(UserID).FullName
             txtDocSubject = Replace(frMain.txtSubject.Text, "'", "")
 
             'get date created + date modified for file
@@ -468,15 +468,15 @@ Module modExplorer
             frMain.cmbWriter.Text = GetSetting(RegSection, "defaults", "LastWriter", "")
             strUserName = "admin"
         Else
-            If objUserAccounts.get_UserID(UserID).SecurityLevel = 1 Then
+            If objUserAccounts.UserID(UserID).SecurityLevel = 1 Then
                 strMessage = "No permission to add to CyraNia"
                 MessageBox.Show(strMessage, Logo, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 frMain.Close()
             End If
-            SectionID = objUserAccounts.get_UserID(UserID).Section
-            strUserName = objUserAccounts.get_UserID(UserID).UserName
-            frMain.cmbWriter.Text = objUserAccounts.get_UserID(UserID).FullName
-            frMain.lblHeader.Text = frMain.lblHeader.Text & " - " & objUserAccounts.get_UserID(UserID).FullName
+            SectionID = objUserAccounts.UserID(UserID).Section
+            strUserName = objUserAccounts.UserID(UserID).UserName
+            frMain.cmbWriter.Text = objUserAccounts.UserID(UserID).FullName
+            frMain.lblHeader.Text = frMain.lblHeader.Text & " - " & objUserAccounts.UserID(UserID).FullName
         End If
 
         'populate writer array
@@ -553,10 +553,10 @@ Module modExplorer
                 LibCode = GetSetting(RegSection, "defaults", "DocLibInt", "lib1")
         End Select
 
-        If objDocLibCollection.Item(LibCode).Name = "" Then
+        If objDocLibCollection(LibCode).Name = "" Then
             Return objDocLibCollection("lib1").Name
         Else
-            Return objDocLibCollection.Item(LibCode).Name
+            Return objDocLibCollection(LibCode).Name
         End If
 
     End Function
@@ -597,7 +597,7 @@ Module modExplorer
             Case Is = 1, 9
                 frMain.Text = arCaptions(18)
             Case Is = 2, 3
-                frMain.Text = arCaptions(18) & " - " & objUserAccounts.get_UserID(UserID).FullName
+                frMain.Text = arCaptions(18) & " - " & objUserAccounts.UserID(UserID).FullName
         End Select
     End Sub
 

@@ -15,4 +15,9 @@ namespace Microsoft.Office.Core
         RibbonControlSizeRegular = 0,
         RibbonControlSizeLarge = 1,
     }
+
+    /// <summary>What an add-in hands the host for its ribbons.</summary>
+    public interface IRibbonExtensibility
+    {
+    }
 }

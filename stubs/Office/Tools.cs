@@ -45,10 +45,13 @@ namespace Microsoft.Office.Tools
 
         protected virtual void Initialize() { }
 
-        /// <summary>The ribbons of the add-in, created once through CreateRibbonObjects.</summary>
-        public IRibbonExtension[] Ribbons => ribbons ?? (ribbons = CreateRibbonObjects() ?? new IRibbonExtension[0]);
+        /// <summary>The ribbons of the add-in, asked for once through CreateRibbonExtensibilityObject.</summary>
+        public IRibbonExtension[] Ribbons => ribbons ?? (ribbons = (CreateRibbonExtensibilityObject() as RibbonManager)?.Ribbons ?? new IRibbonExtension[0]);
 
         protected virtual IRibbonExtension[] CreateRibbonObjects() => new IRibbonExtension[0];
+
+        /// <summary>What the add-in hands the host for its ribbons: by default those of CreateRibbonObjects.</summary>
+        protected virtual IRibbonExtensibility CreateRibbonExtensibilityObject() => new RibbonManager(CreateRibbonObjects());
 
         protected virtual object RequestService(Guid serviceGuid) => null;
     }
@@ -99,6 +102,14 @@ namespace Microsoft.Office.Tools.Ribbon
         public RibbonTab CreateRibbonTab() => new RibbonTab();
         public RibbonGroup CreateRibbonGroup() => new RibbonGroup();
         public RibbonButton CreateRibbonButton() => new RibbonButton();
+        public IRibbonExtensibility CreateRibbonManager(IRibbonExtension[] ribbons) => new RibbonManager(ribbons);
+    }
+
+    /// <summary>The ribbons an add-in hands the host.</summary>
+    public class RibbonManager : IRibbonExtensibility
+    {
+        internal RibbonManager(IRibbonExtension[] ribbons) { Ribbons = ribbons ?? new IRibbonExtension[0]; }
+        public IRibbonExtension[] Ribbons { get; }
     }
 
     public class RibbonUIEventArgs : EventArgs
