@@ -11,15 +11,8 @@ Public Module PowerPointHost
 
     Public Sub Main(ByVal args() As String)
         Dim app As New PowerPoint.Application
-        If args.Length > 0 Then
-            app.Presentations.Open(args(0))
-        Else
-            app.Presentations.Add()
-        End If
-        Dim addIn As New ThisAddIn(New Microsoft.Office.Tools.Factory)
-        subStartAddIn(addIn)
-        subClick(addIn, "btCyrania")
-        addIn.OnShutdown()
+        If args.Length > 0 Then app.Presentations.Open(args(0)) Else app.Presentations.Add()
+        subRun(New ThisAddIn(New Microsoft.Office.Tools.Factory), "btCyrania")
         app.Quit()
     End Sub
 

@@ -14,6 +14,13 @@ Public Module RibbonHost
         Next
     End Sub
 
+    ''' <summary>The add-in started, its ribbons loaded, the button clicked by the user; then the add-in shut down.</summary>
+    Public Sub subRun(ByVal addIn As AddInBase, ByVal strButton As String)
+        subStartAddIn(addIn)
+        subClick(addIn, strButton)
+        addIn.OnShutdown()
+    End Sub
+
     ''' <summary>The user clicks the ribbon button of that name: only a shown, enabled button can be clicked.</summary>
     Public Sub subClick(ByVal addIn As AddInBase, ByVal strName As String)
         For Each ribbon As RibbonBase In addIn.Ribbons

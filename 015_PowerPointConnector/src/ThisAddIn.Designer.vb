@@ -1,6 +1,6 @@
 ''' <summary>
-''' The add-in as PowerPoint creates it: the factory goes to Globals, and Initialize (run by
-''' OnStartup) records the add-in there.
+''' The add-in as its Office application creates it: the factory goes to Globals, and Initialize
+''' (run by OnStartup) records the add-in there.
 ''' </summary>
 Partial Public NotInheritable Class ThisAddIn
     Inherits Microsoft.Office.Tools.AddInBase

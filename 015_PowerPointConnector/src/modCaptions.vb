@@ -95,6 +95,8 @@ Module modCaptions
             .opOut.Checked = False
             .txtCardID.Text = ""
             .btAddToExistinCard.Enabled = False
+            ' The third tab disables the add button; the form comes back on the first tab.
+            .btAddToCyraNia.Enabled = True
             Select Case MailType
                 Case 4
                     frMain.chkOutDoc.Checked = False

@@ -14,8 +14,6 @@ Module modExplorer
     Public objKeywords As New KeywordCollection
     Public objKeywordCategories As New KeywordCategoriesCollection
     Public objMyKeywordsCollection As New MyKeywordsCollection
-    Public WithEvents objOfficeApp As PowerPoint.Application
-    Public WithEvents objDoc As PowerPoint.Presentation
     Public MailType As Integer
     Public DefaultFolder As Integer = 0
     Public MirrorStatus As Boolean
@@ -325,7 +323,7 @@ Module modExplorer
             strNow = Format(Now, "MM/dd/yyyy HH:mm:ss")
             strNowTime = TimeValue(Now)
             strComputerName = My.Computer.Name
-            strAppName = "PowerPointConnector"
+            strAppName = Reflection.Assembly.GetExecutingAssembly().GetName().Name
             strUserName = objUserAccounts.UserID(UserID).UserName
             strUserFullName = objUserAccounts.UserID(UserID).FullName
             txtDocSubject = Replace(frMain.txtSubject.Text, "'", "")
