@@ -230,7 +230,7 @@ Public Class frFoldersSelect
                     ' With the setting on, the reference is built as main folder / ID / suffix.
                     ' For example, "Cab1 / A", 15 and "X" give "Cab1 / A / 15 / X". Otherwise the
                     ' reference is only the suffix, or empty.
-                    If GetSetting("cyrania14", "Defaults", "AutoRefInt", "") = True Then
+                    If GetSetting("cyrania14", "Defaults", "AutoRefOut", "") = True Then
                         .txtRef.Text = txtMainFolder.Text & " / " & .txtID.Text & txtSuffix
                     Else
                         .txtRef.Text = Replace(txtSuffix, " / ", "")

@@ -163,7 +163,7 @@ Module modTALVENOR
     ''' </summary>
     Public Sub subPopulateTALVENORCard()
         Try
-            If GetSetting("cyrania14", "titlebar", "TALVENOR", 0) = -1 Then
+            If GetSetting("cyrania14", "titlebar", "talvenor", 0) = -1 Then
                 Dim SC As SqlClient.SqlCommand
                 Dim SCon As SqlClient.SqlConnection
                 Dim DR As SqlClient.SqlDataReader
