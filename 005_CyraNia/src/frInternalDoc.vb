@@ -428,12 +428,13 @@ Public Class frInternalDoc
         subMustBeFromList(cmbDocLib)
     End Sub
     ''' <summary>
-    ''' In SelectionChangeCommitted the ComboBox has not yet updated Text, so Text still holds the
-    ''' library being left and SelectedItem holds the one chosen.
+    ''' The library being left is the one saved in OldValue on Enter: whether Text still holds it
+    ''' here differs between platforms (Mono has already set it to the chosen one). SelectedItem
+    ''' holds the library chosen.
     ''' </summary>
     Private Sub cmbDocLib_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDocLib.SelectionChangeCommitted
         Dim NewLib As String
-        Dim objOldLibName As String = cmbDocLib.Text
+        Dim objOldLibName As String = OldValue
         NewLib = cmbDocLib.SelectedItem
         ' If the target folder is missing, the choice is rejected and OldValue, saved on Enter, is
         ' put back. A document is moved only when one exists in the old library.
