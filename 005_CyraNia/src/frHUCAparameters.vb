@@ -4,7 +4,9 @@ Public Class frHUCAparameters
 
     Dim intRowIndex As Integer 'used in btDelete to delete selected row
     Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
-        Me.Dispose()
+        ' Closed rather than disposed: under Mono a dialog disposed while shown leaves the forms
+        ' it disabled (the card and its cost-data panel) disabled.
+        Me.Close()
     End Sub
     Private Sub frHUCAparameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
@@ -86,6 +88,8 @@ Public Class frHUCAparameters
             bs = New BindingSource
             table = New DataTable("table")
             adapter.Fill(table)
+            ' A new entry starts as active (-1, the value of True).
+            table.Columns("Active").DefaultValue = -1
 
             bs.DataSource = table
             dgView.DataSource = bs
@@ -243,12 +247,10 @@ Public Class frHUCAparameters
             ' The delete button uses this index rather than SelectedRows, so it must be updated on
             ' every row change.
             intRowIndex = e.RowIndex
+            ' A row typed but not yet stored has no description yet. The new row's Active value
+            ' comes from the table's default (fnGetData): the new row holds no record to set it on.
             If Not dgView.Rows(e.RowIndex).IsNewRow Then
-                OriginalDescription = dgView.Rows(e.RowIndex).Cells(2).Value
-            Else
-                ' This presets the new row's Active cell with -1, which is True in VB, so a new
-                ' entry starts as active.
-                dgView.Rows(e.RowIndex).Cells(3).Value = -1
+                OriginalDescription = dgView.Rows(e.RowIndex).Cells(2).Value.ToString
             End If
 
         Catch ex As Exception
