@@ -336,6 +336,7 @@ Public Class CardTests
         Assert.True(File.Exists(Path.Combine(fx.strLib1, intNewID & "RRT1.txt")))
         Assert.Equal("Notes", fnScalar(fx.strDb, "SELECT VerDescription FROM tbDocVersions WHERE DocName=@p0", intNewID & "RRT1.txt"))
         Assert.Equal("Contract draft", fnRow("SELECT reference FROM [out letters] WHERE id=@p0", intID))
+        Assert.Equal(intNewID & "RR.pdf|" & intNewID & "RRT1.txt", fnRow("SELECT MIN(txtFileName)+'|'+MAX(txtFileName) FROM tbTraceLog WHERE intActionID=10 AND intCardID=@p0", intNewID))
         subCloseCard(i)
         subCloseCard(f)
     End Sub

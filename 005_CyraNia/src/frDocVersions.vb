@@ -437,9 +437,10 @@ Public Class frDocVersions
 
                 fileName = DocVer.FileName
 
-                ' Replace swaps every occurrence of the old ID's digits; with old ID 57 and new ID
-                ' 63, "57_1.docx" becomes "63_1.docx".
-                newfilename = Replace(fileName, CStr(intCurrentID), CStr(newID))
+                ' The copy's name as fnCopyDoc gave it: the new ID, the new type's letters (dpEXT,
+                ' left by fnCopyDoc) and the version, so 57RT1.docx copied to in letter 63 is
+                ' 63RRT1.docx.
+                newfilename = newID & dpEXT & IIf(DocVer.VerID > 0, "T" & DocVer.VerID, "") & DocVer.FileExtension
 
                 Call subAddToDocVersion(newfilename, DocVer.Subject, DocType, CopyMode, DUPLICATE_CARD)
 
