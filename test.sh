@@ -29,17 +29,24 @@ done
 export DISPLAY=":$(cat "$work/display")"
 xdpyinfo > /dev/null 2>&1 || { cat "$work/xvfb.log"; echo "the X display did not answer"; }
 passed=0; failed=0
+# Each test class runs in a runner of its own: a class starts the programs as a user does, once a
+# process, and the modules' shared state of one start must not meet the next class.
 for dll in */*.Tests/bin/Debug/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  (cd "$(dirname "$dll")" && timeout 1200 mono "$runner" "$name.dll" -noshadow -parallel none \
-     -xml "$work/$name.xml")
-  if [ -f "$work/$name.xml" ]; then
-    p=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
-    f=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
-    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
-  else
-    echo "$name: the test run ended without results"; failed=$((failed + 1))
-  fi
+  classes=$(cd "$(dirname "$dll")" && csharp -e "foreach (var t in System.Reflection.Assembly.LoadFrom(\"$name.dll\").GetTypes())
+    if (!t.IsAbstract && t.GetMethods().Any(m => m.GetCustomAttributesData().Any(a =>
+        a.AttributeType.Name == \"FactAttribute\" || a.AttributeType.Name == \"TheoryAttribute\"))) print(t.FullName);")
+  for class in $classes; do
+    (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noshadow -parallel none \
+       -class "$class" -xml "$work/$name.$class.xml")
+    if [ -f "$work/$name.$class.xml" ]; then
+      p=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
+      f=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
+      passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
+    else
+      echo "$name $class: the test run ended without results"; failed=$((failed + 1))
+    fi
+  done
 done
 [ -n "$server" ] && kill "$server" 2>/dev/null
 kill "$xvfb" 2>/dev/null
