@@ -16,9 +16,7 @@ if [ -f stubs/SqlServer/bin/Debug/SqlServer.dll ]; then
   for _ in $(seq 1 60); do grep -q "listening" "$work/sqlserver.log" && break; sleep 0.5; done
   grep -q "listening" "$work/sqlserver.log" || { cat "$work/sqlserver.log"; echo "the SQL Server stand-in did not start"; }
 fi
-# The tests write the programs' settings; Mono keeps the registry under $HOME/.mono.
-export HOME="$work/home" MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333
-mkdir -p "$HOME"
+export MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333
 # One X display for every test project; no runner starts before it answers.
 Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3> "$work/display" 2> "$work/xvfb.log" &
 xvfb=$!
@@ -29,14 +27,16 @@ done
 export DISPLAY=":$(cat "$work/display")"
 xdpyinfo > /dev/null 2>&1 || { cat "$work/xvfb.log"; echo "the X display did not answer"; }
 passed=0; failed=0
-# Each test class runs in a runner of its own: a class starts the programs as a user does, once a
-# process, and the modules' shared state of one start must not meet the next class.
+# Each test class runs in a runner of its own, with a HOME of its own (the tests write the programs'
+# settings; Mono keeps the registry under $HOME/.mono): a class starts the programs as a user does,
+# and one class's program state and settings must not meet the next class's.
 for dll in */*.Tests/bin/Debug/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   classes=$(cd "$(dirname "$dll")" && csharp -e "foreach (var t in System.Reflection.Assembly.LoadFrom(\"$name.dll\").GetTypes())
     if (!t.IsAbstract && t.GetMethods().Any(m => m.GetCustomAttributesData().Any(a =>
         a.AttributeType.Name == \"FactAttribute\" || a.AttributeType.Name == \"TheoryAttribute\"))) print(t.FullName);")
   for class in $classes; do
+    export HOME="$work/home/$name.$class"; mkdir -p "$HOME"
     (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noshadow -parallel none \
        -class "$class" -xml "$work/$name.$class.xml")
     if [ -f "$work/$name.$class.xml" ]; then
