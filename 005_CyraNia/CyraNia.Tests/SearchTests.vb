@@ -475,10 +475,10 @@ Public Class SearchTests
         subClick(frKeywords, "btAddAll")
         fnAnswerMessageBox("Yes")
         Dim strCount As String = "SELECT COUNT(*) FROM tbDocKeywords WHERE DocKeywordID=2 AND ((DocID=@p0 AND DocType=2) OR (DocID=@p1 AND DocType=1))"
-        Assert.Equal(2, CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)))
+        subWaitUntil(Function() CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)) = 2, "The keyword on both cards")
         subClick(frKeywords, "btRemoveAll")
         fnAnswerMessageBox("Yes")
-        Assert.Equal(0, CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)))
+        subWaitUntil(Function() CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)) = 0, "The keyword off both cards")
         subCloseForm(frKeywords)
         subEnd(frSearch)
     End Sub
