@@ -307,7 +307,7 @@ Public Class CardTests
         Dim f As frOutletter = fnOutLetterWithDocuments("Draft", intID)
         subClick(f, "btDelete")
         fnAnswerMessageBox("Yes")
-        subOnForm(f, Sub() Assert.Equal(Color.Transparent, f.PanelPermission.BackColor))
+        subWaitUntil(Function() f.PanelPermission.BackColor = Color.Transparent, "The card's document panel without documents")
 
         Assert.Empty(Directory.GetFiles(fx.strLib1, intID & "R*"))
         Assert.Equal(0, CInt(fnScalar(fx.strDb, "SELECT COUNT(*) FROM tbDocVersions WHERE DocName LIKE @p0", intID & "R%")))
