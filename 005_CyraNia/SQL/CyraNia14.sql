@@ -187,7 +187,7 @@ CREATE TABLE [dbo].[employees] (
 )
 GO
 
--- Workgroups. 0 = general (no workgroup)
+-- Workgroups. 1 = general; 0 stands for no workgroup (all workgroups) and has no row
 CREATE TABLE [dbo].[section] (
     [SectionID] [int] NOT NULL,
     [SectionDescription] [nvarchar](100) NULL,
@@ -486,14 +486,14 @@ GO
 
 -- Seed rows
 INSERT INTO [employees] ([ID], [Fname], [Lname], [section], [position], [Email], [title], [role], [grade], [UserName], [PW])
-VALUES ('0000', 'Administrator', ' ', 0, -1, '', '', '', '0', 'admin', '')
-INSERT INTO [section] ([SectionID], [SectionDescription]) VALUES (0, 'General')
-INSERT INTO [section] ([SectionID], [SectionDescription]) VALUES (1, 'Workgroup 1')
+VALUES ('0000', 'Administrator', ' ', 1, -1, '', '', '', '0', 'admin', '')
+INSERT INTO [section] ([SectionID], [SectionDescription]) VALUES (1, 'General')
 INSERT INTO [DocLib] ([LibCode], [LibDescription], [DocumentPath]) VALUES ('Lib1', 'Library 1', '')
 INSERT INTO [tbDocLibPermissions] ([LibCode], [UserID]) VALUES ('Lib1', '0000')
 INSERT INTO [classification] ([classification]) VALUES ('General')
 INSERT INTO [FilesCategory] ([FileCategoryID], [FileCategory]) VALUES ('General', '')
-INSERT INTO [files] ([FileName], [FileDescription], [FileCategoryID], [SectionID], [Active]) VALUES ('General', '', 'General', 0, -1)
+INSERT INTO [files] ([FileName], [FileDescription], [FileCategoryID], [SectionID], [Active]) VALUES ('General / General', '', 'General', 1, -1)
+INSERT INTO [tbSharedFolders] ([SectionID], [FileID], [PermissionType]) VALUES (1, 1, -1)
 INSERT INTO [TemplateLib] ([LibDescription]) VALUES ('General')
 INSERT INTO [Templates] ([ID], [TemplateName], [TemplateLib], [Description], [TemplateDot], [dateStyle])
 VALUES (1, 'Blank', 1, 'Blank document', '', 0)

@@ -126,7 +126,10 @@ Public Class frNewFolder
 
                     frCabinetsAndFolders.tvCabinets.SelectedNode = drNode
 
-                    ' Unlike cabinets and folders, the dialog closes after one shared area.
+                    ' Unlike cabinets and folders, the dialog closes after one shared area. The
+                    ' result ends ShowDialog: under Mono, Dispose alone leaves the caller's modal
+                    ' loop running.
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Dispose()
 
                 Else

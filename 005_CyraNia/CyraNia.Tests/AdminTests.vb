@@ -1,0 +1,281 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' One CyraNia, started by the administrator on a database of its own, for the administration
+''' jobs of the main window's Tools menu. An audit row older than the audit period is there before
+''' the start, for the start's pruning, and two workgroups beside the general one.
+''' </summary>
+Public Class AdminFixture
+    Implements IDisposable
+
+    Public ReadOnly strDb As String
+    Public ReadOnly frMain As Form
+    Private ReadOnly t As Thread
+
+    Public Sub New()
+        strDb = fnLinkNewDatabase()
+        subExec(strDb, "UPDATE employees SET ActivateAudit=-1, AuditPeriod=3 WHERE ID='0000'")
+        subExec(strDb, "INSERT INTO tbTraceLog(intActionID, varDate, txtMsg) VALUES (30, @p0, 'old')", Now.AddMonths(-4))
+        subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
+        subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (3, 'Legal')")
+        frMain = fnStartCyraNia(strDb, t)
+        subPostToProgram(frMain)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        subClose(frMain, t)
+        fiInvokeControl.SetValue(Nothing, ctlTestInvoke)
+    End Sub
+
+    Private Shared ReadOnly fiInvokeControl As FieldInfo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static)
+    Private ctlTestInvoke As Object
+
+    ''' <summary>
+    ''' Mono's WindowsFormsSynchronizationContext posts every callback (a BackgroundWorker's
+    ''' completion, as in the security update) to one control, made on the thread that made the
+    ''' process's first control: in a program, its window thread; here the test's thread, which
+    ''' pumps no messages. The program's window thread takes that part back here.
+    ''' </summary>
+    Private Sub subPostToProgram(ByVal f As Form)
+        ctlTestInvoke = fiInvokeControl.GetValue(Nothing)
+        subOnForm(f, Sub()
+                         Dim ctl As New Control()
+                         ctl.CreateControl()
+                         fiInvokeControl.SetValue(Nothing, ctl)
+                     End Sub)
+    End Sub
+End Class
+
+''' <summary>What the administration tests share: menus, dialogs and tree nodes.</summary>
+Public Module AdminDriver
+
+    ''' <summary>Clicks the main window's menu item and returns the form it opens.</summary>
+    Public Function fnOpen(Of T As Form)(ByVal frMain As Form, ByVal strMenuItem As String) As T
+        subClick(frMain, strMenuItem)
+        Return fnWaitForForm(Of T)()
+    End Function
+
+    ''' <summary>Selects the node of this path (its labels, by " / ") in the tree, as a click does.</summary>
+    Public Sub subSelectNode(ByVal f As Form, ByVal tv As TreeView, ByVal strPath As String)
+        subOnForm(f, Sub()
+                         Dim nodes As TreeNodeCollection = tv.Nodes
+                         Dim node As TreeNode = Nothing
+                         For Each strPart As String In Split(strPath, " / ")
+                             node = nodes.Cast(Of TreeNode).First(Function(n) n.Text = strPart)
+                             nodes = node.Nodes
+                         Next
+                         tv.Focus()
+                         tv.SelectedNode = node
+                     End Sub)
+    End Sub
+
+    ''' <summary>Types a new label into the tree's label editor that a Rename button opened, then Enter.</summary>
+    Public Sub subEditLabel(ByVal f As Form, ByVal tv As TreeView, ByVal strLabel As String)
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            Dim txt As TextBox = DirectCast(fnField(tv, "edit_text_box"), TextBox)
+                                            txt.Text = strLabel
+                                            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txt, {New KeyEventArgs(Keys.Enter)})
+                                        End Sub))
+    End Sub
+
+    ''' <summary>Waits until the query's count is n (what a click started may still be writing), then asserts it.</summary>
+    Public Sub subWaitRows(ByVal strDb As String, ByVal n As Integer, ByVal strSql As String, ByVal ParamArray values() As Object)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until fnCount(strDb, strSql, values) = n OrElse sw.Elapsed.TotalSeconds > 20
+            Thread.Sleep(200)
+        Loop
+        Assert.Equal(n, fnCount(strDb, strSql, values))
+    End Sub
+
+    Public Function fnCount(ByVal strDb As String, ByVal strSql As String, ByVal ParamArray values() As Object) As Integer
+        Return CInt(fnScalar(strDb, strSql, values))
+    End Function
+
+End Module
+
+Public Class AdminTests
+    Implements IClassFixture(Of AdminFixture)
+
+    Private ReadOnly strDb As String
+    Private ReadOnly frMain As Form
+
+    Public Sub New(ByVal fixture As AdminFixture)
+        strDb = fixture.strDb
+        frMain = fixture.frMain
+        ' What a failed test left open is closed first.
+        For Each f As Form In fnOpenForms().Where(Function(x) x IsNot frMain)
+            f.BeginInvoke(New MethodInvoker(AddressOf f.Dispose))
+            subWaitClosed(f)
+        Next
+        strOtherMessages.Clear()
+    End Sub
+
+    ''' <summary>New cabinet (with its first folder), a folder in it, its description and its lock.</summary>
+    <Fact>
+    Public Sub CabinetsAndFolders_CreateDescribeLock()
+        Dim fr As CyraNia.frCabinetsAndFolders = fnOpen(Of CyraNia.frCabinetsAndFolders)(frMain, "tsCabinetsAndFolders")
+        subClick(fr, "btNewCabinet")
+        Dim frNew As CyraNia.frNewFolder = fnWaitForForm(Of CyraNia.frNewFolder)()
+        subOnForm(frNew, Sub()
+                             frNew.txtNewNode.Text = "Projects"
+                             frNew.txtDescription.Text = "Running projects"
+                         End Sub)
+        subClick(frNew, "OK_Button")
+        subClick(frNew, "Cancel_Button")
+        subWaitClosed(frNew)
+        Assert.Equal("Running projects", fnScalar(strDb, "SELECT FileCategory FROM FilesCategory WHERE FileCategoryID='Projects'"))
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileCategoryID='Projects'"))
+
+        subSelectNode(fr, fr.tvCabinets, "Projects")
+        subSelectNode(fr, fr.tvFolders, "Projects")
+        subClick(fr, "btNewFolder")
+        frNew = fnWaitForForm(Of CyraNia.frNewFolder)()
+        subOnForm(frNew, Sub() frNew.txtNewNode.Text = "Letters")
+        subClick(frNew, "OK_Button")
+        subClick(frNew, "Cancel_Button")
+        subWaitClosed(frNew)
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Projects / Letters' AND Active=-1 AND SectionID=1"))
+
+        subSelectNode(fr, fr.tvFolders, "Projects / Letters")
+        subOnForm(fr, Sub()
+                          fr.txtDescription.Focus()
+                          fr.txtDescription.Text = "Letters of the projects"
+                          fr.tvFolders.Focus()
+                      End Sub)
+        Assert.Equal("Letters of the projects", fnScalar(strDb, "SELECT FileDescription FROM files WHERE FileName='Projects / Letters'"))
+
+        subClick(fr, "btLock")
+        subWaitRows(strDb, 0, "SELECT Active FROM files WHERE FileName='Projects / Letters'")
+        subCloseCabinets(fr)
+        Assert.Empty(strOtherMessages)
+    End Sub
+
+    ''' <summary>A cabinet made in the window, with its first folder and these folders under it.</summary>
+    Private Function fnNewCabinet(ByVal strCabinet As String, ByVal ParamArray strFolders() As String) As CyraNia.frCabinetsAndFolders
+        Dim fr As CyraNia.frCabinetsAndFolders = fnOpen(Of CyraNia.frCabinetsAndFolders)(frMain, "tsCabinetsAndFolders")
+        subClick(fr, "btNewCabinet")
+        Dim frNew As CyraNia.frNewFolder = fnWaitForForm(Of CyraNia.frNewFolder)()
+        subOnForm(frNew, Sub() frNew.txtNewNode.Text = strCabinet)
+        subClick(frNew, "OK_Button")
+        subClick(frNew, "Cancel_Button")
+        subWaitClosed(frNew)
+        For Each strFolder As String In strFolders
+            subSelectNode(fr, fr.tvCabinets, strCabinet)
+            Dim i As Integer = strFolder.LastIndexOf(" / ")
+            subSelectNode(fr, fr.tvFolders, strCabinet & If(i < 0, "", " / " & strFolder.Substring(0, i)))
+            subClick(fr, "btNewFolder")
+            frNew = fnWaitForForm(Of CyraNia.frNewFolder)()
+            subOnForm(frNew, Sub() frNew.txtNewNode.Text = strFolder.Substring(i + 1).Trim("/"c, " "c))
+            subClick(frNew, "OK_Button")
+            subClick(frNew, "Cancel_Button")
+            subWaitClosed(frNew)
+        Next
+        subSelectNode(fr, fr.tvCabinets, strCabinet)
+        Return fr
+    End Function
+
+    Private Sub subCloseCabinets(ByVal fr As CyraNia.frCabinetsAndFolders)
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        ' The administrator's close runs the security update of Corporate.
+        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+    End Sub
+
+    <Fact>
+    Public Sub CabinetsAndFolders_Rename()
+        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Clients", "Smith", "Smith / Orders")
+        subExec(strDb, "INSERT INTO [in letters](subject, [file], CodeType) VALUES ('order', 'Clients / Smith / Orders', 1)")
+
+        subClick(fr, "btRenameCabinet")
+        subEditLabel(fr, fr.tvCabinets, "Customers")
+        fnAnswerMessageBox()
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM FilesCategory WHERE FileCategoryID='Customers'"))
+        Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileCategoryID='Clients'"))
+
+        subSelectNode(fr, fr.tvCabinets, "Customers")
+        subSelectNode(fr, fr.tvFolders, "Customers / Smith")
+        subClick(fr, "btRename")
+        subEditLabel(fr, fr.tvFolders, "Smith and Sons")
+        fnAnswerMessageBox()
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Customers / Smith and Sons / Orders'"))
+        Assert.Equal("Customers / Smith and Sons / Orders", fnScalar(strDb, "SELECT [file] FROM [in letters] WHERE subject='order'"))
+        subCloseCabinets(fr)
+    End Sub
+
+    <Fact>
+    Public Sub CabinetsAndFolders_DuplicateCabinet()
+        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Budget 2023", "Offers", "Offers / Won")
+        subClick(fr, "btDuplicate")
+        Dim frNew As CyraNia.frNewFolder = fnWaitForForm(Of CyraNia.frNewFolder)()
+        subOnForm(frNew, Sub() frNew.txtNewNode.Text = "Budget 2024")
+        subClick(frNew, "OK_Button")
+        subWaitClosed(frNew)
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM FilesCategory WHERE FileCategoryID='Budget 2024'"))
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Budget 2024 / Offers / Won' AND FileCategoryID='Budget 2024'"))
+        Assert.Equal(3, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileCategoryID='Budget 2023'"))
+        subCloseCabinets(fr)
+    End Sub
+
+    ''' <summary>A folder with its sub folders copied into another cabinet.</summary>
+    <Fact>
+    Public Sub CabinetsAndFolders_Copy()
+        fnNewCabinet("Archive", "2020", "2020 / Q1")
+        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Current")
+        subSelectNode(fr, fr.tvCabinets, "Archive")
+        subSelectNode(fr, fr.tvFolders, "Archive / 2020")
+        subClick(fr, "btCopy")
+        fnAnswerMessageBox()
+        subSelectNode(fr, fr.tvCabinets, "Current")
+        subSelectNode(fr, fr.tvFolders, "Current")
+        subClick(fr, "btPaste")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM files WHERE FileName='Current / 2020 / Q1' AND FileCategoryID='Current'")
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Archive / 2020 / Q1'"))
+        subCloseCabinets(fr)
+    End Sub
+
+    ''' <summary>A folder given to another workgroup and shared with a third (Corporate).</summary>
+    <Fact>
+    Public Sub CabinetsAndFolders_ShareWithWorkgroups()
+        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Contracts", "Leases")
+        subSelectNode(fr, fr.tvFolders, "Contracts / Leases")
+        Dim intID As Integer = fnCount(strDb, "SELECT FileID FROM files WHERE FileName='Contracts / Leases'")
+        subOnForm(fr, Sub() fr.cmbSection.Text = "Sales")
+        Assert.Equal(2, fnCount(strDb, "SELECT SectionID FROM files WHERE FileID=@p0", intID))
+        subOnForm(fr, Sub()
+                          fr.tvSections.Focus()
+                          fr.tvSections.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Legal").Checked = True
+                          fr.tvFolders.Focus()
+                      End Sub)
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbSharedFolders WHERE FileID=@p0 AND SectionID=3", intID))
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbSharedFolders WHERE FileID=@p0 AND SectionID=2", intID))
+        subCloseCabinets(fr)
+    End Sub
+
+    <Fact>
+    Public Sub CabinetsAndFolders_Delete()
+        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Old", "Misc", "Misc / Notes")
+        subSelectNode(fr, fr.tvFolders, "Old / Misc")
+        subClick(fr, "btDeleteFolder")
+        fnAnswerMessageBox("Yes")
+        Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName LIKE 'Old / Misc%'"))
+        subSelectNode(fr, fr.tvCabinets, "Old")
+        subClick(fr, "btDeleteCabinet")
+        fnAnswerMessageBox("Yes")
+        Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM FilesCategory WHERE FileCategoryID='Old'"))
+        subCloseCabinets(fr)
+    End Sub
+
+    ''' <summary>Refresh sets the cards' folder IDs from their paths.</summary>
+    <Fact>
+    Public Sub CabinetsAndFolders_Refresh()
+        subExec(strDb, "INSERT INTO [in letters](subject, [file], FolderID, CodeType) VALUES ('refresh', 'General / General', 0, 1)")
+        Dim fr As CyraNia.frCabinetsAndFolders = fnOpen(Of CyraNia.frCabinetsAndFolders)(frMain, "tsCabinetsAndFolders")
+        subSelectNode(fr, fr.tvCabinets, "General")
+        subClick(fr, "btRefresh")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM [in letters] INNER JOIN files ON files.FileID=[in letters].FolderID WHERE subject='refresh' AND FileName='General / General'")
+        subCloseCabinets(fr)
+    End Sub
+
+End Class
