@@ -242,7 +242,7 @@ Public Class frImport
         Dim arStr() As String
         Dim iCount As Integer
 
-        arStr = Split(txtSourceFolder.Text, "\")
+        arStr = Split(txtSourceFolder.Text, IO.Path.DirectorySeparatorChar)
         iCount = arStr.Length
         Return arStr(iCount - 1)
     End Function
@@ -268,7 +268,7 @@ Public Class frImport
             Dim iCount As Integer
             Dim myFolder As String
 
-            arStr = Split(txtSourceFolder.Text, "\")
+            arStr = Split(txtSourceFolder.Text, IO.Path.DirectorySeparatorChar)
             iCount = arStr.Length
             ' For source D:\Scans\Invoices and target "Projects", the root folder is "Projects /
             ' Invoices".
@@ -299,7 +299,7 @@ Public Class frImport
                 ' D:\Scans becomes " / Invoices / Q1", keeping the source folder's own name at the
                 ' front.
                 myFolder = Replace(Folder, myParent, "")
-                myFolder = Replace(myFolder, "\", " / ")
+                myFolder = Replace(myFolder, IO.Path.DirectorySeparatorChar, " / ")
 
                 ' When the source sits directly under a drive root, the parent "D:\" is stripped
                 ' with its backslash. That leaves "Invoices / Q1" with no leading separator, so
