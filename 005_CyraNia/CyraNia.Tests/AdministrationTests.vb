@@ -79,7 +79,7 @@ Public Class AdministrationTests
     Public Sub New(ByVal fixture As AdministrationFixture)
         fx = fixture
         ' What a failed test left open is closed first.
-        For Each f As Form In fnOpenForms().Where(Function(x) x IsNot fx.frMain AndAlso Not TypeOf x Is CyraNia.frCyraNiaMain)
+        For Each f As Form In fnOpenForms().Where(Function(x) Not TypeOf x Is CyraNia.frCyraNiaMain)
             f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
             subWaitClosed(f)
         Next
