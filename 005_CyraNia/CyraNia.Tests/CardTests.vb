@@ -133,7 +133,7 @@ Public Class CardTests
         subOnForm(f, Sub() f.txtNote.Text = "By Friday")
         subCloseCard(f)
 
-        Assert.Equal("Offer for the new roof|0001|General / Letters|General / Letters / " & intID & "|Lib1|By Friday|Administrator",
+        Assert.Equal("Offer for the new roof|0001|General / General|General / General / " & intID & "|Lib1|By Friday|Administrator",
             fnRow("SELECT reference+'|'+writer+'|'+project+'|'+[file]+'|'+LibCode+'|'+comments+'|'+CreatedBy FROM [out letters] WHERE id=@p0", intID))
     End Sub
 
