@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' One linked Corporate database and one started CyraNia for the documents of a card: a library
-''' folder, a writer (the admin's section) and a reviewer (workgroup 2) whom alerts reach, a Word
+''' folder, a writer and a reviewer (the admin's workgroup) whom alerts reach, a Word
 ''' template with bookmarks, the scanner's feeder, the Outlook stand-in's mailbox, and an xdg-open
 ''' on the PATH that records what it is handed; all under one temporary folder.
 ''' </summary>
@@ -28,7 +28,7 @@ Public Class DocumentFixture
         Directory.CreateDirectory(Path.Combine(strWork, "bin"))
         subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0 WHERE LibCode='Lib1'", strLib)
         subExec(strDb, "INSERT INTO employees (ID,Fname,Lname,section,position,Email,title,role,UserName,SecurityLevel) VALUES ('0001','Dana','Writer',1,-1,'dana@example.org','Ms','Manager','dana',3)")
-        subExec(strDb, "INSERT INTO employees (ID,Fname,Lname,section,position,Email,title,role,UserName,SecurityLevel) VALUES ('0002','Eli','Reviewer',2,-1,'eli@example.org','Mr','Auditor','eli',3)")
+        subExec(strDb, "INSERT INTO employees (ID,Fname,Lname,section,position,Email,title,role,UserName,SecurityLevel) VALUES ('0002','Eli','Reviewer',1,-1,'eli@example.org','Mr','Auditor','eli',3)")
         subExec(strDb, "INSERT INTO tbDocLibPermissions (LibCode,UserID) VALUES ('Lib1','0002')")
         subExec(strDb, "INSERT INTO Templates (ID,TemplateName,TemplateLib,Description,TemplateDot,strDateFormat) VALUES (2,'Letter',1,'Letter','2.dotx','Short')")
         Using doc As WordprocessingDocument = WordprocessingDocument.Create(Path.Combine(strLib, "templates", "2.dotx"), DocumentFormat.OpenXml.WordprocessingDocumentType.Template)
