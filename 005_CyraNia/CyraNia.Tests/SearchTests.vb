@@ -29,7 +29,7 @@ Public Class SearchFixture
         ' What the administration screens would have made: a writer for the out letters and
         ' internal documents, a second library and workgroup, two keywords and a group of similar
         ' words.
-        subExec(strDb, "INSERT INTO employees (ID, UserName, Fname, Lname, section, position, SecurityLevel) VALUES ('0001', 'dana', 'Dana', 'Levi', 0, -1, 2)")
+        subExec(strDb, "INSERT INTO employees (ID, UserName, Fname, Lname, section, position, SecurityLevel) VALUES ('0001', 'dana', 'Dana', 'Levi', 1, -1, 2)")
         Directory.CreateDirectory(strLib & "2")
         subExec(strDb, "INSERT INTO DocLib (LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', @p0); INSERT INTO tbDocLibPermissions (LibCode, UserID) VALUES ('Lib2', '0000')", strLib & "2")
         subExec(strDb, "INSERT INTO section (SectionID, SectionDescription) VALUES (2, 'Workgroup 2')")
