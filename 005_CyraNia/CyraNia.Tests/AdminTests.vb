@@ -21,31 +21,15 @@ Public Class AdminFixture
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (3, 'Legal')")
         frMain = fnStartCyraNia(strDb, t)
-        subPostToProgram(frMain)
+        ctlTestInvoke = fnPostToProgram(frMain)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         subClose(frMain, t)
-        fiInvokeControl.SetValue(Nothing, ctlTestInvoke)
+        subPostToTest(ctlTestInvoke)
     End Sub
 
-    Private Shared ReadOnly fiInvokeControl As FieldInfo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static)
     Private ctlTestInvoke As Object
-
-    ''' <summary>
-    ''' Mono's WindowsFormsSynchronizationContext posts every callback (a BackgroundWorker's
-    ''' completion, as in the security update) to one control, made on the thread that made the
-    ''' process's first control: in a program, its window thread; here the test's thread, which
-    ''' pumps no messages. The program's window thread takes that part back here.
-    ''' </summary>
-    Private Sub subPostToProgram(ByVal f As Form)
-        ctlTestInvoke = fiInvokeControl.GetValue(Nothing)
-        subOnForm(f, Sub()
-                         Dim ctl As New Control()
-                         ctl.CreateControl()
-                         fiInvokeControl.SetValue(Nothing, ctl)
-                     End Sub)
-    End Sub
 End Class
 
 ''' <summary>What the administration tests share: menus, dialogs and tree nodes.</summary>

@@ -34,24 +34,13 @@ Public Class AdministrationFixture
         Return frMain
     End Function
 
-    Private Shared ReadOnly fiInvokeControl As FieldInfo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static)
     Private ctlTestInvoke As Object
 
-    ''' <summary>
-    ''' Records the started program. Mono posts a BackgroundWorker's completion (the security
-    ''' update's) to one control of the thread that made the process's first control, here the
-    ''' test's, which pumps no messages: the program's window thread takes that part, as in a
-    ''' program of its own.
-    ''' </summary>
+    ''' <summary>Records the started program; its window thread takes the posted callbacks (fnPostToProgram).</summary>
     Public Sub subRunning(ByVal f As CyraNia.frCyraNiaMain, ByVal thread As Thread)
         frMain = f
         t = thread
-        ctlTestInvoke = fiInvokeControl.GetValue(Nothing)
-        subOnForm(f, Sub()
-                         Dim ctl As New Control()
-                         ctl.CreateControl()
-                         fiInvokeControl.SetValue(Nothing, ctl)
-                     End Sub)
+        ctlTestInvoke = fnPostToProgram(f)
     End Sub
 
     ''' <summary>The program has ended (or is ended here, by its Exit).</summary>
@@ -61,7 +50,7 @@ Public Class AdministrationFixture
             subClick(frMain, "tsExit")
             Assert.True(t.Join(60000), "CyraNia did not end")
         End If
-        fiInvokeControl.SetValue(Nothing, ctlTestInvoke)
+        subPostToTest(ctlTestInvoke)
         frMain = Nothing
     End Sub
 

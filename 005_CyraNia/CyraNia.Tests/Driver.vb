@@ -241,6 +241,30 @@ Public Module Driver
         subWaitClosed(f)
     End Sub
 
+    Private ReadOnly fiInvokeControl As FieldInfo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static)
+
+    ''' <summary>
+    ''' Mono's WindowsFormsSynchronizationContext posts every callback (a BackgroundWorker's
+    ''' completion, as in the security update, or a second start's hand-on) to one control, made on
+    ''' the thread that made the process's first control: in a program, its window thread; here the
+    ''' test's thread, which pumps no messages. The program's window thread takes that part, as in a
+    ''' program of its own. Returns the control it replaced, for subPostToTest.
+    ''' </summary>
+    Public Function fnPostToProgram(ByVal f As Form) As Object
+        Dim ctlTest As Object = fiInvokeControl.GetValue(Nothing)
+        subOnForm(f, Sub()
+                         Dim ctl As New Control()
+                         ctl.CreateControl()
+                         fiInvokeControl.SetValue(Nothing, ctl)
+                     End Sub)
+        Return ctlTest
+    End Function
+
+    ''' <summary>Gives the part fnPostToProgram took back to the control it replaced.</summary>
+    Public Sub subPostToTest(ByVal ctlTest As Object)
+        fiInvokeControl.SetValue(Nothing, ctlTest)
+    End Sub
+
     ''' <summary>Runs the action on the form's thread and waits for it (not for what opens a modal dialog).</summary>
     Public Sub subOnForm(ByVal f As Form, ByVal action As Action)
         f.Invoke(action)

@@ -524,11 +524,7 @@ Public Class SearchTests
         ' thread through the one control Mono posts every thread's work through, made on the first
         ' window thread of the process: in this test process DataSource's, long ended. It is made
         ' again on CyraNia's, as in a process of CyraNia's own.
-        subOnForm(fx.frMain, Sub()
-                                 Dim c As New Control()
-                                 c.CreateControl()
-                                 GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, c)
-                             End Sub)
+        fnPostToProgram(fx.frMain)
         Dim t As Thread = fnStartProgram(GetType(frCyraNiaMain).Assembly, "#folder=Archive / Legal", "#subject=Lease", "#writer=Dana")
         Assert.True(t.Join(60000), "The second start did not hand on to the first")
         Dim frSearch As frFoldersSearch = fnWaitForForm(Of frFoldersSearch)()
