@@ -37,8 +37,10 @@ for dll in */*.Tests/bin/Debug/*.Tests.dll; do
         a.AttributeType.Name == \"FactAttribute\" || a.AttributeType.Name == \"TheoryAttribute\"))) print(t.FullName);")
   for class in $classes; do
     export HOME="$work/home/$name.$class"; mkdir -p "$HOME"
+    # A project with no config of its own runs in the runner's domain: under Mono the unloading of a
+    # test domain can hang on the timer thread.
     (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noshadow -parallel none \
-       -class "$class" -xml "$work/$name.$class.xml")
+       $([ -f "$name.dll.config" ] || echo -noappdomain) -class "$class" -xml "$work/$name.$class.xml")
     if [ -f "$work/$name.$class.xml" ]; then
       p=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
       f=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
