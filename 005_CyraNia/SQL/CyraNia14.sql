@@ -127,7 +127,7 @@ CREATE TABLE [dbo].[headers] (
 )
 GO
 
--- Contacts
+-- Contacts; OutlookContact is '0' for those made here, else the Outlook folder they came from
 CREATE TABLE [dbo].[AddressBook] (
     [ID] [int] IDENTITY(1,1) NOT NULL,
     [name] [nvarchar](255) NULL,
@@ -138,7 +138,7 @@ CREATE TABLE [dbo].[AddressBook] (
     [FullAddress] [nvarchar](1000) NULL,
     [section] [int] NULL,
     [note] [nvarchar](1000) NULL,
-    [OutlookContact] [nvarchar](255) NULL,
+    [OutlookContact] [nvarchar](255) NULL DEFAULT '0',
     [street] [nvarchar](255) NULL,
     [city] [nvarchar](100) NULL,
     [country] [nvarchar](100) NULL,

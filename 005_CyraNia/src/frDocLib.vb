@@ -22,6 +22,9 @@ Public Class frDocLib
             tbDocLib.Locale = System.Globalization.CultureInfo.CurrentUICulture
             dataAdapter.Fill(tbDocLib)
             bindingSource.DataSource = tbDocLib
+            ' Unbound first: bound again to the same source (a New, or the form opened again), Mono
+            ' keeps its rows empty.
+            dgDocLibs.DataSource = Nothing
             dgDocLibs.DataSource = bindingSource
         Catch exception As SqlException
             MessageBox.Show(exception.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -81,11 +84,12 @@ Public Class frDocLib
                 .Columns.Insert(3, txtFilesCount)
                 .Columns(3).HeaderText = "# Files"
                 .Columns(3).Visible = False
-                ' The data is bound after the columns exist and before DataPropertyName is set;
-                ' the columns are linked to the table by name.
-                Call fnGetData()
+                ' The data is bound after the columns exist and their DataPropertyName is set
+                ' (Mono fills no cells for a name set after binding); the columns are linked to
+                ' the table by name.
                 .Columns.Item(0).DataPropertyName = "LibDescription"
                 .Columns.Item(2).DataPropertyName = "DocumentPath"
+                Call fnGetData()
                 .Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                 If RTL Then .Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns.Item(0).SortMode = DataGridViewColumnSortMode.Automatic

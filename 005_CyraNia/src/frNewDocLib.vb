@@ -38,8 +38,6 @@ Public Class frNewDocLib
             sqlConnection.Close()
 
             fnCreateDocLibCollection("0000")
-            ' The grid is unbound first: bound again to the same source, Mono keeps its rows empty.
-            frDocLib.dgDocLibs.DataSource = Nothing
             frDocLib.fnGetData()
             frDocLib.subSelectRow(strDescription, 0)
             Cursor = Cursors.Default

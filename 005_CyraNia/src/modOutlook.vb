@@ -372,6 +372,7 @@ Module modOutlook
         Dim ContactPath As String
         Dim lngID As Integer
         Dim lngOldID As Integer
+        Dim lngLastOldID As Integer
         Dim outLookcriticalError As Integer
         Dim Counter As Integer
         Dim NumContacts As Integer
@@ -431,17 +432,10 @@ Module modOutlook
         'Open Connection
         objMyConnection.Open()
 
-        'Delete existing records of this contact folder from table
-        sWhere = "(OutlookContact=@OutlookContact)"
-        ' No space is needed after WHERE because the condition starts with "(".
-        sSQL = "DELETE FROM AddressBook WHERE" & sWhere
-        objMyCommand = New SqlClient.SqlCommand(sSQL, objMyConnection)
-        objMyCommand.Parameters.AddWithValue("@OutlookContact", ContactPath)
-        ' Runs once, before any insert and outside the per-contact Try, so the import replaces
-        ' every row of this folder path. Once it has run, those rows stay deleted even if every
-        ' insert below fails. ContactPath keeps its trailing "\" and must match the stored value
-        ' exactly.
-        objMyCommand.ExecuteNonQuery()
+        ' The rows there now, up to this ID, are the earlier import's. Those of this folder path are
+        ' deleted after the loop, so that the lookup in the loop still finds a contact's earlier
+        ' row and moves its group membership to the new one.
+        lngLastOldID = Val(New SqlClient.SqlCommand("SELECT MAX(ID) FROM AddressBook", objMyConnection).ExecuteScalar & "")
         ' Outlook collections are 1-based. NumContacts is read once before the loop.
         For i = 1 To NumContacts
 
@@ -525,6 +519,18 @@ Module modOutlook
             End Try
 10:         'If the contact is skipped (e.g. doesn't have an email address, and if we choose to only import contacts with an address)
         Next
+
+        'Delete the earlier records of this contact folder from table
+        sWhere = "(OutlookContact=@OutlookContact AND ID<=@LastOldID)"
+        ' No space is needed after WHERE because the condition starts with "(".
+        sSQL = "DELETE FROM AddressBook WHERE" & sWhere
+        objMyCommand = New SqlClient.SqlCommand(sSQL, objMyConnection)
+        objMyCommand.Parameters.AddWithValue("@OutlookContact", ContactPath)
+        objMyCommand.Parameters.AddWithValue("@LastOldID", lngLastOldID)
+        ' Runs once, after the inserts and outside the per-contact Try, so the import replaces
+        ' every earlier row of this folder path. ContactPath keeps its trailing "\" and must match
+        ' the stored value exactly.
+        objMyCommand.ExecuteNonQuery()
 
         'Closes connection
         objMyConnection.Close()
