@@ -275,7 +275,7 @@ Public Class frClassifications
 
     Private Sub dgClassifications_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgClassifications.RowEnter
         'Set ID of clicked record
-        Dim strClassification As String = dgClassifications.Rows(e.RowIndex).Cells(0).Value
+        Dim strClassification As String = Convert.ToString(dgClassifications.Rows(e.RowIndex).Cells(0).Value)
         Dim intSectionID As Integer
 
         ' In VB, Nothing compares equal to "", so the blank new row takes the else branch.

@@ -86,11 +86,11 @@ Public Class frDocTemplateCategories
         ' re-run the lookup and count for each row entered.
         If FlagDelete = True Then Exit Sub
         Try 'Get library name
-            strCategory = CStr(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value)
+            strCategory = Convert.ToString(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value)
             ' Kept so that a blanked or rejected rename can put the previous name back into the
             ' cell.
             strOldValue = strCategory
-            ' The empty new row has no value and CStr turns it into "", so delete stays off there.
+            ' The empty new row has no value (DBNull once Mono adds it) and Convert.ToString turns it into "", so delete stays off there.
             If strCategory = "" Then
                 btDelete.Enabled = False
                 Exit Sub

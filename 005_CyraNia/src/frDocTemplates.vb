@@ -109,9 +109,8 @@ Public Class frDocTemplates
 
                 ' With AutoGenerateColumns off, only these five columns exist. Other handlers read
                 ' the file name from Cells(3) and the id from Cells(4), so the column order must
-                ' stay as it is.
-                dgDocTemplates.DataSource = bindingSource
-
+                ' stay as it is. The grid is bound once the first query has filled bindingSource
+                ' (cmbCategory below): Mono binds a grid bound to an empty source to no field.
                 .Columns(0).DataPropertyName = "LibDescription"
                 .Columns(1).DataPropertyName = "description"
                 .Columns(2).DataPropertyName = "strDateFormat"

@@ -136,6 +136,8 @@ Public Class frKeywords
 	End Sub
 
 	Private Sub btClose_Click(sender As Object, e As EventArgs) Handles btClose.Click
+		' Unbound first: under Mono the rows stay, and the next Load's first column enters a cell of them.
+		dgKeywords.DataSource = Nothing
 		dgKeywords.Columns.Clear()
 		Me.Close()
 	End Sub
@@ -460,7 +462,7 @@ Public Class frKeywords
 	End Sub
 
 	Private Sub dgCategories_RowEnter(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgCategories.RowEnter
-		Dim vVAlue As Object = dgCategories.Rows(e.RowIndex).Cells(0).Value
+		Dim vVAlue As Object = Convert.ToString(dgCategories.Rows(e.RowIndex).Cells(0).Value)
 		If vVAlue <> "" Then
 			' The ID is found by category name, so objKeywordCategories must be rebuilt after each
 			' category change before this row is entered again.
@@ -540,7 +542,7 @@ Public Class frKeywords
 	End Sub
 
 	Private Sub dgKeywords_RowEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgKeywords.RowEnter
-		Dim vVAlue As Object = dgKeywords.Rows(e.RowIndex).Cells(0).Value
+		Dim vVAlue As Object = Convert.ToString(dgKeywords.Rows(e.RowIndex).Cells(0).Value)
 		If vVAlue <> "" Then
 			' The ID is found by keyword name in objKeywords, so names must be unique and the
 			' collection must be rebuilt after every add, rename or delete.
