@@ -172,6 +172,7 @@ Public Class frDocTemplateUpdate
             ' below also run after a failed write.
             subUpdate()
             frDocTemplates.subGetData()
+            Me.Close()
             Me.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Stop)
@@ -468,7 +469,9 @@ Public Class frDocTemplateUpdate
     ' Cancel action
     Private Sub btCancel_Click(sender As Object, e As EventArgs) Handles btCancel.Click
         ' Nothing is undone here: a file copied during an import in Load, or a row inserted by
-        ' btOpen_Click in mode 0, stays in place.
+        ' btOpen_Click in mode 0, stays in place. Closed before it is disposed: that ends ShowDialog
+        ' and enables the owner again, which Mono leaves disabled after a Dispose alone.
+        Me.Close()
         Me.Dispose()
     End Sub
 

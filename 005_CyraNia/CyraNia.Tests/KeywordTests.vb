@@ -1,0 +1,224 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' One linked Corporate database and one started CyraNia for the administrator's keywords,
+''' similar words, classifications and document templates: a library folder, a second workgroup,
+''' the captions the classifications' workgroup lists add (All, None), a keyword category, and an
+''' in letter with two keywords for the keywords' sync.
+''' </summary>
+Public Class KeywordFixture
+    Implements IDisposable
+
+    Public ReadOnly strDb As String
+    Public ReadOnly strWork As String = Path.Combine(Path.GetTempPath(), "cyrania-keywords-" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    Public ReadOnly strLib As String = Path.Combine(strWork, "lib1")
+    Public ReadOnly frMain As CyraNia.frCyraNiaMain
+    Private ReadOnly t As Thread
+    Private ReadOnly ctlTestInvoke As Object
+
+    Public Sub New()
+        strDb = fnLinkNewDatabase()
+        Directory.CreateDirectory(strLib)
+        subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0 WHERE LibCode='Lib1'", strLib)
+        subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
+        subExec(strDb, "INSERT INTO tbCaptions(ID, english) VALUES (188, 'All'), (336, 'None')")
+        subExec(strDb, "INSERT INTO tbDocKeywordsCategories(CategoryName) VALUES ('Office')")
+        subExec(strDb, "INSERT INTO tbDocKeywordList(Keyword) VALUES ('Invoice'), ('Tax')")
+        subExec(strDb, "INSERT INTO [in letters](subject, section, CodeType) VALUES ('keywords', 1, 1)")
+        subExec(strDb, "INSERT INTO tbDocKeywords(DocID, DocType, DocKeywordID) SELECT c.ID, 1, k.DocKeywordID FROM [in letters] c, tbDocKeywordList k WHERE c.subject='keywords'")
+        frMain = fnStartCyraNia(strDb, t)
+        ctlTestInvoke = fnPostToProgram(frMain)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        subClose(frMain, t)
+        subPostToTest(ctlTestInvoke)
+        Directory.Delete(strWork, True)
+    End Sub
+End Class
+
+Public Class KeywordTests
+    Implements IClassFixture(Of KeywordFixture)
+
+    Private ReadOnly fx As KeywordFixture
+
+    Public Sub New(ByVal fixture As KeywordFixture)
+        fx = fixture
+        ' What a failed test left open is closed first.
+        For Each f As Form In fnOpenForms().Where(Function(x) x IsNot fx.frMain).Reverse()
+            f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            subWaitClosed(f)
+        Next
+        strOtherMessages.Clear()
+    End Sub
+
+    ''' <summary>Types the text into the grid's new row and ends the edit, as the user does.</summary>
+    Private Sub subNewRow(ByVal dg As DataGridView, ByVal strText As String)
+        Dim f As Form = dg.FindForm
+        subOnForm(f, Sub()
+                         dg.Focus()
+                         dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(0)
+                         dg.BeginEdit(True)
+                         dg.EditingControl.Text = strText
+                         dg.NotifyCurrentCellDirty(True)
+                     End Sub)
+        f.BeginInvoke(New MethodInvoker(Sub() dg.EndEdit()))
+    End Sub
+
+    ''' <summary>Selects the grid's row whose cell of that column holds the text, as a click does.</summary>
+    Private Sub subSelectRow(ByVal dg As DataGridView, ByVal strText As String, Optional ByVal intCol As Integer = 0)
+        subOnForm(dg.FindForm, Sub()
+                                   Dim row As DataGridViewRow = dg.Rows.Cast(Of DataGridViewRow).First(Function(r) Convert.ToString(r.Cells(intCol).Value) = strText)
+                                   dg.Focus()
+                                   dg.CurrentCell = row.Cells(intCol)
+                                   row.Selected = True
+                               End Sub)
+    End Sub
+
+    ''' <summary>Answers the input box the program shows next with this text.</summary>
+    Private Sub subAnswerInputBox(ByVal strAnswer As String)
+        Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            f.Controls.OfType(Of TextBox).First().Text = strAnswer
+                                            DirectCast(f.AcceptButton, Button).PerformClick()
+                                        End Sub))
+        subWaitClosed(f)
+    End Sub
+
+    Private Sub subCloseForm(ByVal f As Form)
+        subClick(f, "btClose")
+        subWaitClosed(f)
+        Assert.Empty(strOtherMessages)
+    End Sub
+
+    ''' <summary>A new category on the second tab, then a keyword in it on the first.</summary>
+    <Fact>
+    Public Sub Keywords_CategoryWithAKeyword()
+        Dim fr As CyraNia.frKeywords = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
+        subOnForm(fr, Sub() fr.TabCtrl.SelectedTab = fr.TabPage2)
+        subNewRow(fr.dgCategories, "Finance")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocKeywordsCategories WHERE CategoryName='Finance'")
+        Dim intCat As Integer = fnCount(fx.strDb, "SELECT CategoryID FROM tbDocKeywordsCategories WHERE CategoryName='Finance'")
+
+        subOnForm(fr, Sub()
+                          fr.TabCtrl.SelectedTab = fr.TabPage1
+                          fr.cmbSelectCategory.SelectedItem = "Finance"
+                      End Sub)
+        subNewRow(fr.dgKeywords, "Budget")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocKeywordList WHERE Keyword='Budget' AND KeywordCategory=@p0", intCat)
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>The sync writes each card's keywords into its Keywords column.</summary>
+    <Fact>
+    Public Sub Keywords_SyncedIntoTheCards()
+        Dim fr As CyraNia.frKeywords = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
+        subClick(fr, "btSyncKeywords")
+        Assert.Equal("This process may last several minutes", fnAnswerMessageBox())
+        subWaitUntil(Function() CStr(fnScalar(fx.strDb, "SELECT Keywords FROM [in letters] WHERE subject='keywords'")) = "Invoice, Tax", "The card's keywords")
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>A word of the search's thesaurus and a similar word of it.</summary>
+    <Fact>
+    Public Sub SimilarWords_WordWithASimilarWord()
+        Dim fr As CyraNia.frSimilarWords = fnOpen(Of CyraNia.frSimilarWords)(fx.frMain, "tsSimilarWords")
+        subClick(fr, "btNewWord")
+        subAnswerInputBox("car")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM KeywordsSimilar s INNER JOIN KeyWords k ON k.KeyID=s.KeyID WHERE k.Keyword='car' AND s.SimilarWord='car'")
+        subSelectRow(fr.dgWord, "car")
+        subClick(fr, "btNewSimilar")
+        subAnswerInputBox("automobile")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM KeywordsSimilar s INNER JOIN KeyWords k ON k.KeyID=s.KeyID WHERE k.Keyword='car' AND s.SimilarWord='automobile'")
+        subOnForm(fr, Sub() Assert.Equal("automobile", fr.dgWordsSimilar.Rows(0).Cells(0).Value))
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>A classification of a workgroup, shown with its section and moved to another.</summary>
+    <Fact>
+    Public Sub Classifications_NewWithItsSection()
+        Dim fr As CyraNia.frClassifications = fnOpen(Of CyraNia.frClassifications)(fx.frMain, "tsCalassifications")
+        subOnForm(fr, Sub() fr.cmbWorkgroups.SelectedItem = "General")
+        subNewRow(fr.dgClassifications, "Contracts")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM classification WHERE classification='Contracts' AND SectionID=1")
+
+        subOnForm(fr, Sub() fr.cmbWorkgroups.SelectedItem = "Sales")
+        subOnForm(fr, Sub() Assert.Equal(0, fr.dgClassifications.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)))
+        subOnForm(fr, Sub() fr.cmbWorkgroups.SelectedItem = "All")
+        subSelectRow(fr.dgClassifications, "Contracts")
+        Assert.Equal("General", fr.cmbSection.Text)
+        subOnForm(fr, Sub() fr.cmbSection.SelectedItem = "Sales")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM classification WHERE classification='Contracts' AND SectionID=2")
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>A new template named as an existing one is told so, and its name gets the new ID.</summary>
+    <Fact>
+    Public Sub Templates_DuplicateNameIsMarked()
+        subExec(fx.strDb, "INSERT INTO Templates (ID,TemplateLib,Description,TemplateDot,strDateFormat) VALUES (20,1,'Report','20.dotx','Short')")
+        Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
+        subClick(fr, "btNew")
+        Dim frNew As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        subOnForm(frNew, Sub()
+                             frNew.txtTemplateName.Focus()
+                             frNew.txtTemplateName.Text = "Report"
+                         End Sub)
+        frNew.BeginInvoke(New MethodInvoker(Sub() frNew.cmbDateStyle.Focus()))
+        Assert.Equal("No Message Found - ID=27", fnAnswerMessageBox())
+        Assert.Equal("Report  " & (fnCount(fx.strDb, "SELECT MAX(ID) FROM Templates") + 1), frNew.txtTemplateName.Text)
+        subClick(frNew, "btCancel")
+        subWaitClosed(frNew)
+        Assert.Equal(1, fnCount(fx.strDb, "SELECT COUNT(*) FROM Templates WHERE Description LIKE 'Report%'"))
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>
+    ''' A new Word template (its file in the library's templates folder), duplicated, the copy
+    ''' deleted, the template opened in Word, and a new template category.
+    ''' </summary>
+    <Fact>
+    Public Sub Templates_NewDuplicateDeleteOpenAndCategory()
+        Dim strTemplates As String = Path.Combine(fx.strLib, "templates")
+        Dim intID As Integer = fnCount(fx.strDb, "SELECT MAX(ID) FROM Templates") + 1
+        Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
+        Assert.True(Directory.Exists(strTemplates))
+        subClick(fr, "btNew")
+        Dim frNew As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        subOnForm(frNew, Sub() frNew.txtTemplateName.Text = "Offer")
+        subClick(frNew, "btOpen")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND Description='Offer' AND TemplateDot=@p1 AND TemplateLib=1", intID, intID & ".dotx")
+        Assert.True(File.Exists(Path.Combine(strTemplates, intID & ".dotx")))
+        subClick(frNew, "btCancel")
+        subWaitClosed(frNew)
+
+        subSelectRow(fr.dgDocTemplates, "Offer", 1)
+        subClick(fr, "btDuplicate")
+        Dim frCopy As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        Assert.Equal("Offer-" & (intID + 1), frCopy.txtTemplateName.Text)
+        subClick(frCopy, "btOpen")
+        subWaitUntil(Function() File.Exists(Path.Combine(strTemplates, intID + 1 & ".dotx")), "The copy's file")
+        subClick(frCopy, "btClose")
+        subWaitClosed(frCopy)
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND Description=@p1 AND TemplateDot=@p2", intID + 1, "Offer-" & (intID + 1), intID + 1 & ".dotx")
+
+        subSelectRow(fr.dgDocTemplates, "Offer-" & (intID + 1), 1)
+        subClick(fr, "btDelete")
+        fnAnswerMessageBox("Yes")
+        subWaitRows(fx.strDb, 0, "SELECT COUNT(*) FROM Templates WHERE ID=@p0", intID + 1)
+        Assert.False(File.Exists(Path.Combine(strTemplates, intID + 1 & ".dotx")))
+        Assert.True(File.Exists(Path.Combine(strTemplates, intID & ".dotx")))
+        subSelectRow(fr.dgDocTemplates, "Offer", 1)
+        subClick(fr, "btOpen")
+        subWaitUntil(Function() CyraNia.modPublic.oWord.ActiveDocument.FullName.EndsWith(intID & ".dotx"), "Word with the template")
+
+        subClick(fr, "btCategories")
+        Dim frCat As CyraNia.frDocTemplateCategories = fnWaitForForm(Of CyraNia.frDocTemplateCategories)()
+        subNewRow(frCat.dgLibraries, "Contracts")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM TemplateLib WHERE LibDescription='Contracts'")
+        subCloseForm(frCat)
+        subOnForm(fr, Sub() Assert.Contains("Contracts", fr.cmbCategory.Items.Cast(Of String)))
+        subCloseForm(fr)
+    End Sub
+
+End Class
