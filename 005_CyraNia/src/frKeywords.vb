@@ -509,7 +509,8 @@ Public Class frKeywords
 				Else
 					fnMessageBox(fnGetMsg(42), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 					dgKeywords.CancelEdit()
-					dgKeywords.Rows.RemoveAt(e.RowIndex)
+					' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
+					Me.BeginInvoke(New MethodInvoker(Sub() dgKeywords.Rows.RemoveAt(e.RowIndex)))
 				End If
 			Else ' Existing keyword -> check if there is a modification
 				' If the name is unchanged, the update still runs so a changed category is saved.
