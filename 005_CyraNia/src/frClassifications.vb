@@ -146,7 +146,8 @@ Public Class frClassifications
             ' the table.
             If ID = 0 Then
                 'NEW ENTRY
-                If fnNewClassification(strNewSClassification) = False Then dgClassifications.Rows.RemoveAt(e.RowIndex)
+                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
+                If fnNewClassification(strNewSClassification) = False Then Me.BeginInvoke(New MethodInvoker(Sub() dgClassifications.Rows.RemoveAt(e.RowIndex)))
             Else
                 'UPDATE ENTRY 
                 If fnUpdateClassification(strNewSClassification) = False Then dgClassifications.Rows(e.RowIndex).Cells(0).Value = strOldValue
