@@ -154,8 +154,9 @@ Public Class frDocTemplateCategories
 
     Private Sub dgLibraries_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles _
             dgLibraries.CellBeginEdit
-        ' A DBNull cell means the new row, and LibID = 0 marks the edit as an insert.
-        If IsDBNull(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value) Then
+        ' An empty cell (DBNull, or Nothing before Mono adds the row) means the new row, and LibID
+        ' = 0 marks the edit as an insert.
+        If Convert.ToString(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value) = "" Then
             LibID = 0
         Else
             strNewLib = dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value
