@@ -146,7 +146,8 @@ Public Class frClassifications
             ' the table.
             If ID = 0 Then
                 'NEW ENTRY
-                If fnNewClassification(strNewSClassification) = False Then dgClassifications.Rows.RemoveAt(e.RowIndex)
+                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
+                If fnNewClassification(strNewSClassification) = False Then Me.BeginInvoke(New MethodInvoker(Sub() dgClassifications.Rows.RemoveAt(e.RowIndex)))
             Else
                 'UPDATE ENTRY 
                 If fnUpdateClassification(strNewSClassification) = False Then dgClassifications.Rows(e.RowIndex).Cells(0).Value = strOldValue
@@ -275,7 +276,7 @@ Public Class frClassifications
 
     Private Sub dgClassifications_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgClassifications.RowEnter
         'Set ID of clicked record
-        Dim strClassification As String = dgClassifications.Rows(e.RowIndex).Cells(0).Value
+        Dim strClassification As String = Convert.ToString(dgClassifications.Rows(e.RowIndex).Cells(0).Value)
         Dim intSectionID As Integer
 
         ' In VB, Nothing compares equal to "", so the blank new row takes the else branch.
