@@ -20,6 +20,9 @@ Public Class AdminFixture
         subExec(strDb, "INSERT INTO tbTraceLog(intActionID, varDate, txtMsg) VALUES (30, @p0, 'old')", Now.AddMonths(-4))
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (3, 'Legal')")
+        subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel) VALUES ('7', 'Ann', 'Lee', 1, -1, 'alee', 3)")
+        subExec(strDb, "INSERT INTO tbDocLibPermissions(LibCode, UserID) VALUES ('Lib2', '7')")
+        subExec(strDb, "INSERT INTO DocLib(LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', '')")
         frMain = fnStartCyraNia(strDb, t)
         subPostToProgram(frMain)
     End Sub
@@ -87,6 +90,15 @@ Public Module AdminDriver
             Thread.Sleep(200)
         Loop
         Assert.Equal(n, fnCount(strDb, strSql, values))
+    End Sub
+
+    ''' <summary>Types into the control as the user does: enters it, sets its text and leaves it with Tab.</summary>
+    Public Sub subType(ByVal f As Form, ByVal ctl As Control, ByVal strText As String)
+        subOnForm(f, Sub()
+                         ctl.Focus()
+                         ctl.Text = strText
+                     End Sub)
+        subOnForm(f, Sub() f.SelectNextControl(ctl, True, True, True, True))
     End Sub
 
     Public Function fnCount(ByVal strDb As String, ByVal strSql As String, ByVal ParamArray values() As Object) As Integer
@@ -275,6 +287,107 @@ Public Class AdminTests
         subSelectNode(fr, fr.tvCabinets, "General")
         subClick(fr, "btRefresh")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM [in letters] INNER JOIN files ON files.FileID=[in letters].FolderID WHERE subject='refresh' AND FileName='General / General'")
+        subCloseCabinets(fr)
+    End Sub
+
+    ''' <summary>The users window on the general workgroup, with a new user of these names.</summary>
+    Private Function fnNewUser(ByVal strFname As String, ByVal strLname As String) As CyraNia.frUsers
+        Dim fr As CyraNia.frUsers = fnOpen(Of CyraNia.frUsers)(frMain, "tsUserAccounts")
+        subOnForm(fr, Sub() fr.cmbWorkgroup.Text = "General")
+        subClick(fr, "btNew")
+        subType(fr, fr.txtFname, strFname)
+        subType(fr, fr.txtLname, strLname)
+        Return fr
+    End Function
+
+    ''' <summary>Users: a new user named, with a password and a security level; the user's own workgroup rights.</summary>
+    <Fact>
+    Public Sub Users_NewUserWithPassword()
+        Dim fr As CyraNia.frUsers = fnNewUser("John", "Smith")
+        subType(fr, fr.txtUserName, "jsmith")
+        subType(fr, fr.cmbSecurityLevel, "Normal User")
+        Dim strID As String = fr.txtID.Text
+        subOnForm(fr, Sub()
+                          fr.txtPW.Focus()
+                          fr.txtPW.Text = "pw-2024"
+                      End Sub)
+        subClick(fr, "btApplyPW")
+        Assert.Equal("New password was applied successefully", fnAnswerMessageBox())
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM employees WHERE ID=@p0 AND Fname='John' AND Lname='Smith' AND UserName='jsmith' AND section=1 AND SecurityLevel=3 AND PW=@p1",
+                                strID, CyraNia.modSecurity.Hash("pw-2024")))
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbDocLibPermissions WHERE LibCode='Lib1' AND UserID=@p0", strID))
+
+        ' The user's rights on another workgroup's cards (Corporate).
+        subClick(fr, "btPermissions")
+        Dim frPerm As CyraNia.frWorkgroupPermissions = fnWaitForForm(Of CyraNia.frWorkgroupPermissions)()
+        subOnForm(frPerm, Sub()
+                              frPerm.lstWrgrp.Focus()
+                              frPerm.lstWrgrp.SelectedItem = "Legal"
+                          End Sub)
+        subClick(frPerm, "btAdd")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID=@p0 AND SectionID=3 AND PermissionType=0", strID)
+        subClick(frPerm, "btClose")
+        subWaitClosed(frPerm)
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+    End Sub
+
+    ''' <summary>A user name that another user has is refused.</summary>
+    <Fact>
+    Public Sub Users_DuplicateUserNameIsRefused()
+        Dim fr As CyraNia.frUsers = fnNewUser("Jane", "Doe")
+        Dim strID As String = fr.txtID.Text
+        subOnForm(fr, Sub()
+                          fr.txtUserName.Focus()
+                          fr.txtUserName.Text = "alee"
+                      End Sub)
+        subOnForm(fr, AddressOf fr.txtFname.Focus)
+        Assert.Equal("User Name already exists", fnAnswerMessageBox())
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM employees WHERE UserName='alee'"))
+        Assert.Equal(strID & "X", fnScalar(strDb, "SELECT UserName FROM employees WHERE ID=@p0", strID))
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        fnAnswerMessageBox()
+    End Sub
+
+    ''' <summary>Workgroups: a new one typed into the grid, a user given rights on another, then read-write.</summary>
+    <Fact(Skip:="Under Mono the text typed into the new row does not reach CellEndEdit (the cell stays Nothing)")>
+    Public Sub Workgroups_NewWorkgroupAndUserRights()
+        Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
+        subOnForm(fr, Sub()
+                          fr.dgWorkgroups.Focus()
+                          fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows(fr.dgWorkgroups.NewRowIndex).Cells(0)
+                          fr.dgWorkgroups.BeginEdit(True)
+                          fr.dgWorkgroups.EditingControl.Text = "Marketing"
+                          fr.dgWorkgroups.NotifyCurrentCellDirty(True)
+                          fr.dgWorkgroups.EndEdit()
+                      End Sub)
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM section WHERE SectionDescription='Marketing' AND SectionID=4"))
+
+        subOnForm(fr, Sub() fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Sales").Cells(0))
+        subOnForm(fr, Sub() fr.lstUsers.SelectedItem = "Ann Lee")
+        subClick(fr, "btAdd")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2 AND PermissionType=0")
+        subOnForm(fr, Sub() fr.dgUsers.CurrentCell = fr.dgUsers.Rows(0).Cells(1))
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2 AND PermissionType=-1")
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+    End Sub
+
+    ''' <summary>A user's rights as the permissions report lists them (from the cabinets window).</summary>
+    <Fact>
+    Public Sub UserPermissions_Report()
+        subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('7', 3, -1)")
+        Dim fr As CyraNia.frCabinetsAndFolders = fnOpen(Of CyraNia.frCabinetsAndFolders)(frMain, "tsCabinetsAndFolders")
+        subClick(fr, "btPermissions")
+        Dim frReport As CyraNia.frUserPermissions = fnWaitForForm(Of CyraNia.frUserPermissions)()
+        subOnForm(frReport, Sub() frReport.cmbUser.SelectedItem = "Ann Lee")
+        Assert.Contains("Legal     RW", frReport.lbWGPermissions.Items.Cast(Of String))
+        Assert.Contains("Library 2", frReport.lbDocLib.Items.Cast(Of String))
+        subClick(frReport, "btClose")
+        subWaitClosed(frReport)
         subCloseCabinets(fr)
     End Sub
 

@@ -87,9 +87,6 @@ Private Sub frUsers_Load(ByVal sender As System.Object, ByVal e As System.EventA
     Dim ClmLName As New DataGridViewTextBoxColumn
     dgUsers.Columns.Insert(3, ClmLName)
 
-    dgUsers.DataSource = bindingSource1
-    fnRefreshGrid("Position", "asc", 0)
-
     Dim objSection As Section
     Dim objSecurityLevel As SecurityLevel
 
@@ -121,9 +118,13 @@ Private Sub frUsers_Load(ByVal sender As System.Object, ByVal e As System.EventA
     ' The active flag is stored in the employees column "position". chkActive_Click writes -1 or 0
     ' there.
     dgUsers.Columns(0).DataPropertyName = "position"
-    dgUsers.Columns(1).DataPropertyName = "username"
+    dgUsers.Columns(1).DataPropertyName = "UserName"
     dgUsers.Columns(2).DataPropertyName = "Fname"
     dgUsers.Columns(3).DataPropertyName = "Lname"
+    ' Bound once the columns are named and the table is there: Mono maps each column to its
+    ' field only when the grid is bound.
+    fnRefreshGrid("Position", "asc", 0)
+    dgUsers.DataSource = bindingSource1
 
     dgUsers.Columns(0).SortMode = DataGridViewColumnSortMode.Automatic
     dgUsers.Columns(1).HeaderText = ""
@@ -297,6 +298,8 @@ Private Sub txtUserName_Leave(ByVal sender As Object, ByVal e As System.EventArg
         strUpdateName = "UserName"
         fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text)
         fnRefreshGrid("Position", "asc", Me.txtSEctionID.Text)
+        ' The refreshed grid enters its first row: the renamed user is selected again, as after New.
+        subSelectRow(strUpdateValue)
     Else
         fnMessageBox("User Name already exists", "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
     End If
@@ -382,7 +385,7 @@ Private Sub txtFname_Leave(ByVal sender As Object, ByVal e As System.EventArgs) 
     Call modCreateCollections.fnCreateUsersCollection("")
     'Refresh grid
     Me.dgUsers.SelectedRows(0).Cells(2).Selected = True
-    Me.dgUsers.CurrentCell.Value = Me.txtFname.Text
+    Me.dgUsers.SelectedRows(0).Cells(2).Value = Me.txtFname.Text
 
 End Sub
 
@@ -398,7 +401,7 @@ Private Sub txtLname_Leave(ByVal sender As Object, ByVal e As System.EventArgs) 
     Call modCreateCollections.fnCreateUsersCollection("")
     'Refresh grid
     Me.dgUsers.SelectedRows(0).Cells(3).Selected = True
-    Me.dgUsers.CurrentCell.Value = Me.txtLname.Text
+    Me.dgUsers.SelectedRows(0).Cells(3).Value = Me.txtLname.Text
 End Sub
 
 Private Sub txtTitle_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTitle.Leave
@@ -558,7 +561,8 @@ Sub subSelectRow(ByVal UserName As String)
             ' detail panels.
             dgUsers.CurrentCell = rw.Cells(0)
             dgUsers.SelectionMode = DataGridViewSelectionMode.FullRowSelect
-            rw.Cells(0).selected = True
+            ' The row itself: Mono selects only the cell of a full-row grid.
+            rw.Selected = True
             Exit For
         End If
     Next

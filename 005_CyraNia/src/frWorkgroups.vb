@@ -120,11 +120,11 @@ Public Class frWorkgroups
         Me.Close()
     End Sub
     ''' <summary>
-    ''' Runs before the text changes, so the ID can still be found by the old name. A DBNull cell is
-    ''' the new row, so ID 0 marks an insert.
+    ''' Runs before the text changes, so the ID can still be found by the old name. A DBNull cell
+    ''' (Nothing under Mono) is the new row, so ID 0 marks an insert.
     ''' </summary>
     Private Sub dgWorkgroups_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgWorkgroups.CellBeginEdit
-        If IsDBNull(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) Then
+        If IsDBNull(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) OrElse IsNothing(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) Then
             ID = 0
         Else
             strNewSectionName = (CStr(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value))
@@ -137,7 +137,7 @@ Public Class frWorkgroups
     ''' </summary>
     Private Sub dgWorkgroups_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWorkgroups.CellEndEdit
 
-        If IsDBNull(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) Then
+        If IsDBNull(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) OrElse IsNothing(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) Then
             dgWorkgroups.EndEdit()
             If ID = 0 Then
                 dgWorkgroups.Rows.RemoveAt(e.RowIndex)
