@@ -342,7 +342,7 @@ Public Class AdminTests
                           fr.txtUserName.Focus()
                           fr.txtUserName.Text = "alee"
                       End Sub)
-        subOnForm(fr, AddressOf fr.txtFname.Focus)
+        fr.BeginInvoke(New MethodInvoker(AddressOf fr.txtFname.Focus))
         Assert.Equal("User Name already exists", fnAnswerMessageBox())
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM employees WHERE UserName='alee'"))
         Assert.Equal(strID & "X", fnScalar(strDb, "SELECT UserName FROM employees WHERE ID=@p0", strID))
