@@ -16,9 +16,7 @@ if [ -f stubs/SqlServer/bin/Debug/SqlServer.dll ]; then
   for _ in $(seq 1 60); do grep -q "listening" "$work/sqlserver.log" && break; sleep 0.5; done
   grep -q "listening" "$work/sqlserver.log" || { cat "$work/sqlserver.log"; echo "the SQL Server stand-in did not start"; }
 fi
-# The tests write the programs' settings; Mono keeps the registry under $HOME/.mono.
-export HOME="$work/home" MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333
-mkdir -p "$HOME"
+export MONO_IOMAP=all CYRANIA_SQLSERVER=127.0.0.1,14333
 # One X display for every test project; no runner starts before it answers.
 Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3> "$work/display" 2> "$work/xvfb.log" &
 xvfb=$!
@@ -29,17 +27,26 @@ done
 export DISPLAY=":$(cat "$work/display")"
 xdpyinfo > /dev/null 2>&1 || { cat "$work/xvfb.log"; echo "the X display did not answer"; }
 passed=0; failed=0
+# Each test class runs in a runner of its own, with a HOME of its own (the tests write the programs'
+# settings; Mono keeps the registry under $HOME/.mono): a class starts the programs as a user does,
+# and one class's program state and settings must not meet the next class's.
 for dll in */*.Tests/bin/Debug/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  (cd "$(dirname "$dll")" && timeout 1200 mono "$runner" "$name.dll" -noshadow -parallel none \
-     -xml "$work/$name.xml")
-  if [ -f "$work/$name.xml" ]; then
-    p=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
-    f=$(grep -o '<assembly [^>]*' "$work/$name.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
-    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
-  else
-    echo "$name: the test run ended without results"; failed=$((failed + 1))
-  fi
+  classes=$(cd "$(dirname "$dll")" && csharp -e "foreach (var t in System.Reflection.Assembly.LoadFrom(\"$name.dll\").GetTypes())
+    if (!t.IsAbstract && t.GetMethods().Any(m => m.GetCustomAttributesData().Any(a =>
+        a.AttributeType.Name == \"FactAttribute\" || a.AttributeType.Name == \"TheoryAttribute\"))) print(t.FullName);")
+  for class in $classes; do
+    export HOME="$work/home/$name.$class"; mkdir -p "$HOME"
+    (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noshadow -parallel none \
+       -class "$class" -xml "$work/$name.$class.xml")
+    if [ -f "$work/$name.$class.xml" ]; then
+      p=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
+      f=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
+      passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
+    else
+      echo "$name $class: the test run ended without results"; failed=$((failed + 1))
+    fi
+  done
 done
 [ -n "$server" ] && kill "$server" 2>/dev/null
 kill "$xvfb" 2>/dev/null

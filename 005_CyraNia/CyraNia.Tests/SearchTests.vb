@@ -29,7 +29,7 @@ Public Class SearchFixture
         ' What the administration screens would have made: a writer for the out letters and
         ' internal documents, a second library and workgroup, two keywords and a group of similar
         ' words.
-        subExec(strDb, "INSERT INTO employees (ID, UserName, Fname, Lname, section, position, SecurityLevel) VALUES ('0001', 'dana', 'Dana', 'Levi', 0, -1, 2)")
+        subExec(strDb, "INSERT INTO employees (ID, UserName, Fname, Lname, section, position, SecurityLevel) VALUES ('0001', 'dana', 'Dana', 'Levi', 1, -1, 2)")
         Directory.CreateDirectory(strLib & "2")
         subExec(strDb, "INSERT INTO DocLib (LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', @p0); INSERT INTO tbDocLibPermissions (LibCode, UserID) VALUES ('Lib2', '0000')", strLib & "2")
         subExec(strDb, "INSERT INTO section (SectionID, SectionDescription) VALUES (2, 'Workgroup 2')")
@@ -475,10 +475,10 @@ Public Class SearchTests
         subClick(frKeywords, "btAddAll")
         fnAnswerMessageBox("Yes")
         Dim strCount As String = "SELECT COUNT(*) FROM tbDocKeywords WHERE DocKeywordID=2 AND ((DocID=@p0 AND DocType=2) OR (DocID=@p1 AND DocType=1))"
-        Assert.Equal(2, CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)))
+        subWaitUntil(Function() CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)) = 2, "The keyword on both cards")
         subClick(frKeywords, "btRemoveAll")
         fnAnswerMessageBox("Yes")
-        Assert.Equal(0, CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)))
+        subWaitUntil(Function() CInt(fnScalar(fx.strDb, strCount, fx.dicCards("Tax appeal").Item1, fx.dicCards("Tax return 2024").Item1)) = 0, "The keyword off both cards")
         subCloseForm(frKeywords)
         subEnd(frSearch)
     End Sub
@@ -524,11 +524,7 @@ Public Class SearchTests
         ' thread through the one control Mono posts every thread's work through, made on the first
         ' window thread of the process: in this test process DataSource's, long ended. It is made
         ' again on CyraNia's, as in a process of CyraNia's own.
-        subOnForm(fx.frMain, Sub()
-                                 Dim c As New Control()
-                                 c.CreateControl()
-                                 GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, c)
-                             End Sub)
+        fnPostToProgram(fx.frMain)
         Dim t As Thread = fnStartProgram(GetType(frCyraNiaMain).Assembly, "#folder=Archive / Legal", "#subject=Lease", "#writer=Dana")
         Assert.True(t.Join(60000), "The second start did not hand on to the first")
         Dim frSearch As frFoldersSearch = fnWaitForForm(Of frFoldersSearch)()
