@@ -429,6 +429,7 @@ Public Class frCyraNiaMain
             Dim clone As Form = New Form
             clone = frUsers
             subStartForm(clone, Me, True)
+            clone.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -39,7 +39,7 @@ Public Class frUsers
 Dim strOriginalValue As String
 
 Private Sub frUsers_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-    ' This runs on a normal close. btClose disposes the form and saves the position itself.
+    ' This runs on a normal close, also after btClose, which saves the position itself.
     subSavePosition(Me)
 End Sub
 
@@ -705,9 +705,10 @@ Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.Event
         If VER = 3 And EmployeeID = "0000" Then
             Call subResetPermissions()
         End If
-        ' Dispose does not raise FormClosing, so the position is saved here explicitly.
         subSavePosition(Me)
-        Me.Dispose()
+        ' Closed, and disposed by the main window once its ShowDialog returns: under Mono a dialog
+        ' disposed while shown keeps its modal loop running and the main window disabled.
+        Me.Close()
 
     Catch ex As SqlException
         MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
