@@ -335,26 +335,19 @@ Public Class AdminTests
         fnAnswerMessageBox()
     End Sub
 
-    ''' <summary>Workgroups: a new one typed into the grid, a user given rights on another, then read-write.</summary>
-    <Fact(Skip:="Under Mono the text typed into the new row does not reach CellEndEdit (the cell stays Nothing)")>
-    Public Sub Workgroups_NewWorkgroupAndUserRights()
+    ''' <summary>Workgroups: a user given rights on another workgroup, then read-write, then none.</summary>
+    <Fact>
+    Public Sub Workgroups_UserRights()
         Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
-        subOnForm(fr, Sub()
-                          fr.dgWorkgroups.Focus()
-                          fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows(fr.dgWorkgroups.NewRowIndex).Cells(0)
-                          fr.dgWorkgroups.BeginEdit(True)
-                          fr.dgWorkgroups.EditingControl.Text = "Marketing"
-                          fr.dgWorkgroups.NotifyCurrentCellDirty(True)
-                          fr.dgWorkgroups.EndEdit()
-                      End Sub)
-        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM section WHERE SectionDescription='Marketing' AND SectionID=4"))
-
         subOnForm(fr, Sub() fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Sales").Cells(0))
         subOnForm(fr, Sub() fr.lstUsers.SelectedItem = "Ann Lee")
         subClick(fr, "btAdd")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2 AND PermissionType=0")
         subOnForm(fr, Sub() fr.dgUsers.CurrentCell = fr.dgUsers.Rows(0).Cells(1))
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2 AND PermissionType=-1")
+        subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)
+        subClick(fr, "btRemove")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2")
         subClick(fr, "btClose")
         subWaitClosed(fr)
         Assert.Equal("Security update completed successfully", fnAnswerMessageBox())

@@ -63,7 +63,6 @@ Public Class frWorkgroups
             dgUsers.SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
             subGetPermissionData()
-            dgUsers.DataSource = bindingSource1
 
             ' add them to grid
             Dim colMyTextBoxColumn As DataGridViewTextBoxColumn
@@ -76,6 +75,9 @@ Public Class frWorkgroups
             ' These names must match the column aliases in subGetPermissionData's query.
             dgUsers.Columns(0).DataPropertyName = "FullName"
             dgUsers.Columns(1).DataPropertyName = "PermissionType"
+            ' Bound once the columns are named: Mono maps each column to its field only when the
+            ' grid is bound.
+            dgUsers.DataSource = bindingSource1
 
             colMyCheckBoxColumn.HeaderText = arCaptions(105)
             colMyCheckBoxColumn.Width = 50
@@ -136,8 +138,11 @@ Public Class frWorkgroups
     ''' row is inserted or renamed, and it is reverted if that is refused.
     ''' </summary>
     Private Sub dgWorkgroups_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWorkgroups.CellEndEdit
+        ' Read from the row's table row once it has one: under Mono the new row's cell reads
+        ' Nothing while the typed name is in its table row.
+        Dim objValue As Object = If(dgWorkgroups.Rows(e.RowIndex).DataBoundItem Is Nothing, dgWorkgroups.Rows(e.RowIndex).Cells(0).Value, CType(dgWorkgroups.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
 
-        If IsDBNull(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) OrElse IsNothing(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value) Then
+        If IsDBNull(objValue) OrElse IsNothing(objValue) Then
             dgWorkgroups.EndEdit()
             If ID = 0 Then
                 dgWorkgroups.Rows.RemoveAt(e.RowIndex)
@@ -146,7 +151,7 @@ Public Class frWorkgroups
             End If
 
         Else
-            strNewSectionName = (CStr(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value))
+            strNewSectionName = CStr(objValue)
             If ID = 0 Then
                 If Not fnNewWorkgroup(strNewSectionName) Then
                     dgWorkgroups.Rows.RemoveAt(e.RowIndex)
