@@ -85,6 +85,19 @@ Public Module AdminDriver
         subOnForm(f, Sub() f.SelectNextControl(ctl, True, True, True, True))
     End Sub
 
+    ''' <summary>Types the text into the grid's new row and ends the edit, as the user does.</summary>
+    Public Sub subNewRow(ByVal dg As DataGridView, ByVal strText As String)
+        Dim f As Form = dg.FindForm
+        subOnForm(f, Sub()
+                         dg.Focus()
+                         dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(0)
+                         dg.BeginEdit(True)
+                         dg.EditingControl.Text = strText
+                         dg.NotifyCurrentCellDirty(True)
+                     End Sub)
+        f.BeginInvoke(New MethodInvoker(Sub() dg.EndEdit()))
+    End Sub
+
     Public Function fnCount(ByVal strDb As String, ByVal strSql As String, ByVal ParamArray values() As Object) As Integer
         Return CInt(fnScalar(strDb, strSql, values))
     End Function
@@ -348,6 +361,17 @@ Public Class AdminTests
         subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)
         subClick(fr, "btRemove")
         subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2")
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+    End Sub
+
+    ''' <summary>A workgroup typed into the grid's new row gets the next section ID.</summary>
+    <Fact>
+    Public Sub Workgroups_New()
+        Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
+        subNewRow(fr.dgWorkgroups, "Support")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM section WHERE SectionID=4 AND SectionDescription='Support'")
         subClick(fr, "btClose")
         subWaitClosed(fr)
         Assert.Equal("Security update completed successfully", fnAnswerMessageBox())

@@ -53,19 +53,6 @@ Public Class KeywordTests
         strOtherMessages.Clear()
     End Sub
 
-    ''' <summary>Types the text into the grid's new row and ends the edit, as the user does.</summary>
-    Private Sub subNewRow(ByVal dg As DataGridView, ByVal strText As String)
-        Dim f As Form = dg.FindForm
-        subOnForm(f, Sub()
-                         dg.Focus()
-                         dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(0)
-                         dg.BeginEdit(True)
-                         dg.EditingControl.Text = strText
-                         dg.NotifyCurrentCellDirty(True)
-                     End Sub)
-        f.BeginInvoke(New MethodInvoker(Sub() dg.EndEdit()))
-    End Sub
-
     ''' <summary>Selects the grid's row whose cell of that column holds the text, as a click does.</summary>
     Private Sub subSelectRow(ByVal dg As DataGridView, ByVal strText As String, Optional ByVal intCol As Integer = 0)
         subOnForm(dg.FindForm, Sub()

@@ -168,8 +168,9 @@ Public Class frWorkgroups
 
     Private Sub dgWorkgroups_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWorkgroups.RowEnter
         Try
-            ' An empty value means the new row: the user panel is disabled and ID is set to 0.
-            Dim Value As String = CStr(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value)
+            ' An empty value means the new row (DBNull once Mono adds it): the user panel is
+            ' disabled and ID is set to 0.
+            Dim Value As String = Convert.ToString(dgWorkgroups.Rows(e.RowIndex).Cells(0).Value)
             Dim objConnection As SqlClient.SqlConnection
             Dim objCommand As SqlClient.SqlCommand
             If Value <> "" Then
