@@ -109,7 +109,7 @@ Public Class LibraryTests
                           End Sub)
         subClick(frPerm, "btAdd")
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocLibPermissions WHERE LibCode=@p0 AND UserID='0001'", strCode)
-        Assert.Contains("Dana Writer", frPerm.lstPermissions.Items.Cast(Of String))
+        subWaitUntil(Function() frPerm.lstPermissions.Items.Cast(Of String).Contains("Dana Writer"), "Dana Writer among the library's users")
         subClick(frPerm, "btClose")
         subWaitClosed(frPerm)
 
@@ -196,7 +196,7 @@ Public Class LibraryTests
         subClick(fr, "btOutlookContacts")
         subAnswerFolderDialog(fx.strContacts)
         subWaitUntil(Function() fnScalar(fx.strDb, "SELECT OutlookContacts FROM employees WHERE ID='0000'").ToString = "Mailbox\Contacts\", "The Outlook folder saved")
-        Assert.Equal("Mailbox\Contacts\", fr.txtOutlookContacts.Text)
+        subWaitUntil(Function() fr.txtOutlookContacts.Text = "Mailbox\Contacts\", "The Outlook folder shown")
         subClick(fr, "btUpdateContacts")
         subWaitRows(fx.strDb, 2, "SELECT COUNT(*) FROM AddressBook WHERE OutlookContact='Mailbox\Contacts\'")
         Assert.Equal("noa@example.org", fnScalar(fx.strDb, "SELECT email FROM AddressBook WHERE [name]='Noa Levi'"))
