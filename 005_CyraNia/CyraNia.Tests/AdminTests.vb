@@ -98,6 +98,16 @@ Public Module AdminDriver
         f.BeginInvoke(New MethodInvoker(Sub() dg.EndEdit()))
     End Sub
 
+    ''' <summary>Answers the input box the program shows next with this text.</summary>
+    Public Sub subAnswerInputBox(ByVal strAnswer As String)
+        Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            f.Controls.OfType(Of TextBox).First().Text = strAnswer
+                                            DirectCast(f.AcceptButton, Button).PerformClick()
+                                        End Sub))
+        subWaitClosed(f)
+    End Sub
+
     Public Function fnCount(ByVal strDb As String, ByVal strSql As String, ByVal ParamArray values() As Object) As Integer
         Return CInt(fnScalar(strDb, strSql, values))
     End Function

@@ -107,16 +107,6 @@ Public Class DocumentTests
         subWaitUntil(Function() File.ReadAllLines(fx.strOpened).Contains(fnFile(strName)), "The opener with " & strName)
     End Sub
 
-    ''' <summary>Answers the input box the program shows next with this text.</summary>
-    Private Sub subAnswerInputBox(ByVal strAnswer As String)
-        Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
-        f.BeginInvoke(New MethodInvoker(Sub()
-                                            f.Controls.OfType(Of TextBox).First().Text = strAnswer
-                                            DirectCast(f.AcceptButton, Button).PerformClick()
-                                        End Sub))
-        subWaitClosed(f)
-    End Sub
-
     ''' <summary>Files to import, written into the test's folder.</summary>
     Private Function fnSourceFiles() As String()
         Dim strText As String = Path.Combine(fx.strWork, "notes.txt")

@@ -63,16 +63,6 @@ Public Class KeywordTests
                                End Sub)
     End Sub
 
-    ''' <summary>Answers the input box the program shows next with this text.</summary>
-    Private Sub subAnswerInputBox(ByVal strAnswer As String)
-        Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
-        f.BeginInvoke(New MethodInvoker(Sub()
-                                            f.Controls.OfType(Of TextBox).First().Text = strAnswer
-                                            DirectCast(f.AcceptButton, Button).PerformClick()
-                                        End Sub))
-        subWaitClosed(f)
-    End Sub
-
     Private Sub subCloseForm(ByVal f As Form)
         subClick(f, "btClose")
         subWaitClosed(f)

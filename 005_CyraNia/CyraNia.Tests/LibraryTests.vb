@@ -64,16 +64,6 @@ Public Class LibraryTests
         Return strFolder
     End Function
 
-    ''' <summary>Answers the input box the program shows next with this text.</summary>
-    Private Sub subAnswerInputBox(ByVal strAnswer As String)
-        Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
-        f.BeginInvoke(New MethodInvoker(Sub()
-                                            f.Controls.OfType(Of TextBox).First().Text = strAnswer
-                                            DirectCast(f.AcceptButton, Button).PerformClick()
-                                        End Sub))
-        subWaitClosed(f)
-    End Sub
-
     ''' <summary>Makes the library grid's row of this description the current one, as a click does.</summary>
     Private Sub subSelectLibrary(ByVal fr As CyraNia.frDocLib, ByVal strName As String)
         subOnForm(fr, Sub() fr.dgDocLibs.CurrentCell = fr.dgDocLibs.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = strName).Cells(0))
