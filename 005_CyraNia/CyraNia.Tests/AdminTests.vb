@@ -5,7 +5,7 @@ Imports Xunit
 ''' <summary>
 ''' One CyraNia, started by the administrator on a database of its own, for the administration
 ''' jobs of the main window's Tools menu. An audit row older than the audit period is there before
-''' the start, for the start's pruning, and two workgroups beside the general one.
+''' the start, for the start's pruning, and three workgroups beside the general one.
 ''' </summary>
 Public Class AdminFixture
     Implements IDisposable
@@ -20,6 +20,7 @@ Public Class AdminFixture
         subExec(strDb, "INSERT INTO tbTraceLog(intActionID, varDate, txtMsg) VALUES (30, @p0, 'old')", Now.AddMonths(-4))
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (3, 'Legal')")
+        subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (4, 'Archive')")
         subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel) VALUES ('7', 'Ann', 'Lee', 1, -1, 'alee', 3)")
         subExec(strDb, "INSERT INTO tbDocLibPermissions(LibCode, UserID) VALUES ('Lib2', '7')")
         subExec(strDb, "INSERT INTO DocLib(LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', '')")
@@ -167,7 +168,7 @@ Public Class AdminTests
 
         subClick(fr, "btLock")
         subWaitRows(strDb, 0, "SELECT Active FROM files WHERE FileName='Projects / Letters'")
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
         Assert.Empty(strOtherMessages)
     End Sub
 
@@ -195,10 +196,10 @@ Public Class AdminTests
         Return fr
     End Function
 
-    Private Sub subCloseCabinets(ByVal fr As CyraNia.frCabinetsAndFolders)
+    Private Sub subCloseWithSecurityUpdate(ByVal fr As Form)
         subClick(fr, "btClose")
         subWaitClosed(fr)
-        ' The administrator's close runs the security update of Corporate.
+        ' The administrator's close of these screens runs the security update of Corporate.
         Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
     End Sub
 
@@ -220,7 +221,7 @@ Public Class AdminTests
         fnAnswerMessageBox()
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Customers / Smith and Sons / Orders'"))
         Assert.Equal("Customers / Smith and Sons / Orders", fnScalar(strDb, "SELECT [file] FROM [in letters] WHERE subject='order'"))
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     <Fact>
@@ -234,7 +235,7 @@ Public Class AdminTests
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM FilesCategory WHERE FileCategoryID='Budget 2024'"))
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Budget 2024 / Offers / Won' AND FileCategoryID='Budget 2024'"))
         Assert.Equal(3, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileCategoryID='Budget 2023'"))
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>A folder with its sub folders copied into another cabinet.</summary>
@@ -251,7 +252,7 @@ Public Class AdminTests
         subClick(fr, "btPaste")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM files WHERE FileName='Current / 2020 / Q1' AND FileCategoryID='Current'")
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Archive / 2020 / Q1'"))
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>A folder given to another workgroup and shared with a third (Corporate).</summary>
@@ -269,7 +270,7 @@ Public Class AdminTests
                       End Sub)
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbSharedFolders WHERE FileID=@p0 AND SectionID=3", intID))
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbSharedFolders WHERE FileID=@p0 AND SectionID=2", intID))
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     <Fact>
@@ -283,7 +284,7 @@ Public Class AdminTests
         subClick(fr, "btDeleteCabinet")
         fnAnswerMessageBox("Yes")
         Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM FilesCategory WHERE FileCategoryID='Old'"))
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>Refresh sets the cards' folder IDs from their paths.</summary>
@@ -294,7 +295,7 @@ Public Class AdminTests
         subSelectNode(fr, fr.tvCabinets, "General")
         subClick(fr, "btRefresh")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM [in letters] INNER JOIN files ON files.FileID=[in letters].FolderID WHERE subject='refresh' AND FileName='General / General'")
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>The users window on the general workgroup, with a new user of these names.</summary>
@@ -335,9 +336,7 @@ Public Class AdminTests
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID=@p0 AND SectionID=3 AND PermissionType=0", strID)
         subClick(frPerm, "btClose")
         subWaitClosed(frPerm)
-        subClick(fr, "btClose")
-        subWaitClosed(fr)
-        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>A user name that another user has is refused.</summary>
@@ -371,20 +370,57 @@ Public Class AdminTests
         subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)
         subClick(fr, "btRemove")
         subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2")
-        subClick(fr, "btClose")
-        subWaitClosed(fr)
-        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>A workgroup typed into the grid's new row gets the next section ID.</summary>
     <Fact>
     Public Sub Workgroups_New()
+        Dim intID As Integer = fnCount(strDb, "SELECT MAX(SectionID) FROM section") + 1
         Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
         subNewRow(fr.dgWorkgroups, "Support")
-        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM section WHERE SectionID=4 AND SectionDescription='Support'")
-        subClick(fr, "btClose")
-        subWaitClosed(fr)
-        Assert.Equal("Security update completed successfully", fnAnswerMessageBox())
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM section WHERE SectionID=@p0 AND SectionDescription='Support'", intID)
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
+    ''' <summary>Workgroups: one renamed in its grid cell; the name another workgroup has is refused.</summary>
+    <Fact>
+    Public Sub Workgroups_Rename()
+        Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
+        For Each strNames As String() In {New String() {"Legal", "Law"}, New String() {"Law", "Sales"}, New String() {"Law", "Legal"}}
+            subOnForm(fr, Sub()
+                              fr.dgWorkgroups.Focus()
+                              fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = strNames(0)).Cells(0)
+                              fr.dgWorkgroups.BeginEdit(True)
+                              fr.dgWorkgroups.EditingControl.Text = strNames(1)
+                              fr.dgWorkgroups.NotifyCurrentCellDirty(True)
+                          End Sub)
+            fr.BeginInvoke(New MethodInvoker(Sub() fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows(0).Cells(0)))
+            If strNames(1) = "Sales" Then
+                Assert.Equal("No Message Found - ID=20", fnAnswerMessageBox())
+                subWaitUntil(Function() fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells(0).Value) = "Sales") = 1, "The refused name undone")
+            End If
+            subWaitRows(strDb, 1, "SELECT COUNT(*) FROM section WHERE SectionID=3 AND SectionDescription=@p0", If(strNames(1) = "Sales", "Law", strNames(1)))
+        Next
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
+    ''' <summary>Workgroups: one with a user's rights is kept; without them it is deleted.</summary>
+    <Fact>
+    Public Sub Workgroups_Delete()
+        subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('7', 4, 0)")
+        Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
+        subOnForm(fr, Sub() fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Archive").Cells(0))
+        subClick(fr, "btDelete")
+        Assert.Equal("Remove users with permissions", fnAnswerMessageBox())
+        subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)
+        subClick(fr, "btRemove")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE SectionID=4")
+        subClick(fr, "btDelete")
+        fnAnswerMessageBox("Yes")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM section WHERE SectionDescription='Archive'")
+        subWaitUntil(Function() Not fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value) = "Archive"), "Archive gone from the list")
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>A user's rights as the permissions report lists them (from the cabinets window).</summary>
@@ -399,7 +435,7 @@ Public Class AdminTests
         Assert.Contains("Library 2", frReport.lbDocLib.Items.Cast(Of String))
         subClick(frReport, "btClose")
         subWaitClosed(frReport)
-        subCloseCabinets(fr)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
 End Class

@@ -56,6 +56,9 @@ Public Class frWorkgroups
             ' reports it.
             dgWorkgroups.Columns(0).HeaderText = "Workgroup"
             dgWorkgroups.Select()
+            ' Unbound first: bound again to the same source (the form opened again), Mono keeps its
+            ' rows empty.
+            dgUsers.DataSource = Nothing
             dgUsers.Columns.Clear()
             ' Must be set before DataSource is assigned, or the table's columns would be generated
             ' next to the two inserted below.
