@@ -23,7 +23,7 @@ Public Class AdminFixture
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (4, 'Archive')")
         subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel) VALUES ('7', 'Ann', 'Lee', 1, -1, 'alee', 3)")
         subExec(strDb, "INSERT INTO tbDocLibPermissions(LibCode, UserID) VALUES ('Lib2', '7')")
-        subExec(strDb, "INSERT INTO DocLib(LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', '')")
+        subExec(strDb, "INSERT INTO DocLib(LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', @p0)", IO.Path.Combine(IO.Path.GetTempPath(), "Lib2"))
         frMain = fnStartCyraNia(strDb, t)
         ctlTestInvoke = fnPostToProgram(frMain)
     End Sub
@@ -355,6 +355,59 @@ Public Class AdminTests
         subClick(fr, "btClose")
         subWaitClosed(fr)
         fnAnswerMessageBox()
+    End Sub
+
+    ''' <summary>Users: a new user made inactive, then deleted; the next new user gets its ID, without its rights.</summary>
+    <Fact>
+    Public Sub Users_InactiveThenDeleted()
+        Dim fr As CyraNia.frUsers = fnNewUser("Tom", "Gray")
+        Dim strID As String = fr.txtID.Text
+        subClick(fr, "chkActive")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM employees WHERE ID=@p0 AND position=0", strID)
+        ' The list is read again and its first user shown: the user is chosen again.
+        subOnForm(fr, Sub() fr.subSelectRow(strID & "X"))
+        subClick(fr, "btDelete")
+        fnAnswerMessageBox("Yes")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM employees WHERE ID=@p0", strID)
+        subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES (@p0, 2, -1)", strID)
+        subClick(fr, "btNew")
+        subWaitUntil(Function() fr.txtID.Text = strID, "The new user")
+        Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID=@p0", strID))
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
+    ''' <summary>Users: the administrator's password, typed twice; a second entry that differs is refused.</summary>
+    <Fact>
+    Public Sub Users_AdminPassword()
+        Dim fr As CyraNia.frUsers = fnOpen(Of CyraNia.frUsers)(frMain, "tsUserAccounts")
+        subClick(fr, "btAdminPW")
+        Dim frPW As CyraNia.frPW = fnWaitForForm(Of CyraNia.frPW)()
+        For Each strSecond As String In {"Admin-15", "Admin-16"}
+            subOnForm(frPW, Sub()
+                                frPW.txtPW1.Text = "Admin-16"
+                                frPW.txtPW2.Text = strSecond
+                            End Sub)
+            subClick(frPW, "btOK")
+            Assert.Equal(If(strSecond = "Admin-16", "New password has been applied", "Verification failed. Try again"), fnAnswerMessageBox())
+        Next
+        subWaitClosed(frPW)
+        Assert.Equal(CyraNia.modSecurity.Hash("Admin-16"), fnScalar(strDb, "SELECT PW FROM employees WHERE UserName='admin'"))
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
+    ''' <summary>Users: a user's preferences, set by the administrator from the users screen.</summary>
+    <Fact>
+    Public Sub Users_PreferencesOfAUser()
+        Dim fr As CyraNia.frUsers = fnOpen(Of CyraNia.frUsers)(frMain, "tsUserAccounts")
+        subOnForm(fr, Sub() fr.subSelectRow("alee"))
+        subClick(fr, "btPreferences")
+        Dim frPref As CyraNia.frPreferences = fnWaitForForm(Of CyraNia.frPreferences)()
+        subOnForm(frPref, Sub() frPref.txtPeriod.Text = "9")
+        subClick(frPref, "btClose")
+        subWaitClosed(frPref)
+        Assert.Equal("9", fnScalar(strDb, "SELECT Period FROM employees WHERE ID='7'").ToString)
+        Assert.NotEqual("9", fnScalar(strDb, "SELECT Period FROM employees WHERE ID='0000'").ToString)
+        subCloseWithSecurityUpdate(fr)
     End Sub
 
     ''' <summary>Workgroups: a user given rights on another workgroup, then read-write, then none.</summary>

@@ -10,8 +10,9 @@ Public Class frPW
                 MessageBox.Show("New password has been applied", "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             ' Runs even when fnSetPW returns False, so the dialog closes after a failed save;
-            ' fnSetPW has already shown the error.
-            Me.Dispose()
+            ' fnSetPW has already shown the error. Closed, and disposed by the users screen once
+            ' its dialog returns: under Mono a dialog disposed while shown keeps its owner disabled.
+            Me.Close()
         Else
             MessageBox.Show("Verification failed. Try again", "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtPW1.Text = ""
@@ -20,7 +21,7 @@ Public Class frPW
     End Sub
 
     Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub frPW_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing

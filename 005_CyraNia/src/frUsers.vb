@@ -632,7 +632,8 @@ Private Function fnNewID() As String
         Dim sSQL, sID As String
 
         conn = New SqlConnection(connStr)
-        sSQL = "SELECT ID FROM employees ORDER BY ID Desc"
+        ' By number: as text "9" would come before "10".
+        sSQL = "SELECT ID FROM employees ORDER BY CAST(ID AS int) Desc"
         command = New SqlCommand(sSQL, conn)
         conn.Open()
         sID = command.ExecuteScalar
@@ -650,6 +651,7 @@ End Function
 
 Private Sub btAdminPW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdminPW.Click
     frPW.ShowDialog()
+    frPW.Dispose()
 End Sub
 Private Sub btApplyPW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btApplyPW.Click
     Dim strUpdateValue As String
@@ -788,6 +790,12 @@ Private Sub btNew_Click(ByVal sender As System.Object, ByVal e As System.EventAr
         sSQL = "INSERT INTO tbDocLibPermissions (LibCode, UserID) Values('Lib1',@ID)"
         command = New SqlCommand(sSQL, conn)
         command.Parameters.AddWithValue("@ID", If(sID, ""))
+        ' Rights left by a removed user of this ID (Delete, or Close with the names empty) go first.
+        command.CommandText = "DELETE FROM tbDocLibPermissions WHERE UserID=@ID"
+        command.ExecuteNonQuery()
+        command.CommandText = "DELETE FROM tbUsersPermissions WHERE EmployeeID=@ID"
+        command.ExecuteNonQuery()
+        command.CommandText = sSQL
         command.ExecuteNonQuery()
         conn.Close()
 
