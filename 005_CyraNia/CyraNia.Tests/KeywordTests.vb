@@ -1,4 +1,6 @@
 Imports System.Windows.Forms
+Imports DocumentFormat.OpenXml.Packaging
+Imports W = DocumentFormat.OpenXml.Wordprocessing
 Imports Xunit
 
 ''' <summary>
@@ -196,6 +198,66 @@ Public Class KeywordTests
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM TemplateLib WHERE LibDescription='Contracts'")
         subCloseForm(frCat)
         subOnForm(fr, Sub() Assert.Contains("Contracts", fr.cmbCategory.Items.Cast(Of String)))
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>A Word file of this text, as a user's own template to import.</summary>
+    Private Sub subWordFile(ByVal strFile As String, ByVal strText As String)
+        Using doc As WordprocessingDocument = WordprocessingDocument.Create(strFile, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
+            doc.AddMainDocumentPart().Document = New W.Document(New W.Body(New W.Paragraph(New W.Run(New W.Text(strText)))))
+        End Using
+    End Sub
+
+    ''' <summary>A Word file imported as a template: copied in as the new ID's .dot, listed under its name.</summary>
+    <Fact>
+    Public Sub Templates_Import()
+        Dim strFile As String = Path.Combine(fx.strWork, "Minutes.docx")
+        subWordFile(strFile, "Minutes")
+        Dim intID As Integer = fnCount(fx.strDb, "SELECT MAX(ID) FROM Templates") + 1
+        Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
+        subClick(fr, "btImport")
+        subAnswerFileDialog(strFile)
+        Dim frImport As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        subClick(frImport, "btClose")
+        subWaitClosed(frImport)
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND Description='Minutes' AND TemplateDot=@p1 AND TemplateLib=1", intID, intID & ".dot")
+        Assert.True(File.Exists(Path.Combine(fx.strLib, "templates", intID & ".dot")))
+        subWaitUntil(Function() fr.dgDocTemplates.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(1).Value) = "Minutes"), "The imported template listed")
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>A Word template's placeholder text (bmSubject) made a bookmark of that name.</summary>
+    <Fact>
+    Public Sub Templates_Bookmarks()
+        Dim strFile As String = Path.Combine(fx.strLib, "templates", "30.dot")
+        Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
+        subWordFile(strFile, "Subject: bmSubject")
+        subExec(fx.strDb, "INSERT INTO Templates (ID,TemplateLib,Description,TemplateDot,strDateFormat) VALUES (30,1,'Memo','30.dot','Short')")
+        subOnForm(fr, Sub() fr.subGetData())
+        subSelectRow(fr.dgDocTemplates, "Memo", 1)
+        subClick(fr, "btUpdate")
+        Dim frUpdate As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        subClick(frUpdate, "btCreateBookmarks")
+        Assert.Equal("No Message Found - ID=76", fnAnswerMessageBox())
+        Using doc As WordprocessingDocument = WordprocessingDocument.Open(strFile, False)
+            Assert.Equal("bmSubject", doc.MainDocumentPart.Document.Descendants(Of W.BookmarkStart).Single().Name.Value)
+        End Using
+        subClick(frUpdate, "btCancel")
+        subWaitClosed(frUpdate)
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>A template category typed in again is refused, and the program runs on.</summary>
+    <Fact>
+    Public Sub Templates_DuplicateCategoryIsRefused()
+        Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
+        subClick(fr, "btCategories")
+        Dim frCat As CyraNia.frDocTemplateCategories = fnWaitForForm(Of CyraNia.frDocTemplateCategories)()
+        subNewRow(frCat.dgLibraries, "General")
+        Assert.Equal("No Message Found - ID=20", fnAnswerMessageBox())
+        subWaitUntil(Function() frCat.dgLibraries.Rows.Cast(Of DataGridViewRow).Count(Function(r) Convert.ToString(r.Cells(0).Value) = "General") = 1, "The duplicate row removed")
+        Assert.Equal(1, fnCount(fx.strDb, "SELECT COUNT(*) FROM TemplateLib WHERE LibDescription='General'"))
+        subCloseForm(frCat)
         subCloseForm(fr)
     End Sub
 

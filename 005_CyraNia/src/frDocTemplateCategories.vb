@@ -184,8 +184,9 @@ Public Class frDocTemplateCategories
             strNewLib = dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value
 
             If LibID = 0 Then 'add new updateDB
+                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
                 If fnNewLib(strNewLib) = False Then
-                    dgLibraries.Rows.RemoveAt(e.RowIndex)
+                    Me.BeginInvoke(New MethodInvoker(Sub() dgLibraries.Rows.RemoveAt(e.RowIndex)))
                 End If
 
             Else 'update DB

@@ -264,6 +264,9 @@ Public Class frDocTemplates
     Private Sub cmbCategory_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCategory.SelectedIndexChanged
         'Get records
         subGetData()
+        ' Unbound first: bound again to the same source (the screen opened again), Mono keeps its
+        ' rows empty.
+        dgDocTemplates.DataSource = Nothing
         dgDocTemplates.DataSource = bindingSource
 
         ' With no rows, CellEnter never fires, so the buttons are disabled here instead.
