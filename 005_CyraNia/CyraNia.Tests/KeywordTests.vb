@@ -208,20 +208,24 @@ Public Class KeywordTests
         End Using
     End Sub
 
-    ''' <summary>A Word file imported as a template: copied in as the new ID's .dot, listed under its name.</summary>
+    ''' <summary>A Word file imported as a template (its bookmarks made before OK): copied in as the new ID's .dot, listed under its name.</summary>
     <Fact>
     Public Sub Templates_Import()
         Dim strFile As String = Path.Combine(fx.strWork, "Minutes.docx")
-        subWordFile(strFile, "Minutes")
+        subWordFile(strFile, "Minutes of bmSubject")
         Dim intID As Integer = fnCount(fx.strDb, "SELECT MAX(ID) FROM Templates") + 1
         Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
         subClick(fr, "btImport")
         subAnswerFileDialog(strFile)
         Dim frImport As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        subClick(frImport, "btCreateBookmarks")
+        Assert.Equal("No Message Found - ID=76", fnAnswerMessageBox())
         subClick(frImport, "btClose")
         subWaitClosed(frImport)
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND Description='Minutes' AND TemplateDot=@p1 AND TemplateLib=1", intID, intID & ".dot")
-        Assert.True(File.Exists(Path.Combine(fx.strLib, "templates", intID & ".dot")))
+        Using doc As WordprocessingDocument = WordprocessingDocument.Open(Path.Combine(fx.strLib, "templates", intID & ".dot"), False)
+            Assert.Equal("bmSubject", doc.MainDocumentPart.Document.Descendants(Of W.BookmarkStart).Single().Name.Value)
+        End Using
         subWaitUntil(Function() fr.dgDocTemplates.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(1).Value) = "Minutes"), "The imported template listed")
         subCloseForm(fr)
     End Sub

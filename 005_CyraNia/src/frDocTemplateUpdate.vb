@@ -393,14 +393,14 @@ Public Class frDocTemplateUpdate
             Dim objDocLib As DocLib
             objDocLib = objDocLibCollection("lib1")
             Dim strDocLibPath As String = objDocLib.FullPath
-            ' Mode 0 rebuilds the name from the ID. Every other mode takes the file name from the
-            ' selected grid row.
+            ' Mode 0 rebuilds the name from the ID. Mode 3 keeps the full path of the file copied
+            ' in Load. Every other mode takes the file name from the selected grid row.
             If intNewUpdate = 0 Then
                 strFileName = inTemplateID.ToString + ".dot"
-            Else
+            ElseIf intNewUpdate <> 3 Then
                 strFileName = frDocTemplates.dgDocTemplates.SelectedRows(0).Cells(3).Value
             End If
-            Dim strPath As String = strDocLibPath + "\templates\" + strFileName
+            Dim strPath As String = If(intNewUpdate = 3, strFileName, strDocLibPath + "\templates\" + strFileName)
             Me.Cursor = Cursors.WaitCursor
             fnLoadWord()
             ' Access only if Office can handle it
