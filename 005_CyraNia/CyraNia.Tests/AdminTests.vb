@@ -376,6 +376,15 @@ Public Class AdminTests
         subCloseWithSecurityUpdate(fr)
     End Sub
 
+    ''' <summary>Users: a new user's ID follows the highest ID by number, not by text.</summary>
+    <Fact>
+    Public Sub Users_NewIDAfterTheHighest()
+        subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel) VALUES ('100', 'Max', 'Hundred', 1, -1, 'mhundred', 3)")
+        Dim fr As CyraNia.frUsers = fnNewUser("Eve", "Long")
+        Assert.Equal("101", fr.txtID.Text)
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
     ''' <summary>Users: the administrator's password, typed twice; a second entry that differs is refused.</summary>
     <Fact>
     Public Sub Users_AdminPassword()
