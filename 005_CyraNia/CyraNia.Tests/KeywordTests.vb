@@ -208,6 +208,15 @@ Public Class KeywordTests
         End Using
     End Sub
 
+    ''' <summary>Clicks the dialog's Bookmarks; the file's placeholder text bmSubject is then a bookmark of that name.</summary>
+    Private Sub subMakeBookmarks(ByVal fr As Form, ByVal strFile As String)
+        subClick(fr, "btCreateBookmarks")
+        Assert.Equal("No Message Found - ID=76", fnAnswerMessageBox())
+        Using doc As WordprocessingDocument = WordprocessingDocument.Open(strFile, False)
+            Assert.Equal("bmSubject", doc.MainDocumentPart.Document.Descendants(Of W.BookmarkStart).Single().Name.Value)
+        End Using
+    End Sub
+
     ''' <summary>A Word file imported as a template (its bookmarks made before OK): copied in as the new ID's .dot, listed under its name.</summary>
     <Fact>
     Public Sub Templates_Import()
@@ -218,14 +227,10 @@ Public Class KeywordTests
         subClick(fr, "btImport")
         subAnswerFileDialog(strFile)
         Dim frImport As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
-        subClick(frImport, "btCreateBookmarks")
-        Assert.Equal("No Message Found - ID=76", fnAnswerMessageBox())
+        subMakeBookmarks(frImport, Path.Combine(fx.strLib, "templates", intID & ".dot"))
         subClick(frImport, "btClose")
         subWaitClosed(frImport)
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND Description='Minutes' AND TemplateDot=@p1 AND TemplateLib=1", intID, intID & ".dot")
-        Using doc As WordprocessingDocument = WordprocessingDocument.Open(Path.Combine(fx.strLib, "templates", intID & ".dot"), False)
-            Assert.Equal("bmSubject", doc.MainDocumentPart.Document.Descendants(Of W.BookmarkStart).Single().Name.Value)
-        End Using
         subWaitUntil(Function() fr.dgDocTemplates.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(1).Value) = "Minutes"), "The imported template listed")
         subCloseForm(fr)
     End Sub
@@ -241,11 +246,7 @@ Public Class KeywordTests
         subSelectRow(fr.dgDocTemplates, "Memo", 1)
         subClick(fr, "btUpdate")
         Dim frUpdate As CyraNia.frDocTemplateUpdate = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
-        subClick(frUpdate, "btCreateBookmarks")
-        Assert.Equal("No Message Found - ID=76", fnAnswerMessageBox())
-        Using doc As WordprocessingDocument = WordprocessingDocument.Open(strFile, False)
-            Assert.Equal("bmSubject", doc.MainDocumentPart.Document.Descendants(Of W.BookmarkStart).Single().Name.Value)
-        End Using
+        subMakeBookmarks(frUpdate, strFile)
         subClick(frUpdate, "btCancel")
         subWaitClosed(frUpdate)
         subCloseForm(fr)
