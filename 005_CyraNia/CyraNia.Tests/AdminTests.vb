@@ -99,6 +99,16 @@ Public Module AdminDriver
         f.BeginInvoke(New MethodInvoker(Sub() dg.EndEdit()))
     End Sub
 
+    ''' <summary>Selects the grid's row whose cell of that column holds the text, as a click does.</summary>
+    Public Sub subSelectRow(ByVal dg As DataGridView, ByVal strText As String, Optional ByVal intCol As Integer = 0)
+        subOnForm(dg.FindForm, Sub()
+                                   Dim row As DataGridViewRow = dg.Rows.Cast(Of DataGridViewRow).First(Function(r) Convert.ToString(r.Cells(intCol).Value) = strText)
+                                   dg.Focus()
+                                   dg.CurrentCell = row.Cells(intCol)
+                                   row.Selected = True
+                               End Sub)
+    End Sub
+
     ''' <summary>Answers the input box the program shows next with this text.</summary>
     Public Sub subAnswerInputBox(ByVal strAnswer As String)
         Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
@@ -423,7 +433,7 @@ Public Class AdminTests
     <Fact>
     Public Sub Workgroups_UserRights()
         Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
-        subOnForm(fr, Sub() fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Sales").Cells(0))
+        subSelectRow(fr.dgWorkgroups, "Sales")
         subOnForm(fr, Sub() fr.lstUsers.SelectedItem = "Ann Lee")
         subClick(fr, "btAdd")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2 AND PermissionType=0")
@@ -450,9 +460,8 @@ Public Class AdminTests
     Public Sub Workgroups_Rename()
         Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
         For Each strNames As String() In {New String() {"Legal", "Law"}, New String() {"Law", "Sales"}, New String() {"Law", "Legal"}}
+            subSelectRow(fr.dgWorkgroups, strNames(0))
             subOnForm(fr, Sub()
-                              fr.dgWorkgroups.Focus()
-                              fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = strNames(0)).Cells(0)
                               fr.dgWorkgroups.BeginEdit(True)
                               fr.dgWorkgroups.EditingControl.Text = strNames(1)
                               fr.dgWorkgroups.NotifyCurrentCellDirty(True)
@@ -472,7 +481,7 @@ Public Class AdminTests
     Public Sub Workgroups_Delete()
         subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('7', 4, 0)")
         Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
-        subOnForm(fr, Sub() fr.dgWorkgroups.CurrentCell = fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Archive").Cells(0))
+        subSelectRow(fr.dgWorkgroups, "Archive")
         subClick(fr, "btDelete")
         Assert.Equal("Remove users with permissions", fnAnswerMessageBox())
         subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)

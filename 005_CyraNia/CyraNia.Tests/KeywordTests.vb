@@ -55,16 +55,6 @@ Public Class KeywordTests
         strOtherMessages.Clear()
     End Sub
 
-    ''' <summary>Selects the grid's row whose cell of that column holds the text, as a click does.</summary>
-    Private Sub subSelectRow(ByVal dg As DataGridView, ByVal strText As String, Optional ByVal intCol As Integer = 0)
-        subOnForm(dg.FindForm, Sub()
-                                   Dim row As DataGridViewRow = dg.Rows.Cast(Of DataGridViewRow).First(Function(r) Convert.ToString(r.Cells(intCol).Value) = strText)
-                                   dg.Focus()
-                                   dg.CurrentCell = row.Cells(intCol)
-                                   row.Selected = True
-                               End Sub)
-    End Sub
-
     Private Sub subCloseForm(ByVal f As Form)
         subClick(f, "btClose")
         subWaitClosed(f)

@@ -64,11 +64,6 @@ Public Class LibraryTests
         Return strFolder
     End Function
 
-    ''' <summary>Makes the library grid's row of this description the current one, as a click does.</summary>
-    Private Sub subSelectLibrary(ByVal fr As CyraNia.frDocLib, ByVal strName As String)
-        subOnForm(fr, Sub() fr.dgDocLibs.CurrentCell = fr.dgDocLibs.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = strName).Cells(0))
-    End Sub
-
     ''' <summary>
     ''' A new library with its folder (chosen in the folder dialog), a user's permission to it, and
     ''' on close the administrator's row and the first library's folder as SharedLibPath.
@@ -114,9 +109,9 @@ Public Class LibraryTests
     <Fact>
     Public Sub DocLib_DeleteOnlyUnused()
         Dim fr As CyraNia.frDocLib = fnOpen(Of CyraNia.frDocLib)(fx.frMain, "tsDocLibraries")
-        subSelectLibrary(fr, "Archive")
+        subSelectRow(fr.dgDocLibs, "Archive")
         Assert.False(fr.btDelete.Enabled)
-        subSelectLibrary(fr, "Spare")
+        subSelectRow(fr.dgDocLibs, "Spare")
         Assert.True(fr.btDelete.Enabled)
         subClick(fr, "btDelete")
         fnAnswerMessageBox("Yes")
