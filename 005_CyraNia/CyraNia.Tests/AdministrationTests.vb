@@ -21,7 +21,6 @@ Public Class AdministrationFixture
         strDb = fnLinkNewDatabase()
         Directory.CreateDirectory(strLib)
         subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0 WHERE LibCode='Lib1'", strLib)
-        subExec(strDb, "INSERT INTO tbCaptions(ID, english) VALUES (1, 'In letters'), (2, 'Out letters'), (3, 'Internal documents')")
         subExec(strDb, "INSERT INTO tbDocKeywordList(Keyword) VALUES ('Invoice')")
         subExec(strDb, "INSERT INTO employees (ID,Fname,Lname,section,position,UserName,SecurityLevel) VALUES ('0001','Dana','Writer',1,-1,'dana',3)")
         subExec(strDb, "UPDATE employees SET ActivateAudit=-1, AuditPeriod=3 WHERE ID='0000'")

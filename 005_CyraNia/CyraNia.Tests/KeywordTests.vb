@@ -24,7 +24,6 @@ Public Class KeywordFixture
         Directory.CreateDirectory(strLib)
         subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0 WHERE LibCode='Lib1'", strLib)
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
-        subExec(strDb, "INSERT INTO tbCaptions(ID, english) VALUES (188, 'All'), (336, 'None')")
         subExec(strDb, "INSERT INTO tbDocKeywordsCategories(CategoryName) VALUES ('Office')")
         subExec(strDb, "INSERT INTO tbDocKeywordList(Keyword) VALUES ('Invoice'), ('Tax')")
         subExec(strDb, "INSERT INTO [in letters](subject, section, CodeType) VALUES ('keywords', 1, 1)")

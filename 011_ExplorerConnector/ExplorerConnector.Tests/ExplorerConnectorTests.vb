@@ -23,10 +23,6 @@ Public Class ConnectorDatabase
         subExec(strDb, "INSERT INTO tbSharedFolders(SectionID, FileID, PermissionType) SELECT 1, FileID, -1 FROM files WHERE FileCategoryID='Projects'")
         subExec(strDb, "INSERT INTO tbDocKeywordsCategories(CategoryName) VALUES ('Finance')")
         subExec(strDb, "INSERT INTO tbDocKeywordList(Keyword, KeywordCategory) SELECT 'Tax', CategoryID FROM tbDocKeywordsCategories")
-        ' The keyword categories' list names its two own entries by captions 2 and 53, which come
-        ' from Locales.mdb (not readable here); blank, both would be one name.
-        subExec(strDb, "INSERT INTO tbCaptionConnectors(ID, english) VALUES (2, 'My keywords')")
-        subExec(strDb, "INSERT INTO tbCaptionConnectors(ID, english) VALUES (53, 'All categories')")
         subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('0001', 1, -1)")
         subExec(strDb, "UPDATE employees SET AddKeywordsToSubject=-1 WHERE ID='0000'")
         subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, PW, SecurityLevel) VALUES ('0001', 'Dana', 'Levi', 1, -1, 'dana', '', 2)")

@@ -37,6 +37,9 @@ Public Class frInitializeTests
             Assert.False(IsDBNull(Scalar(Db(name), "SELECT OBJECT_ID(@p0)", table)), table)
         Next
         Assert.Equal("14021", Scalar(Db(name), "SELECT grade FROM employees WHERE ID='0000'"))
+        ' the captions of Locales.mdb, whose English stands in the languages it leaves empty
+        Assert.Equal("In letters", Scalar(Db(name), "SELECT hebrew FROM tbCaptions WHERE ID=1"))
+        Assert.Equal("My keywords", Scalar(Db(name), "SELECT english FROM tbCaptionConnectors WHERE ID=2"))
     End Sub
 
     <Fact>

@@ -39,7 +39,6 @@ Public MustInherit Class AddInFixture
         For Each strKeyword As String In {"Tax", "Audit"}
             subExec(strDb, "INSERT INTO tbDocKeywordList (Keyword, KeywordCategory) SELECT @p0, CategoryID FROM tbDocKeywordsCategories", strKeyword)
         Next
-        subExec(strDb, "INSERT INTO tbCaptionConnectors (ID, english) VALUES (2, 'My keywords'), (53, 'All keywords')")
         Dim started As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 frApplication = New Control

@@ -25,8 +25,7 @@ Public Class HostFixture
         subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0", strLib)
         SaveSetting("cyrania14", "Locations", "SharedLibPath", strLib)
         SaveSetting("cyrania14", "Office", "OutlookFolder", Path.Combine(strFiles, "Outlook"))
-        ' A writer with an e-mail address, two folders shared with the admin's workgroup, a keyword,
-        ' and the captions of the two keyword pseudo-categories and of the default care-of.
+        ' A writer with an e-mail address, two folders shared with the admin's workgroup, a keyword.
         subExec(strDb, "INSERT INTO employees (ID, Fname, Lname, section, position, Email, UserName, SecurityLevel) VALUES ('0101', 'Dana', 'Levi', 1, -1, 'dana@example.com', 'dana', '2')")
         For Each strFolder As String In {"General / Contracts", "General / Offers"}
             subExec(strDb, "INSERT INTO files (FileName, FileDescription, FileCategoryID, SectionID, Active) VALUES (@p0, '', 'General', 1, -1)", strFolder)
@@ -34,7 +33,6 @@ Public Class HostFixture
         Next
         subExec(strDb, "INSERT INTO tbDocKeywordsCategories (CategoryName) VALUES ('Tax')")
         subExec(strDb, "INSERT INTO tbDocKeywordList (Keyword, KeywordCategory) SELECT 'Invoice', CategoryID FROM tbDocKeywordsCategories")
-        subExec(strDb, "INSERT INTO tbCaptionConnectors (ID, english) VALUES (2, 'My keywords'), (53, 'All keywords'), (70, 'Everyone')")
         t = fnStartProgram(GetType(frOutlook).Assembly)
         frHost = fnWaitForForm(Of frOutlook)()
     End Sub
