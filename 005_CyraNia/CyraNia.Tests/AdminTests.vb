@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -270,6 +271,10 @@ Public Class AdminTests
     Public Sub CabinetsAndFolders_ShareWithWorkgroups()
         Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Contracts", "Leases")
         subSelectNode(fr, fr.tvFolders, "Contracts / Leases")
+        ' Shown over the panel behind them, where a click reaches them.
+        For Each ctl As Control In New Control() {fr.cmbSection, fr.tvSections}
+            subWaitUntil(Function() fnClickReaches(fr, ctl), ctl.Name & " reached by a click")
+        Next
         Dim intID As Integer = fnCount(strDb, "SELECT FileID FROM files WHERE FileName='Contracts / Leases'")
         subOnForm(fr, Sub() fr.cmbSection.Text = "Sales")
         Assert.Equal(2, fnCount(strDb, "SELECT SectionID FROM files WHERE FileID=@p0", intID))
@@ -282,6 +287,37 @@ Public Class AdminTests
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbSharedFolders WHERE FileID=@p0 AND SectionID=2", intID))
         subCloseWithSecurityUpdate(fr)
     End Sub
+
+    <DllImport("libX11")>
+    Private Shared Function XOpenDisplay(ByVal strName As IntPtr) As IntPtr
+    End Function
+
+    <DllImport("libX11")>
+    Private Shared Function XTranslateCoordinates(ByVal display As IntPtr, ByVal src As IntPtr, ByVal dest As IntPtr, ByVal x As Integer, ByVal y As Integer, ByRef destX As Integer, ByRef destY As Integer, ByRef child As IntPtr) As Integer
+    End Function
+
+    <DllImport("libX11")>
+    Private Shared Function XCloseDisplay(ByVal display As IntPtr) As Integer
+    End Function
+
+    <DllImport("libX11")>
+    Private Shared Function XQueryTree(ByVal display As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef children As IntPtr, ByRef n As Integer) As Integer
+    End Function
+
+    ''' <summary>Whether a click at the middle of the control reaches it: its window is the X server's topmost there.</summary>
+    Private Function fnClickReaches(ByVal f As Form, ByVal ctl As Control) As Boolean
+        Dim hForm, hCtl, hWhole, root, children, hTop As IntPtr, n, x, y As Integer
+        subOnForm(f, Sub()
+                         hForm = f.Handle
+                         hCtl = ctl.Handle
+                     End Sub)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        ' Mono's control window sits in a window of its own, a child of the form's.
+        XQueryTree(display, hCtl, root, hWhole, children, n)
+        XTranslateCoordinates(display, hForm, hForm, ctl.Left + ctl.Width \ 2, ctl.Top + ctl.Height \ 2, x, y, hTop)
+        XCloseDisplay(display)
+        Return hTop = hWhole
+    End Function
 
     <Fact>
     Public Sub CabinetsAndFolders_Delete()
@@ -344,6 +380,13 @@ Public Class AdminTests
                           End Sub)
         subClick(frPerm, "btAdd")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID=@p0 AND SectionID=3 AND PermissionType=0", strID)
+        ' Listed by name, made read-write (a click into the check box), then removed.
+        subWaitUntil(Function() CStr(frPerm.dgWrgrp.Rows(0).Cells(0).Value) = "Legal", "Legal among the user's workgroups")
+        subOnForm(frPerm, Sub() frPerm.dgWrgrp.CurrentCell = frPerm.dgWrgrp.Rows(0).Cells(1))
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID=@p0 AND SectionID=3 AND PermissionType=-1", strID)
+        subOnForm(frPerm, Sub() frPerm.dgWrgrp.Rows(0).Selected = True)
+        subClick(frPerm, "btRemove")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID=@p0", strID)
         subClick(frPerm, "btClose")
         subWaitClosed(frPerm)
         subCloseWithSecurityUpdate(fr)
@@ -507,6 +550,25 @@ Public Class AdminTests
         subClick(frReport, "btClose")
         subWaitClosed(frReport)
         subCloseWithSecurityUpdate(fr)
+    End Sub
+
+End Class
+
+''' <summary>A user's own start of CyraNia, apart from the administrator's of the tests above.</summary>
+Public Class UserLogInTests
+
+    ''' <summary>A user whose workgroup has no folder yet logs in: the main window's title names the user and the workgroup.</summary>
+    <Fact>
+    Public Sub UserOfAWorkgroupWithoutFolders()
+        Dim strDb As String = fnLinkNewDatabase()
+        subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (2, 'Sales')")
+        subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel, PW) VALUES ('0001', 'Dana', 'Writer', 2, -1, 'dana', 3, @p0)", CyraNia.modSecurity.Hash("Dana-14"))
+        Dim t As Thread = fnStartProgram(GetType(CyraNia.frCyraNiaMain).Assembly)
+        subActivateLater()
+        subLogIn("Dana-14", strDb, "0001")
+        Dim frMain As Form = fnWaitFor(Function(f) TypeOf f Is CyraNia.frCyraNiaMain AndAlso f.Text.Contains("Dana") AndAlso f.Text.EndsWith("Sales"), "The main window with the user's name")
+        Assert.Empty(strOtherMessages)
+        subClose(frMain, t)
     End Sub
 
 End Class

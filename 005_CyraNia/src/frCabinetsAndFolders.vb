@@ -663,6 +663,9 @@ Public Class frCabinetsAndFolders
 
                 cmbSection.Show()
                 tvSections.Show()
+                ' On top: Mono leaves them under PanelSharedFolders, where a click can't reach them.
+                cmbSection.BringToFront()
+                tvSections.BringToFront()
                 lblSharedFolders.Show()
                 lblWorkgroup.Show()
 

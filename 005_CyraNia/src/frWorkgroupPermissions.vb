@@ -38,7 +38,6 @@ Partial Public Class frWorkgroupPermissions
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
                 Call subGetPermissionData()
-                .DataSource = bindingSource1
 
                 Dim textcolumn As New DataGridViewTextBoxColumn
 
@@ -52,6 +51,9 @@ Partial Public Class frWorkgroupPermissions
                 ' so this column order must be kept.
                 .Columns(0).DataPropertyName = "SectionDescription"
                 .Columns(1).DataPropertyName = "PermissionType"
+                ' Bound once the columns are named: Mono maps each column to its field only when the
+                ' grid is bound.
+                .DataSource = bindingSource1
 
                 checkcolumn.HeaderText = arCaptions(105)
                 checkcolumn.Width = 50

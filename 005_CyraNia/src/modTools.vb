@@ -555,7 +555,8 @@ Module modTools
         SSID = object2.SectionID
         If UpdateString = "NA" Or IsNothing(UpdateString) Or IsNothing(FolderName) Or SSID = 0 Then
             'Folder is missing or invalid, so take any active one of the same section
-            UpdateString = fnLookup("FileID", "[files]", "SectionID=" & SectionID & " AND Active=-1")
+            ' (none yet: 0, the folder the cards read when the setting is missing)
+            UpdateString = If(fnLookup("FileID", "[files]", "SectionID=" & SectionID & " AND Active=-1"), "0")
             Return UpdateString
         Else
             Return UpdateString
