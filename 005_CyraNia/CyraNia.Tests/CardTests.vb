@@ -27,7 +27,7 @@ Public Class CardFixture
         subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0 WHERE LibCode='Lib1'", strLib1)
         subExec(strDb, "INSERT INTO DocLib (LibCode,LibDescription,DocumentPath) VALUES ('Lib2','Library 2',@p0)", strLib2)
         subExec(strDb, "INSERT INTO tbDocLibPermissions (LibCode,UserID) VALUES ('Lib2','0000')")
-        subExec(strDb, "UPDATE employees SET section=1, AutoRefOut=-1, AutoRefInt=0, SuffixOut='Fin' WHERE ID='0000'")
+        subExec(strDb, "UPDATE employees SET section=1, AutoRefOut=-1, SuffixOut='Fin' WHERE ID='0000'")
         subExec(strDb, "INSERT INTO employees (ID,Fname,Lname,section,position,SecurityLevel,UserName,PW,Email) VALUES ('0001','Dana','Writer',1,-1,3,'dana','','dana@example.org')")
         For Each strFolder As String In {"General / Letters", "General / Contracts"}
             subExec(strDb, "INSERT INTO files (FileName,FileDescription,FileCategoryID,SectionID,Active) VALUES (@p0,'','General',1,-1)", strFolder)
@@ -191,6 +191,19 @@ Public Class CardTests
     End Sub
 
     <Fact>
+    Public Sub TheCostDataPanelOpensBesideEachInternalDocument()
+        For Each strSubject As String In {"Heating", "Lighting"}
+            Dim f As frInternalDoc = fnOpen(Of frInternalDoc)("btInternalDoc")
+            Dim tal As frTALVENOR = fnWaitForForm(Of frTALVENOR)()
+            Dim intID As Integer = fnNewCard(f, strSubject)
+            subOnForm(tal, Sub() Assert.Equal(CStr(intID), tal.txtCardID.Text))
+            ' The panel closes with its card, and the next card opens its own.
+            subCloseCard(f)
+            subWaitClosed(tal)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ACardOpensByItsIDWithItsDocumentPanel()
         Dim intID As Integer
         Dim f As frOutletter = fnNewOutLetter("Quote for windows", intID)
@@ -226,6 +239,20 @@ Public Class CardTests
         Assert.Equal("General / Contracts|General / Contracts / " & intID & " / Fin",
             fnRow("SELECT project+'|'+[file] FROM [out letters] WHERE id=@p0", intID))
         Assert.Equal("General / Letters", fnRow("SELECT f.FileName FROM tbDocFolders d INNER JOIN files f ON f.FileID=d.FolderID WHERE d.DocType=2 AND d.DocID=@p0", intID))
+        subCloseCard(f)
+    End Sub
+
+    <Fact>
+    Public Sub FoldersOfAnInternalDocumentWithoutAutomaticReferenceLeaveItEmpty()
+        Dim f As frInternalDoc = fnOpen(Of frInternalDoc)("btInternalDoc")
+        Dim intID As Integer = fnNewCard(f, "Budget")
+        Dim fs As frFoldersSelect = fnClickFor(Of frFoldersSelect)(f, "btFolders")
+        subOnForm(fs, Sub() fs.tvFolders.SelectedNode = fs.tvFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.FullPath = "General / Contracts"))
+        subClick(fs, "btAddToMain")
+        subClick(fs, "btClose")
+        subWaitClosed(fs)
+
+        Assert.Equal("General / Contracts|", fnRow("SELECT project+'|'+[file] FROM [out letters nail] WHERE id=@p0", intID))
         subCloseCard(f)
     End Sub
 

@@ -43,6 +43,8 @@ Public Class SearchFixture
                                   modFolders.fnAddNewFolder("Archive", strFolder, "", 1, -1, modPublic.connStr)
                               Next
                               modFolders.fnAddNewFolder("Archive", "Archive / Projects", "", 2, -1, modPublic.connStr)
+                              ' The cabinets screen reads the cabinets again once a cabinet's description is entered.
+                              modCreateCollections.fnCreateCabinetCollection("")
                           End Sub)
         subNewCard(1, "Tax return 2024", "Archive / Tax", "Revenue Office")
         subNewCard(2, "Tax appeal", "Archive / Tax")
@@ -246,6 +248,13 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub ACabinetShowsItsDescription()
+        Dim frSearch As frFoldersSearch = fnSearch("")
+        subOnForm(frSearch, Sub() Assert.Equal("Archive  -  Archive cabinet", frSearch.lblFolderFullPath.Text))
+        subEnd(frSearch)
+    End Sub
+
+    <Fact>
     Public Sub ACardOfEachTypeOpensFromTheResults()
         Dim frSearch As frFoldersSearch = fnSearch("Tax")
         For Each strSubject As String In {"Tax return 2024", "Tax appeal", "Tax memo"}
@@ -392,6 +401,21 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub ACopiedOutLetterKeepsItsAddresseesAddresses()
+        fx.subNewCard(2, "Notice to tenants", "Archive / Bills")
+        subExec(fx.strDb, "INSERT INTO addressee (LetterID, addressee, email, FullAddress) VALUES (@p0, 'Tenant Board', '', '7 Market Street')", fx.dicCards("Notice to tenants").Item1)
+        Dim frSearch As frFoldersSearch = fnSearch("Bills", "Notice to tenants")
+        Dim frMove As frMoveFiles = fnMoveFiles(frSearch, "Bills / Paid")
+        subClick(frMove, "btCopy")
+        fnAnswerMessageBox("Yes")
+        Assert.StartsWith("1 ", fnAnswerMessageBox())
+        Assert.Equal("Tenant Board|7 Market Street", fnScalar(fx.strDb, "SELECT a.addressee+'|'+a.FullAddress FROM addressee a JOIN [out letters] o ON o.id=a.LetterID WHERE o.reference='Notice to tenants' AND o.project='Archive / Bills / Paid'"))
+        subClick(frMove, "btCancel")
+        subWaitClosed(frMove)
+        subEnd(frSearch)
+    End Sub
+
+    <Fact>
     Public Sub SelectedCardsMoveToAnotherLibraryAndWorkgroup()
         fx.subNewCard(2, "Permit", "Archive / Bills")
         Dim intID As Integer = fx.dicCards("Permit").Item1
@@ -428,8 +452,16 @@ Public Class SearchTests
     <Fact>
     Public Sub SelectedCardsAreDeletedWithTheirDocuments()
         fx.subNewCard(1, "Old notice", "Archive / Bills", "Council")
+        fx.subNewCard(4, "Old memo", "Archive / Bills")
         Dim intID As Integer = fx.dicCards("Old notice").Item1
-        Dim frSearch As frFoldersSearch = fnSearch("Bills", "Old notice")
+        Dim intMemo As Integer = fx.dicCards("Old memo").Item1
+        Dim frSearch As frFoldersSearch = fnSearch("Bills")
+        ' Chosen from the lower row up, as the user clicks them.
+        subOnForm(frSearch, Sub()
+                                For Each r As DataGridViewRow In frSearch.dgView.Rows.Cast(Of DataGridViewRow).Reverse()
+                                    r.Selected = {"Old notice", "Old memo"}.Contains(CStr(r.Cells(3).Value))
+                                Next
+                            End Sub)
         Dim frMove As frMoveFiles = fnMoveFiles(frSearch, "")
         subOnForm(frMove, Sub() frMove.TabControl.SelectedTab = frMove.TabPage3)
         subClick(frMove, "btDelete")
@@ -437,8 +469,10 @@ Public Class SearchTests
         fnAnswerMessageBox("Yes")
         fnAnswerMessageBox()
         Assert.Equal(0, CInt(fnScalar(fx.strDb, "SELECT COUNT(*) FROM [in letters] WHERE id=@p0", intID)))
+        Assert.Equal(0, CInt(fnScalar(fx.strDb, "SELECT COUNT(*) FROM [out letters nail] WHERE id=@p0", intMemo)))
         Assert.False(File.Exists(Path.Combine(fx.strLib, intID & "RR.txt")))
-        Assert.DoesNotContain("Old notice", fnSubjects(frSearch))
+        Assert.False(File.Exists(Path.Combine(fx.strLib, intMemo & "M.txt")))
+        Assert.Empty(fnSubjects(frSearch).Intersect({"Old notice", "Old memo"}))
         subClick(frMove, "btCancel")
         subWaitClosed(frMove)
         subEnd(frSearch)

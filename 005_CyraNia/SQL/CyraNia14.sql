@@ -106,7 +106,6 @@ CREATE TABLE [dbo].[addressee] (
     [addressee] [nvarchar](255) NULL,
     [FullAddress] [nvarchar](1000) NULL,
     [email] [nvarchar](255) NULL,
-    [address] [nvarchar](1000) NULL,
     CONSTRAINT [PK_addressee] PRIMARY KEY CLUSTERED ([id] ASC)
 )
 GO
@@ -169,7 +168,8 @@ CREATE TABLE [dbo].[GroupList] (
 GO
 
 -- Users. ID '0000' is the administrator; its grade holds the schema version.
--- UserName and PW are here for the admin row; the upgrade adds SecurityLevel and the preferences.
+-- UserName and PW are here for the admin row, and so are the preferences that the upgrade adds without
+-- filling the rows it finds (the admin row takes their defaults); the upgrade adds SecurityLevel and the rest.
 CREATE TABLE [dbo].[employees] (
     [ID] [nvarchar](50) NOT NULL,
     [Fname] [nvarchar](50) NULL,
@@ -184,6 +184,14 @@ CREATE TABLE [dbo].[employees] (
     [PW] [nvarchar](50) NULL DEFAULT '',
     [KeywordRequired] [int] NULL DEFAULT 0,
     [AddKeywordsToSubject] [int] NULL DEFAULT 0,
+    [AutoRefInt] [int] NULL DEFAULT 0,
+    [AutoRefOut] [int] NULL DEFAULT 0,
+    [ExcelWarning] [int] NULL DEFAULT 0,
+    [AutoCardshow] [int] NULL DEFAULT 0,
+    [SuffixOut] [nvarchar](50) NULL DEFAULT '',
+    [SuffixInt] [nvarchar](50) NULL DEFAULT '',
+    [OutlookContacts] [nvarchar](300) NULL DEFAULT '',
+    [RowAutoSize] [int] NULL DEFAULT 0,
     CONSTRAINT [PK_employees] PRIMARY KEY CLUSTERED ([ID] ASC)
 )
 GO

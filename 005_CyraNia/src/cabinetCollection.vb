@@ -31,7 +31,7 @@ Public Class cabinetCollection
 
     Default Public Overloads ReadOnly Property CabinetName(ByVal S As String) As Cabinets
         Get
-            Dim obj As Object = objHT(S)
+            Dim obj As Object = objHT(S.ToLower)
             If obj Is Nothing Then
                 Return Nothing
             Else

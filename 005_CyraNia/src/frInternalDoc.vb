@@ -113,6 +113,9 @@ Public Class frInternalDoc
             e.Cancel = True
             Exit Sub
         End If
+        ' The cost-data panel closes with its card, so the next card opens it again (Mono keeps an
+        ' owned form open, but unseen, once its owner has closed).
+        If fnIsFormOpen("frTALVENOR") = True Then frTALVENOR.Close()
     End Sub
     Private Sub frInternalDoc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try

@@ -150,9 +150,9 @@ Public Class frMoveFiles
                         strLetterSerial = CStr(row.Cells(6).Value)
                         subDeleteDocs(intLetterID, intCnt, strLetterSerial, False)
                         subDeleteCard(intLetterID, intCnt)
-                        ' Drops the deleted record from the search results, so the search window
-                        ' no longer lists it.
-                        frFoldersSearch.dgView.Rows.Remove(row)
+                        ' Drops the deleted record from the search results' view, which takes its
+                        ' row off the grid, so the search window no longer lists it.
+                        CType(row.DataBoundItem, DataRowView).Delete()
                         i = i + 1
                     Next
                 End If
@@ -394,8 +394,8 @@ Public Class frMoveFiles
                             If cnt = 2 Then
                                 ' Addressee rows are copied only for type 2 records, matched on
                                 ' LetterID.
-                                strSQL = "INSERT INTO [addressee] (addressee, LetterID, address, email) " _
-                            & "(SELECT addressee," & lID & " AS LetterID, address, email FROM  addressee AS addressee_1 WHERE (addressee_1.LetterID =" _
+                                strSQL = "INSERT INTO [addressee] (addressee, LetterID, FullAddress, email) " _
+                            & "(SELECT addressee," & lID & " AS LetterID, FullAddress, email FROM  addressee AS addressee_1 WHERE (addressee_1.LetterID =" _
                             & IDF & "))"
                                 dbCMD = New SqlClient.SqlCommand(strSQL, dbCon)
                                 dbCMD.ExecuteNonQuery()
