@@ -458,8 +458,9 @@ Public Class SearchTests
         Dim frSearch As frFoldersSearch = fnSearch("Bills")
         ' Chosen from the lower row up, as the user clicks them.
         subOnForm(frSearch, Sub()
+                                frSearch.dgView.ClearSelection()
                                 For Each r As DataGridViewRow In frSearch.dgView.Rows.Cast(Of DataGridViewRow).Reverse()
-                                    r.Selected = {"Old notice", "Old memo"}.Contains(CStr(r.Cells(3).Value))
+                                    If {"Old notice", "Old memo"}.Contains(CStr(r.Cells(3).Value)) Then r.Selected = True
                                 Next
                             End Sub)
         Dim frMove As frMoveFiles = fnMoveFiles(frSearch, "")
