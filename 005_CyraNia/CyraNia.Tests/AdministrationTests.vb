@@ -174,6 +174,15 @@ Public Class AdministrationTests
         subWaitClosed(fr)
     End Sub
 
+    ''' <summary>Closing the import form enables the main window again.</summary>
+    <Fact>
+    Public Sub Import_CloseEnablesTheMainWindow()
+        Dim fr As CyraNia.frImport = fnOpen(Of CyraNia.frImport)(fx.fnMain(), "tsImport")
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        subWaitUntil(Function() fx.frMain.Enabled, "The main window enabled")
+    End Sub
+
     ''' <summary>
     ''' The security update that closing the cabinets runs (Corporate): the permissions of the
     ''' cards are made again from the workgroups' permissions, stale ones removed.

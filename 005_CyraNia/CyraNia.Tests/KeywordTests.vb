@@ -104,6 +104,18 @@ Public Class KeywordTests
         subCloseForm(fr)
     End Sub
 
+    ''' <summary>A word of the thesaurus typed in again is refused.</summary>
+    <Fact>
+    Public Sub SimilarWords_DuplicateWordIsRefused()
+        subExec(fx.strDb, "INSERT INTO KeyWords(Keyword) VALUES ('contract')")
+        Dim fr As CyraNia.frSimilarWords = fnOpen(Of CyraNia.frSimilarWords)(fx.frMain, "tsSimilarWords")
+        subClick(fr, "btNewWord")
+        subAnswerInputBox("contract")
+        Assert.Equal("No Message Found - ID=20", fnAnswerMessageBox())
+        Assert.Equal(1, fnCount(fx.strDb, "SELECT COUNT(*) FROM KeyWords WHERE Keyword='contract'"))
+        subCloseForm(fr)
+    End Sub
+
     ''' <summary>A classification of a workgroup, shown with its section and moved to another.</summary>
     <Fact>
     Public Sub Classifications_NewWithItsSection()

@@ -171,12 +171,14 @@ Public Class frDocTemplateCategories
     Private Sub dgLibraries_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles _
         dgLibraries.CellEndEdit
         'update DB
-        If IsDBNull(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value) Then
+        ' An empty cell is DBNull, or Nothing in Mono's new row.
+        If Convert.ToString(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value) = "" Then
             dgLibraries.EndEdit()
             ' Clearing a new row drops it, and clearing an existing row restores the old name
             ' instead of saving an empty one.
             If LibID = 0 Then
-                dgLibraries.Rows.RemoveAt(e.RowIndex)
+                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
+                Me.BeginInvoke(New MethodInvoker(Sub() dgLibraries.Rows.RemoveAt(e.RowIndex)))
             Else
                 dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value = strOldValue
             End If

@@ -7,7 +7,9 @@ Public Class frImport
         'save form instance position
         subSavePosition(Me)
 
-        'close current form
+        'close current form: closed before it is disposed, which ends ShowDialog and enables the
+        ' main window again (Mono leaves it disabled after a Dispose alone)
+        Me.Close()
         Me.Dispose()
     End Sub
 

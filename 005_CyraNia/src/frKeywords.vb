@@ -335,10 +335,12 @@ Public Class frKeywords
 
 	Private Sub dgCategories_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgCategories.CellEndEdit
 		' If value empty (meaning the user delete the existing value -> Cancel the delete function as no delete allowed and restore old value
-		If IsDBNull(dgCategories.Rows(e.RowIndex).Cells(0).Value) Then
+		' An empty cell is DBNull, or Nothing in Mono's new row.
+		If Convert.ToString(dgCategories.Rows(e.RowIndex).Cells(0).Value) = "" Then
 			dgCategories.CancelEdit()
 			If strOldValue = "NA" Then
-				dgCategories.Rows.RemoveAt(e.RowIndex)
+				' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
+				Me.BeginInvoke(New MethodInvoker(Sub() dgCategories.Rows.RemoveAt(e.RowIndex)))
 			Else
 				dgCategories.Rows(e.RowIndex).Cells(0).Value = strOldValue
 			End If
@@ -363,7 +365,8 @@ Public Class frKeywords
 				fnMessageBox(fnGetMsg(41), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 				dgCategories.CancelEdit()
 				If strOldValue = "NA" Then
-					dgCategories.Rows.RemoveAt(e.RowIndex)
+					' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
+					Me.BeginInvoke(New MethodInvoker(Sub() dgCategories.Rows.RemoveAt(e.RowIndex)))
 				Else
 					dgCategories.Rows(e.RowIndex).Cells(0).Value = strOldValue
 				End If

@@ -103,9 +103,9 @@ Public Class frSimilarWords
         ' Apostrophes are removed because the next line builds its criteria by concatenating text.
         ' The stored word is also saved without them.
         TmpWord = Replace(TmpWord, "'", "")
-        ' Any result other than "NA" counts as an existing keyword. A cancelled InputBox gives "",
-        ' which still goes through this lookup and is then skipped below.
-        If fnLookup(TmpWord, "Keywords", "Keyword='" & TmpWord & "'") <> "NA" Then
+        ' A word found counts as an existing keyword. A cancelled InputBox gives "", which still
+        ' goes through this lookup and is then skipped below.
+        If fnLookup("Keyword", "Keywords", "Keyword='" & TmpWord & "'") <> "" Then
             fnMessageBox(fnGetMsg(20), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
