@@ -173,6 +173,35 @@ Public Class LibraryTests
         Assert.Empty(strOtherMessages)
     End Sub
 
+    ''' <summary>
+    ''' An import after the group buttons saves the shown contact as itself: the contact whose ID is
+    ''' the group's keeps its own fields.
+    ''' </summary>
+    <Fact>
+    Public Sub Contacts_ImportAfterAGroupKeepsTheOtherContacts()
+        subExec(fx.strDb, "SET IDENTITY_INSERT AddressBook ON INSERT INTO AddressBook(ID, [name], telephone, section, OutlookContact) VALUES (900, 'Alice Stone', '03-9000000', 1, '0'), (901, 'Ben Gold', '03-9010000', 1, '0') SET IDENTITY_INSERT AddressBook OFF")
+        subExec(fx.strDb, "SET IDENTITY_INSERT DistributionGroup ON INSERT INTO DistributionGroup(GroupID, [Distribution Group], [section]) VALUES (900, 'Family', 1) SET IDENTITY_INSERT DistributionGroup OFF")
+        Dim fr As CyraNia.frContacts = fnOpen(Of CyraNia.frContacts)(fx.frMain, "tsContacts")
+        subOnForm(fr, Sub()
+                          fr.TabControl.SelectedTab = fr.TabPage2
+                          fr.lbGroups.SelectedItem = fr.lbGroups.Items.Cast(Of Object).First(Function(o) o.ToString = "Family")
+                          fr.lbContactsGroups.SelectedItem = fr.lbContactsGroups.Items.Cast(Of Object).First(Function(o) o.ToString = "Ben Gold")
+                      End Sub)
+        subClick(fr, "btAdd")
+        subWaitUntil(Function() fr.lbGroupMembers.Items.Cast(Of Object).Any(Function(o) o.ToString = "Ben Gold"), "Ben added to the group")
+        subOnForm(fr, Sub() fr.TabControl.SelectedTab = fr.TabPage3)
+        subClick(fr, "btUpdateContacts")
+        subOnForm(fr, Sub()
+                          fr.TabControl.SelectedTab = fr.TabPage1
+                          fr.lbContacts.Focus()
+                      End Sub)
+        subClick(fr, "btClose")
+        subWaitClosed(fr)
+        Assert.Equal("Alice Stone", fnScalar(fx.strDb, "SELECT [name] FROM AddressBook WHERE ID=900"))
+        Assert.Equal("03-9000000", fnScalar(fx.strDb, "SELECT telephone FROM AddressBook WHERE ID=900"))
+        Assert.Equal("03-9010000", fnScalar(fx.strDb, "SELECT telephone FROM AddressBook WHERE ID=901"))
+    End Sub
+
     ''' <summary>Outlook's contacts folder picked and imported, with the mobile numbers, then imported again.</summary>
     <Fact>
     Public Sub Contacts_ImportFromOutlook()

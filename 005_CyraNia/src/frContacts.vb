@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class frContacts
     ''' <summary>
-    ''' The list item most recently read from one of the list boxes.
+    ''' The contact list's item most recently read (the group subs read their items into their own).
     ''' </summary>
     Dim mList As MyList
     ''' <summary>
@@ -109,7 +109,7 @@ Public Class frContacts
     ''' A group must be selected. With SelectedIndex -1 the Items lookup raises.
     ''' </summary>
     Private Sub subPopulateGroupMembers()
-        mList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
+        Dim mList As MyList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
         Dim GroupID As Integer = mList.ItemData
         Dim sSQL As String = "SELECT * FROM AddressBook INNER JOIN  GroupList ON AddressBook.id = GroupList.AddressBookID " &
             " WHERE GroupList.GroupID =" & GroupID
@@ -539,7 +539,8 @@ Public Class frContacts
         Dim sSQL As String
         Dim connection As New SqlConnection(connStr)
 
-        mList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
+        Dim ContactID As Integer
+        Dim mList As MyList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
         Dim GroupID As Integer = mList.ItemData
 
         Dim myListMember As MyList
@@ -565,7 +566,8 @@ Public Class frContacts
 
         ' This lookup runs before On Error Resume Next, so with no group selected the click
         ' raises.
-        mList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
+        Dim ContactID As Integer
+        Dim mList As MyList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
         Dim GroupID As Integer = mList.ItemData
         On Error Resume Next
         Dim myListMember As MyList
@@ -595,7 +597,7 @@ Public Class frContacts
 
         Dim i As Integer = lbGroups.SelectedIndex
 
-        mList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
+        Dim mList As MyList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
         Dim GroupID As Integer = mList.ItemData
 
         Dim sSQL As String = "DELETE FROM DistributionGroup WHERE GroupID=" & GroupID
