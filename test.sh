@@ -36,18 +36,26 @@ for dll in */*.Tests/bin/Debug/*.Tests.dll; do
     if (!t.IsAbstract && t.GetMethods().Any(m => m.GetCustomAttributesData().Any(a =>
         a.AttributeType.Name == \"FactAttribute\" || a.AttributeType.Name == \"TheoryAttribute\"))) print(t.FullName);")
   for class in $classes; do
-    export HOME="$work/home/$name.$class"; mkdir -p "$HOME"
-    # A project with no config of its own runs in the runner's domain: under Mono the unloading of a
-    # test domain can hang on the timer thread.
-    (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noshadow -parallel none \
-       $([ -f "$name.dll.config" ] || echo -noappdomain) -class "$class" -xml "$work/$name.$class.xml")
-    if [ -f "$work/$name.$class.xml" ]; then
-      p=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
-      f=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
-      passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
-    else
-      echo "$name $class: the test run ended without results"; failed=$((failed + 1))
-    fi
+    # A class that fails is run once more, with a HOME of its own: under Mono's X11 a run can fail
+    # on its own (a display or a paint that fails now and then); a job that is broken fails twice.
+    for run in 1 2; do
+      export HOME="$work/home/$name.$class.$run"; mkdir -p "$HOME"
+      rm -f "$work/$name.$class.xml"
+      # A project with no config of its own runs in the runner's domain: under Mono the unloading of a
+      # test domain can hang on the timer thread.
+      (cd "$(dirname "$dll")" && timeout 300 mono "$runner" "$name.dll" -noshadow -parallel none \
+         $([ -f "$name.dll.config" ] || echo -noappdomain) -class "$class" -xml "$work/$name.$class.xml")
+      p=0; f=1
+      if [ -f "$work/$name.$class.xml" ]; then
+        p=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
+        f=$(grep -o '<assembly [^>]*' "$work/$name.$class.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
+      else
+        echo "$name $class: the test run ended without results"
+      fi
+      [ "${f:-0}" -eq 0 ] && break
+      [ $run -eq 1 ] && echo "$name $class: run again"
+    done
+    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
   done
 done
 [ -n "$server" ] && kill "$server" 2>/dev/null

@@ -356,7 +356,8 @@ Public Class CardTests
         subWaitClosed(d)
         Dim i As frInLetter = fnWaitForForm(Of frInLetter)()
         Dim intNewID As Integer = CInt(fnScalar(fx.strDb, "SELECT MAX(id) FROM [in letters]"))
-        subOnForm(i, Sub() Assert.Equal(CStr(intNewID), i.txtID.Text))
+        ' The number is put in after the card form shows.
+        subWaitUntil(Function() i.txtID.Text = CStr(intNewID), "The copy's number in its card")
 
         Assert.Equal("Contract copy", fnRow("SELECT subject FROM [in letters] WHERE id=@p0", intNewID))
         Assert.True(File.Exists(Path.Combine(fx.strLib1, intNewID & "RR.pdf")))

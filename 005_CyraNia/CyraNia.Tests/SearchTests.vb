@@ -348,7 +348,7 @@ Public Class SearchTests
         subOnForm(frFavorites, Sub() frFavorites.dgDocsFavorites.Rows(0).Selected = True)
         subClick(frFavorites, "btOpenCardFavorite")
         Dim frCard As frInternalDoc = fnWaitForForm(Of frInternalDoc)()
-        subOnForm(frCard, Sub() Assert.Equal(fx.dicCards("Tax memo").Item1.ToString, frCard.txtID.Text))
+        subWaitUntil(Function() frCard.txtID.Text = fx.dicCards("Tax memo").Item1.ToString, "The card's number in its form")
         subCloseForm(frCard)
         subCloseForm(frFavorites)
         subEnd(frSearch)
