@@ -4,8 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' One linked Corporate database for the administrator's import, security update, activation,
-''' help, About and Exit: a library folder, a keyword, the card types' captions the import form
-''' lists, and an audit row older than the audit period. CyraNia is started (trial, administrator
+''' help, About and Exit: a library folder, a keyword and an audit row older than the audit
+''' period (the captions come with the link). CyraNia is started (trial, administrator
 ''' logged in) when a test needs it, and stays running for the next one until a test ends it.
 ''' </summary>
 Public Class AdministrationFixture

@@ -6,8 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' One linked Corporate database and one started CyraNia for the administrator's keywords,
 ''' similar words, classifications and document templates: a library folder, a second workgroup,
-''' the captions the classifications' workgroup lists add (All, None), a keyword category, and an
-''' in letter with two keywords for the keywords' sync.
+''' a keyword category, and an in letter with two keywords for the keywords' sync (the captions come
+''' with the link).
 ''' </summary>
 Public Class KeywordFixture
     Implements IDisposable

@@ -7,8 +7,8 @@ Imports Xunit
 ''' keeps its forms and settings in module fields, so it is started once, as the application starts
 ''' it). A database linked through DataSource, whose library folder the administrator has set in the
 ''' main program (which records it as the shared library path), with a cabinet of two folders shared
-''' with the admin's workgroup, a keyword category with two words, the captions of the two keyword
-''' pseudo-categories, and the admin's preference that writes a card's keywords into it. The
+''' with the admin's workgroup, a keyword category with two words, and the admin's preference that
+''' writes a card's keywords into it (the captions come with the link). The
 ''' application runs on a thread of its own, where it has started the add-in and loaded its ribbon,
 ''' and where the user's clicks on the ribbon run.
 ''' </summary>
