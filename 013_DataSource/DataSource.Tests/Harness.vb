@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' What the tests share: a database of their own on the SQL Server stand-in, the settings an
 ''' installed CyraNia leaves, the program's own frInitialize, and a timer that answers the modal
-''' dialogs the jobs open (the password box, the file box, message boxes).
+''' dialogs the jobs open (the password box, the file box, message boxes, a question with Yes).
 ''' </summary>
 Public Module Harness
     Public ReadOnly Server As String = If(Environment.GetEnvironmentVariable("CYRANIA_SQLSERVER"), "127.0.0.1,14333")
@@ -101,7 +101,9 @@ Public Module Harness
                 CType(Field(Current.OpenFileDialog, "openSaveButton"), Button).PerformClick()
             Else
                 Messages.Add(CStr(If(Field(f, "msgbox_text"), f.Text)))
-                f.Close()
+                ' a question (Yes/No), which a message box does not let close, is answered Yes
+                Dim yes = If(CType(Field(f, "buttons"), Button()), {}).FirstOrDefault(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = "Yes")
+                If yes IsNot Nothing Then yes.PerformClick() Else f.Close()
             End If
         Next
     End Sub

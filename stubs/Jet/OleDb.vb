@@ -4,7 +4,8 @@
 ' OleDbDataReader, and its OleDb.OleDbCommand and the like, bound here instead of to System.Data.OleDb.
 ' The Access file named by the connection's Data Source is a plain text file: each table starts with a
 ' line "[table]", then a line of its column names and a line a row, the fields separated by tabs; an
-' empty field is NULL. A command runs "SELECT * | column, ... FROM table" on it.
+' empty field is NULL, and a field written as a date (yyyy-MM-dd, with or without HH:mm[:ss]) is a Date,
+' as in Jet's Date/Time columns. A command runs "SELECT * | column, ... FROM table" on it.
 Friend Module OleDb
 
     Public Class OleDbConnection
@@ -87,13 +88,16 @@ Friend Module OleDb
             Return intRow < lstRows.Count
         End Function
 
-        ''' <summary>The field of the current row under this column (NULL for an empty field).</summary>
+        ''' <summary>The field of the current row under this column (NULL for an empty field, a Date for a date).</summary>
         Default Public ReadOnly Property Item(ByVal name As String) As Object
             Get
                 If Not strColumns.Contains(name, StringComparer.OrdinalIgnoreCase) Then Throw New IndexOutOfRangeException(name)
                 Dim i As Integer = Array.FindIndex(lstRows(0), Function(c) String.Equals(c, name, StringComparison.OrdinalIgnoreCase))
                 Dim strRow() As String = lstRows(intRow)
                 If i >= strRow.Length OrElse strRow(i) = "" Then Return DBNull.Value
+                Dim datField As Date
+                If Date.TryParseExact(strRow(i), {"yyyy-MM-dd", "yyyy-MM-dd HH:mm", "yyyy-MM-dd HH:mm:ss"}, Globalization.CultureInfo.InvariantCulture,
+                                      Globalization.DateTimeStyles.None, datField) Then Return datField
                 Return strRow(i)
             End Get
         End Property
