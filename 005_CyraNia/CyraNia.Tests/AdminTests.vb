@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' One CyraNia, started by the administrator on a database of its own, for the administration
 ''' jobs of the main window's Tools menu. An audit row older than the audit period is there before
-''' the start, for the start's pruning, and three workgroups beside the general one.
+''' the start, for the start's pruning, three workgroups beside the general one, and a user of Sales.
 ''' </summary>
 Public Class AdminFixture
     Implements IDisposable
@@ -24,6 +24,7 @@ Public Class AdminFixture
         subExec(strDb, "INSERT INTO section(SectionID, SectionDescription) VALUES (4, 'Archive')")
         subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel) VALUES ('7', 'Ann', 'Lee', 1, -1, 'alee', 3)")
         subExec(strDb, "INSERT INTO tbDocLibPermissions(LibCode, UserID) VALUES ('Lib2', '7')")
+        subExec(strDb, "INSERT INTO employees(ID, Fname, Lname, section, position, UserName, SecurityLevel) VALUES ('8', 'Bob', 'Stone', 2, -1, 'bstone', 3)")
         subExec(strDb, "INSERT INTO DocLib(LibCode, LibDescription, DocumentPath) VALUES ('Lib2', 'Library 2', @p0)", IO.Path.Combine(IO.Path.GetTempPath(), "Lib2"))
         frMain = fnStartCyraNia(strDb, t)
         ctlTestInvoke = fnPostToProgram(frMain)
@@ -87,7 +88,10 @@ Public Module AdminDriver
         subOnForm(f, Sub() f.SelectNextControl(ctl, True, True, True, True))
     End Sub
 
-    ''' <summary>Types the text into the grid's new row and ends the edit, as the user does.</summary>
+    ''' <summary>
+    ''' Types the text into the grid's new row and ends the edit, as the user's Return does; what the
+    ''' grid throws then (it ends the program) is kept in strOtherMessages.
+    ''' </summary>
     Public Sub subNewRow(ByVal dg As DataGridView, ByVal strText As String)
         Dim f As Form = dg.FindForm
         subOnForm(f, Sub()
@@ -97,7 +101,13 @@ Public Module AdminDriver
                          dg.EditingControl.Text = strText
                          dg.NotifyCurrentCellDirty(True)
                      End Sub)
-        f.BeginInvoke(New MethodInvoker(Sub() dg.EndEdit()))
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            Try
+                                                dg.EndEdit()
+                                            Catch ex As Exception
+                                                strOtherMessages.Add(ex.ToString)
+                                            End Try
+                                        End Sub))
     End Sub
 
     ''' <summary>Selects the grid's row whose cell of that column holds the text, as a click does.</summary>
@@ -472,6 +482,44 @@ Public Class AdminTests
         subCloseWithSecurityUpdate(fr)
     End Sub
 
+    ''' <summary>A user's read-write right (-1) on a workgroup shows ticked, a read-only one (0) unticked; an active user's box too.</summary>
+    <Fact>
+    Public Sub Users_RightsShownTicked()
+        subExec(strDb, "DELETE FROM tbUsersPermissions WHERE EmployeeID='7'")
+        subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('7', 2, -1), ('7', 3, 0)")
+        Dim fr As CyraNia.frUsers = fnOpen(Of CyraNia.frUsers)(frMain, "tsUserAccounts")
+        subOnForm(fr, Sub() fr.subSelectRow("alee"))
+        subOnForm(fr, Sub() Assert.Equal(CObj(True), fr.dgUsers.CurrentRow.Cells(0).Value))
+        subClick(fr, "btPermissions")
+        Dim frPerm As CyraNia.frWorkgroupPermissions = fnWaitForForm(Of CyraNia.frWorkgroupPermissions)()
+        subWaitUntil(Function() frPerm.dgWrgrp.Rows.Count = 2, "The user's two workgroups")
+        subOnForm(frPerm, Sub()
+                              For Each row As DataGridViewRow In frPerm.dgWrgrp.Rows
+                                  Assert.Equal(CObj(CStr(row.Cells(0).Value) = "Sales"), row.Cells(1).Value)
+                              Next
+                          End Sub)
+        subClick(frPerm, "btClose")
+        subWaitClosed(frPerm)
+        subExec(strDb, "DELETE FROM tbUsersPermissions WHERE EmployeeID='7'")
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
+    ''' <summary>The workgroup the screen opens on: a user of another workgroup with a right on it is listed once, ticked read-write.</summary>
+    <Fact>
+    Public Sub Workgroups_FirstListedOnce()
+        Dim intFirst As Integer = fnCount(strDb, "SELECT TOP 1 SectionID FROM section WHERE SectionID>0 ORDER BY SectionDescription")
+        subExec(strDb, "INSERT INTO tbUsersPermissions(EmployeeID, SectionID, PermissionType) VALUES ('8', @p0, -1)", intFirst)
+        Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
+        subWaitUntil(Function() fr.dgUsers.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value) = "Bob Stone"), "The first workgroup's user with a right")
+        subOnForm(fr, Sub()
+                          Dim row As DataGridViewRow = fr.dgUsers.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Bob Stone")
+                          Assert.Equal(CObj(True), row.Cells(1).Value)
+                          Assert.DoesNotContain("Bob Stone", fr.lstUsers.Items.Cast(Of String))
+                      End Sub)
+        subExec(strDb, "DELETE FROM tbUsersPermissions WHERE EmployeeID='8'")
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
     ''' <summary>Workgroups: a user given rights on another workgroup, then read-write, then none.</summary>
     <Fact>
     Public Sub Workgroups_UserRights()
@@ -495,6 +543,7 @@ Public Class AdminTests
         Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
         subNewRow(fr.dgWorkgroups, "Support")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM section WHERE SectionID=@p0 AND SectionDescription='Support'", intID)
+        Assert.Empty(strOtherMessages)
         subCloseWithSecurityUpdate(fr)
     End Sub
 
@@ -527,7 +576,12 @@ Public Class AdminTests
         subSelectRow(fr.dgWorkgroups, "Archive")
         subClick(fr, "btDelete")
         Assert.Equal("Remove users with permissions", fnAnswerMessageBox())
-        subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)
+        ' The user's row clicked: entered (Remove is on once a row is entered) and selected.
+        subOnForm(fr, Sub()
+                          fr.dgUsers.CurrentCell = Nothing
+                          fr.dgUsers.CurrentCell = fr.dgUsers.Rows(0).Cells(0)
+                          fr.dgUsers.Rows(0).Selected = True
+                      End Sub)
         subClick(fr, "btRemove")
         subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE SectionID=4")
         subClick(fr, "btDelete")

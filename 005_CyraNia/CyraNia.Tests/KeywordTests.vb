@@ -60,6 +60,21 @@ Public Class KeywordTests
         Assert.Empty(strOtherMessages)
     End Sub
 
+    ''' <summary>
+    ''' Types the names into a grid below the two names it lists, one after the other: each is stored
+    ''' (the query counts it) and listed. Then one that exists, which message n refuses.
+    ''' </summary>
+    Private Sub subTypeBelowTwo(ByVal dg As DataGridView, ByVal strCount As String, ByVal strExisting As String, ByVal n As Integer, ByVal ParamArray strNames() As String)
+        For Each strName As String In strNames
+            subNewRow(dg, strName)
+            subWaitRows(fx.strDb, 1, strCount, strName)
+            subWaitUntil(Function() dg.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(0).Value) = strName), "The name listed")
+        Next
+        subNewRow(dg, strExisting)
+        Assert.Equal("No Message Found - ID=" & n, fnAnswerMessageBox())
+        Assert.Equal(1, fnCount(fx.strDb, strCount, strExisting))
+    End Sub
+
     ''' <summary>A new category on the second tab, then a keyword in it on the first.</summary>
     <Fact>
     Public Sub Keywords_CategoryWithAKeyword()
@@ -75,6 +90,29 @@ Public Class KeywordTests
                       End Sub)
         subNewRow(fr.dgKeywords, "Budget")
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocKeywordList WHERE Keyword='Budget' AND KeywordCategory=@p0", intCat)
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>Categories typed below two that are stored: a third and a fourth are added, one that exists is refused; the program runs on.</summary>
+    <Fact>
+    Public Sub Keywords_CategoriesBelowTwo()
+        subExec(fx.strDb, "INSERT INTO tbDocKeywordsCategories(CategoryName) VALUES ('Travel')")
+        Dim fr As CyraNia.frKeywords = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
+        subOnForm(fr, Sub() fr.TabCtrl.SelectedTab = fr.TabPage2)
+        subTypeBelowTwo(fr.dgCategories, "SELECT COUNT(*) FROM tbDocKeywordsCategories WHERE CategoryName=@p0", "Travel", 41, "Health", "Sports")
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>Keywords typed one after another into a category's grid: the third, below two, is stored too.</summary>
+    <Fact>
+    Public Sub Keywords_ThirdTypedInACategory()
+        subExec(fx.strDb, "INSERT INTO tbDocKeywordsCategories(CategoryName) VALUES ('Fleet')")
+        Dim fr As CyraNia.frKeywords = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
+        subOnForm(fr, Sub() fr.cmbSelectCategory.SelectedItem = "Fleet")
+        For Each strKeyword As String In {"Truck", "Van", "Trailer"}
+            subNewRow(fr.dgKeywords, strKeyword)
+            subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocKeywordList k INNER JOIN tbDocKeywordsCategories c ON c.CategoryID=k.KeywordCategory WHERE k.Keyword=@p0 AND c.CategoryName='Fleet'", strKeyword)
+        Next
         subCloseForm(fr)
     End Sub
 
@@ -112,6 +150,16 @@ Public Class KeywordTests
         subAnswerInputBox("contract")
         Assert.Equal("No Message Found - ID=20", fnAnswerMessageBox())
         Assert.Equal(1, fnCount(fx.strDb, "SELECT COUNT(*) FROM KeyWords WHERE Keyword='contract'"))
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>Classifications typed below two of a workgroup: a third and a fourth are added to it, one that exists is refused.</summary>
+    <Fact>
+    Public Sub Classifications_TypedBelowTwo()
+        subExec(fx.strDb, "INSERT INTO classification(classification, SectionID) VALUES ('Orders', 2), ('Quotes', 2)")
+        Dim fr As CyraNia.frClassifications = fnOpen(Of CyraNia.frClassifications)(fx.frMain, "tsCalassifications")
+        subOnForm(fr, Sub() fr.cmbWorkgroups.SelectedItem = "Sales")
+        subTypeBelowTwo(fr.dgClassifications, "SELECT COUNT(*) FROM classification WHERE classification=@p0 AND SectionID=2", "Orders", 20, "Payroll", "Travel")
         subCloseForm(fr)
     End Sub
 
@@ -250,6 +298,18 @@ Public Class KeywordTests
         subMakeBookmarks(frUpdate, strFile)
         subClick(frUpdate, "btCancel")
         subWaitClosed(frUpdate)
+        subCloseForm(fr)
+    End Sub
+
+    ''' <summary>Template categories typed below two that are stored: a third and a fourth are added, one that exists is refused; the program runs on.</summary>
+    <Fact>
+    Public Sub Templates_CategoriesBelowTwo()
+        subExec(fx.strDb, "INSERT INTO TemplateLib(LibDescription) VALUES ('Reports')")
+        Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")
+        subClick(fr, "btCategories")
+        Dim frCat As CyraNia.frDocTemplateCategories = fnWaitForForm(Of CyraNia.frDocTemplateCategories)()
+        subTypeBelowTwo(frCat.dgLibraries, "SELECT COUNT(*) FROM TemplateLib WHERE LibDescription=@p0", "Reports", 20, "Minutes", "Letters")
+        subCloseForm(frCat)
         subCloseForm(fr)
     End Sub
 

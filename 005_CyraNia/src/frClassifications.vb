@@ -108,9 +108,9 @@ Public Class frClassifications
     'Edit Classifications
     Private Sub dgClassifications_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgClassifications.CellBeginEdit
 
-        ' An empty cell means the user is on the new row, so ID 0 makes CellEndEdit insert instead
-        ' of update.
-        If IsDBNull(dgClassifications.Rows(e.RowIndex).Cells(0).Value) Then
+        ' An empty cell (DBNull, or Nothing under Mono) means the user is on the new row, so ID 0
+        ' makes CellEndEdit insert instead of update.
+        If Convert.ToString(dgClassifications.Rows(e.RowIndex).Cells(0).Value) = "" Then
             ID = 0
         Else
             strNewSClassification = dgClassifications.Rows(e.RowIndex).Cells(0).Value
@@ -123,14 +123,16 @@ Public Class frClassifications
     Private Sub dgClassifications_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgClassifications.CellEndEdit
 
         'subroutine
-        If IsDBNull(dgClassifications.Rows(e.RowIndex).Cells(0).Value) Then
+        ' Under Mono the new row's cell reads Nothing while the typed name is in its table row.
+        Dim objValue As Object = If(dgClassifications.Rows(e.RowIndex).DataBoundItem Is Nothing, dgClassifications.Rows(e.RowIndex).Cells(0).Value, CType(dgClassifications.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+        If Convert.ToString(objValue) = "" Then
             'NO VALUE! Entry should be deleted!
 
             dgClassifications.EndEdit()
             ' An unsaved row is dropped. A saved row gets its old name back.
             If ID = 0 Then
                 'CANCEL INSERT and DELETE EMPTY ITEM
-                dgClassifications.Rows.RemoveAt(e.RowIndex)
+                subEndNewRow(dgClassifications, Sub() cmbWorkgroups_SelectedIndexChanged(cmbWorkgroups, EventArgs.Empty))
             Else
                 'CANCEL CHANGES and ENTER OLD VALUE
                 dgClassifications.Rows(e.RowIndex).Cells(0).Value = strOldValue
@@ -140,14 +142,14 @@ Public Class frClassifications
             Exit Sub
         Else
             'VALUE EXISTS
-            strNewSClassification = dgClassifications.Rows(e.RowIndex).Cells(0).Value
+            strNewSClassification = objValue
 
-            ' On failure the row is removed or its old name restored, so the grid keeps matching
-            ' the table.
+            ' On failure the row is let go (the list read again) or its old name restored, so the
+            ' grid keeps matching the table.
             If ID = 0 Then
                 'NEW ENTRY
-                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
-                If fnNewClassification(strNewSClassification) = False Then Me.BeginInvoke(New MethodInvoker(Sub() dgClassifications.Rows.RemoveAt(e.RowIndex)))
+                fnNewClassification(strNewSClassification)
+                subEndNewRow(dgClassifications, Sub() cmbWorkgroups_SelectedIndexChanged(cmbWorkgroups, EventArgs.Empty))
             Else
                 'UPDATE ENTRY 
                 If fnUpdateClassification(strNewSClassification) = False Then dgClassifications.Rows(e.RowIndex).Cells(0).Value = strOldValue

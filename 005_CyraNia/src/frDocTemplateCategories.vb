@@ -171,25 +171,24 @@ Public Class frDocTemplateCategories
     Private Sub dgLibraries_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles _
         dgLibraries.CellEndEdit
         'update DB
-        ' An empty cell is DBNull, or Nothing in Mono's new row.
-        If Convert.ToString(dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value) = "" Then
+        ' An empty cell is DBNull, or Nothing in Mono's new row, whose typed name is in its table row.
+        Dim objValue As Object = If(dgLibraries.Rows.Item(e.RowIndex).DataBoundItem Is Nothing, dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value, CType(dgLibraries.Rows.Item(e.RowIndex).DataBoundItem, DataRowView)(0))
+        If Convert.ToString(objValue) = "" Then
             dgLibraries.EndEdit()
             ' Clearing a new row drops it, and clearing an existing row restores the old name
             ' instead of saving an empty one.
             If LibID = 0 Then
-                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
-                Me.BeginInvoke(New MethodInvoker(Sub() dgLibraries.Rows.RemoveAt(e.RowIndex)))
+                subEndNewRow(dgLibraries, AddressOf subGetData)
             Else
                 dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value = strOldValue
             End If
         Else
-            strNewLib = dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value
+            strNewLib = objValue
 
             If LibID = 0 Then 'add new updateDB
-                ' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
-                If fnNewLib(strNewLib) = False Then
-                    Me.BeginInvoke(New MethodInvoker(Sub() dgLibraries.Rows.RemoveAt(e.RowIndex)))
-                End If
+                ' Stored or refused, the typed row is let go and the categories read again.
+                fnNewLib(strNewLib)
+                subEndNewRow(dgLibraries, AddressOf subGetData)
 
             Else 'update DB
                 If fnUpdateLib(strNewLib) = False Then

@@ -87,6 +87,8 @@ Public Class frHUCAparameters
 
             bs = New BindingSource
             table = New DataTable("table")
+            ' Read as Boolean (-1 True, 0 False): Mono draws a check box only for a Boolean value.
+            table.Columns.Add("Active", GetType(Boolean))
             adapter.Fill(table)
             ' A new entry starts as active (-1, the value of True).
             table.Columns("Active").DefaultValue = -1

@@ -322,10 +322,10 @@ Public Class frKeywords
 	' ================================================================
 
 	Private Sub dgCategories_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgCategories.CellBeginEdit
-		' Check if a value already existed
-		If IsDBNull(dgCategories.Rows(e.RowIndex).Cells(0).Value) Then
+		' Check if a value already existed (the new row's cell is DBNull, or Nothing under Mono)
+		If Convert.ToString(dgCategories.Rows(e.RowIndex).Cells(0).Value) = "" Then
 			' ID 0 and the "NA" marker tell CellEndEdit to insert rather than update. On a
-			' cancelled new row, CellEndEdit removes the row instead of restoring a value.
+			' cancelled new row, CellEndEdit lets the row go instead of restoring a value.
 			ID = 0
 			strOldValue = "NA"
 		Else
@@ -335,20 +335,20 @@ Public Class frKeywords
 
 	Private Sub dgCategories_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgCategories.CellEndEdit
 		' If value empty (meaning the user delete the existing value -> Cancel the delete function as no delete allowed and restore old value
-		' An empty cell is DBNull, or Nothing in Mono's new row.
-		If Convert.ToString(dgCategories.Rows(e.RowIndex).Cells(0).Value) = "" Then
+		' An empty cell is DBNull, or Nothing in Mono's new row, whose typed name is in its table row.
+		Dim vNewCategory As Object = If(dgCategories.Rows(e.RowIndex).DataBoundItem Is Nothing, dgCategories.Rows(e.RowIndex).Cells(0).Value, CType(dgCategories.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+		If Convert.ToString(vNewCategory) = "" Then
 			dgCategories.CancelEdit()
 			If strOldValue = "NA" Then
-				' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
-				Me.BeginInvoke(New MethodInvoker(Sub() dgCategories.Rows.RemoveAt(e.RowIndex)))
+				subEndNewRow(dgCategories, AddressOf fnGetKeywordsCategories)
 			Else
 				dgCategories.Rows(e.RowIndex).Cells(0).Value = strOldValue
 			End If
 		Else
-			Dim vNewCategory As Object = dgCategories.Rows(e.RowIndex).Cells(0).Value
 			If Not fnCheckIfCategoryExists(vNewCategory) Then
 				If ID = 0 Then
 					fnNewCategory(vNewCategory)
+					subEndNewRow(dgCategories, AddressOf fnGetKeywordsCategories)
 				Else
 					fnUpdateCategory(vNewCategory, ID)
 				End If
@@ -365,8 +365,7 @@ Public Class frKeywords
 				fnMessageBox(fnGetMsg(41), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 				dgCategories.CancelEdit()
 				If strOldValue = "NA" Then
-					' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
-					Me.BeginInvoke(New MethodInvoker(Sub() dgCategories.Rows.RemoveAt(e.RowIndex)))
+					subEndNewRow(dgCategories, AddressOf fnGetKeywordsCategories)
 				Else
 					dgCategories.Rows(e.RowIndex).Cells(0).Value = strOldValue
 				End If
@@ -479,8 +478,8 @@ Public Class frKeywords
 
 
 	Private Sub dgKeywords_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgKeywords.CellBeginEdit
-		' Check if a value existed first
-		If IsDBNull(dgKeywords.Rows(e.RowIndex).Cells(0).Value) Then
+		' Check if a value existed first (the new row's cell is DBNull, or Nothing under Mono)
+		If Convert.ToString(dgKeywords.Rows(e.RowIndex).Cells(0).Value) = "" Then
 			ID = 0
 			strOldValue = "NA"
 		Else
@@ -491,15 +490,16 @@ Public Class frKeywords
 
 	Private Sub dgKeywords_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgKeywords.CellEndEdit
 		' If value empty (meaning the user delete the existing value -> Cancel the delete function as no delete allowed and restore old value
-		If IsDBNull(dgKeywords.Rows(e.RowIndex).Cells(0).Value) Then
+		' Under Mono the new row's cell reads Nothing while the typed keyword is in its table row.
+		Dim vNewKeyWord As Object = If(dgKeywords.Rows(e.RowIndex).DataBoundItem Is Nothing, dgKeywords.Rows(e.RowIndex).Cells(0).Value, CType(dgKeywords.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+		If Convert.ToString(vNewKeyWord) = "" Then
 			dgKeywords.CancelEdit()
 			If strOldValue = "NA" Then
-				dgKeywords.Rows.RemoveAt(e.RowIndex)
+				subEndNewRow(dgKeywords, AddressOf fnGetKeywordsData)
 			Else
 				dgKeywords.Rows(e.RowIndex).Cells(0).Value = strOldValue
 			End If
 		Else
-			Dim vNewKeyWord As Object = dgKeywords.Rows(e.RowIndex).Cells(0).Value
 			Dim vCategory As Object = dgKeywords.Rows(e.RowIndex).Cells(1).Value
 			' New keyword add it to database only if it does not already exist
 			If ID = 0 Then
@@ -511,10 +511,8 @@ Public Class frKeywords
 					dgKeywords.Rows(e.RowIndex).Cells(1).Value = cmbSelectCategory.Text
 				Else
 					fnMessageBox(fnGetMsg(42), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
-					dgKeywords.CancelEdit()
-					' Removed once the grid has ended the edit: Mono fails when the row goes inside it.
-					Me.BeginInvoke(New MethodInvoker(Sub() dgKeywords.Rows.RemoveAt(e.RowIndex)))
 				End If
+				subEndNewRow(dgKeywords, AddressOf fnGetKeywordsData)
 			Else ' Existing keyword -> check if there is a modification
 				' If the name is unchanged, the update still runs so a changed category is saved.
 				' Only a renamed keyword is checked for duplicates first.

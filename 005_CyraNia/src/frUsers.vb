@@ -22,6 +22,9 @@ Public Class frUsers
             ' An invariant locale keeps sorting and comparisons on the table independent of the
             ' user's regional settings.
             table.Locale = System.Globalization.CultureInfo.InvariantCulture
+            ' The active flag read as Boolean (-1 True, 0 False): Mono draws a check box only for a
+            ' Boolean value.
+            table.Columns.Add("position", GetType(Boolean))
             dataAdapter.Fill(table)
             ' Assigning a new table rebinds dgUsers, which fires RowEnter for the first row.
             bindingSource1.DataSource = table

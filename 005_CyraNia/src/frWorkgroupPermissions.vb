@@ -113,6 +113,8 @@ Partial Public Class frWorkgroupPermissions
             Dim logtable As New DataTable("table")
 
             logtable.Locale = System.Globalization.CultureInfo.CurrentUICulture
+            ' Read as Boolean (-1 True, 0 False): Mono draws a check box only for a Boolean value.
+            logtable.Columns.Add("PermissionType", GetType(Boolean))
 
             objDataAdapter.Fill(logtable)
 

@@ -81,6 +81,9 @@ Public Class frWorkgroups
             ' Bound once the columns are named: Mono maps each column to its field only when the
             ' grid is bound.
             dgUsers.DataSource = bindingSource1
+            ' The workgroup's row was entered while the grid was not bound yet: its users leave the
+            ' list now.
+            subSyncUsers()
 
             colMyCheckBoxColumn.HeaderText = arCaptions(105)
             colMyCheckBoxColumn.Width = 50
@@ -148,7 +151,7 @@ Public Class frWorkgroups
         If IsDBNull(objValue) OrElse IsNothing(objValue) Then
             dgWorkgroups.EndEdit()
             If ID = 0 Then
-                dgWorkgroups.Rows.RemoveAt(e.RowIndex)
+                subEndNewRow(dgWorkgroups, AddressOf fnGetData)
             Else
                 dgWorkgroups.Rows(e.RowIndex).Cells(0).Value = strOldValue
             End If
@@ -156,9 +159,9 @@ Public Class frWorkgroups
         Else
             strNewSectionName = CStr(objValue)
             If ID = 0 Then
-                If Not fnNewWorkgroup(strNewSectionName) Then
-                    dgWorkgroups.Rows.RemoveAt(e.RowIndex)
-                End If
+                ' Stored or refused, the typed row is let go and the workgroups read again.
+                fnNewWorkgroup(strNewSectionName)
+                subEndNewRow(dgWorkgroups, AddressOf fnGetData)
             Else
                 If Not fnUpdateWorkgroup(strNewSectionName) Then
                     dgWorkgroups.Rows(e.RowIndex).Cells(0).Value = strOldValue
@@ -342,6 +345,8 @@ Public Class frWorkgroups
 
             Dim objTable As New DataTable("table")
             objTable.Locale = System.Globalization.CultureInfo.CurrentUICulture
+            ' Read as Boolean (-1 True, 0 False): Mono draws a check box only for a Boolean value.
+            objTable.Columns.Add("PermissionType", GetType(Boolean))
             objAdapter.Fill(objTable)
             bindingSource1.DataSource = objTable
 

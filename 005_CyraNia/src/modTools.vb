@@ -77,6 +77,21 @@ Module modTools
     End Function
     Sub subMustBeFromList(ByVal cmb As ComboBox)
     End Sub
+    ''' <summary>
+    ''' Lets go of the row typed into a grid's new row once its edit has ended: under Mono a grid bound
+    ''' to a table fails when it moves on from that row, and then takes no further new row. The edit is
+    ''' cancelled; once the grid is done, the rows are read again (subGetData), the grid's new row is
+    ''' let go too, and the first row is entered, as when the screen opens.
+    ''' </summary>
+    Sub subEndNewRow(ByVal dg As DataGridView, ByVal subGetData As MethodInvoker)
+        dg.CancelEdit()
+        dg.BeginInvoke(New MethodInvoker(Sub()
+                                             subGetData()
+                                             dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(0)
+                                             dg.CancelEdit()
+                                             dg.CurrentCell = dg.Rows(0).Cells(0)
+                                         End Sub))
+    End Sub
     Function fnCheckConnection(ByVal strConnectionString As String) As Boolean
         Dim cnn As New SqlConnection(strConnectionString)
         Try
