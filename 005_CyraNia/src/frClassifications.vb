@@ -124,7 +124,7 @@ Public Class frClassifications
 
         'subroutine
         ' Under Mono the new row's cell reads Nothing while the typed name is in its table row.
-        Dim objValue As Object = If(dgClassifications.Rows(e.RowIndex).DataBoundItem Is Nothing, dgClassifications.Rows(e.RowIndex).Cells(0).Value, CType(dgClassifications.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+        Dim objValue As Object = fnRowValue(dgClassifications.Rows(e.RowIndex))
         If Convert.ToString(objValue) = "" Then
             'NO VALUE! Entry should be deleted!
 

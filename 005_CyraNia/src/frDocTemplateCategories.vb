@@ -172,7 +172,7 @@ Public Class frDocTemplateCategories
         dgLibraries.CellEndEdit
         'update DB
         ' An empty cell is DBNull, or Nothing in Mono's new row, whose typed name is in its table row.
-        Dim objValue As Object = If(dgLibraries.Rows.Item(e.RowIndex).DataBoundItem Is Nothing, dgLibraries.Rows.Item(e.RowIndex).Cells(0).Value, CType(dgLibraries.Rows.Item(e.RowIndex).DataBoundItem, DataRowView)(0))
+        Dim objValue As Object = fnRowValue(dgLibraries.Rows.Item(e.RowIndex))
         If Convert.ToString(objValue) = "" Then
             dgLibraries.EndEdit()
             ' Clearing a new row drops it, and clearing an existing row restores the old name

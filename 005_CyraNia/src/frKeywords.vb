@@ -336,7 +336,7 @@ Public Class frKeywords
 	Private Sub dgCategories_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgCategories.CellEndEdit
 		' If value empty (meaning the user delete the existing value -> Cancel the delete function as no delete allowed and restore old value
 		' An empty cell is DBNull, or Nothing in Mono's new row, whose typed name is in its table row.
-		Dim vNewCategory As Object = If(dgCategories.Rows(e.RowIndex).DataBoundItem Is Nothing, dgCategories.Rows(e.RowIndex).Cells(0).Value, CType(dgCategories.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+		Dim vNewCategory As Object = fnRowValue(dgCategories.Rows(e.RowIndex))
 		If Convert.ToString(vNewCategory) = "" Then
 			dgCategories.CancelEdit()
 			If strOldValue = "NA" Then
@@ -491,7 +491,7 @@ Public Class frKeywords
 	Private Sub dgKeywords_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgKeywords.CellEndEdit
 		' If value empty (meaning the user delete the existing value -> Cancel the delete function as no delete allowed and restore old value
 		' Under Mono the new row's cell reads Nothing while the typed keyword is in its table row.
-		Dim vNewKeyWord As Object = If(dgKeywords.Rows(e.RowIndex).DataBoundItem Is Nothing, dgKeywords.Rows(e.RowIndex).Cells(0).Value, CType(dgKeywords.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+		Dim vNewKeyWord As Object = fnRowValue(dgKeywords.Rows(e.RowIndex))
 		If Convert.ToString(vNewKeyWord) = "" Then
 			dgKeywords.CancelEdit()
 			If strOldValue = "NA" Then

@@ -146,7 +146,7 @@ Public Class frWorkgroups
     Private Sub dgWorkgroups_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWorkgroups.CellEndEdit
         ' Read from the row's table row once it has one: under Mono the new row's cell reads
         ' Nothing while the typed name is in its table row.
-        Dim objValue As Object = If(dgWorkgroups.Rows(e.RowIndex).DataBoundItem Is Nothing, dgWorkgroups.Rows(e.RowIndex).Cells(0).Value, CType(dgWorkgroups.Rows(e.RowIndex).DataBoundItem, DataRowView)(0))
+        Dim objValue As Object = fnRowValue(dgWorkgroups.Rows(e.RowIndex))
 
         If IsDBNull(objValue) OrElse IsNothing(objValue) Then
             dgWorkgroups.EndEdit()

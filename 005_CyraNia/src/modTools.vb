@@ -83,6 +83,14 @@ Module modTools
     ''' cancelled; once the grid is done, the rows are read again (subGetData), the grid's new row is
     ''' let go too, and the first row is entered, as when the screen opens.
     ''' </summary>
+    ''' <summary>
+    ''' The value of a grid row's first column. Under Mono the cell of a typed new row reads Nothing
+    ''' while the typed value is in the row's table row, so a bound row is read from its table row.
+    ''' </summary>
+    Function fnRowValue(ByVal row As DataGridViewRow) As Object
+        If row.DataBoundItem Is Nothing Then Return row.Cells(0).Value
+        Return CType(row.DataBoundItem, DataRowView)(0)
+    End Function
     Sub subEndNewRow(ByVal dg As DataGridView, ByVal subGetData As MethodInvoker)
         dg.CancelEdit()
         dg.BeginInvoke(New MethodInvoker(Sub()
