@@ -103,6 +103,24 @@ Public Class KeywordTests
         subCloseForm(fr)
     End Sub
 
+    ''' <summary>The screen opened again after a category was typed lists every category, the typed one (the last) too.</summary>
+    <Fact>
+    Public Sub Keywords_CategoriesListedWhenOpenedAgain()
+        Dim fr As CyraNia.frKeywords = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
+        subOnForm(fr, Sub() fr.TabCtrl.SelectedTab = fr.TabPage2)
+        subNewRow(fr.dgCategories, "Zoning")
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocKeywordsCategories WHERE CategoryName='Zoning'")
+        subWaitUntil(Function() fr.dgCategories.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(0).Value) = "Zoning"), "The category listed")
+        subCloseForm(fr)
+        fr = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
+        subOnForm(fr, Sub()
+                          Dim strNames() As String = fr.dgCategories.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(0).Value)).Where(Function(n) n <> "").ToArray()
+                          Assert.Contains("Zoning", strNames)
+                          Assert.Equal(fnCount(fx.strDb, "SELECT COUNT(*) FROM tbDocKeywordsCategories"), strNames.Length)
+                      End Sub)
+        subCloseForm(fr)
+    End Sub
+
     ''' <summary>Keywords typed one after another into a category's grid: the third, below two, is stored too.</summary>
     <Fact>
     Public Sub Keywords_ThirdTypedInACategory()

@@ -32,6 +32,7 @@ Public Class frClassifications
 
             adapter.Fill(table)
             source.DataSource = table
+            subLetGoNewRow(dgClassifications)
             dgClassifications.DataSource = source
             ' Column 1 is SectionID and is hidden, so any query passed in must return
             ' classification first and SectionID second.

@@ -70,6 +70,7 @@ Public Class frDocTemplateCategories
             Dim table As New DataTable("table")
             table.Locale = CultureInfo.CurrentUICulture
             da.Fill(table)
+            subLetGoNewRow(dgLibraries)
             bindingSource.DataSource = table 'connect recordset to databinding source
         Catch SqlExc As SqlException
 

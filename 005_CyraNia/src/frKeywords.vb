@@ -40,6 +40,7 @@ Public Class frKeywords
 			adapter.Fill(table)
 			myBindingSource.DataSource = table
 
+			subLetGoNewRow(dgKeywords)
 			dgKeywords.DataSource = myBindingSource
 			Return True
 		Catch exp As SqlException
@@ -64,6 +65,7 @@ Public Class frKeywords
 			adapter.Fill(table)
 			myBindingSource.DataSource = table
 
+			subLetGoNewRow(dgCategories)
 			dgCategories.DataSource = myBindingSource
 			' The header is set after binding, because the column only exists once the table is
 			' bound. Caption 71 is also used for the keyword grid's category column.

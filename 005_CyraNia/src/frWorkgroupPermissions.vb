@@ -143,7 +143,8 @@ Partial Public Class frWorkgroupPermissions
             Next
 
             dgWrgrp.ClearSelection()
-            ' RowEnter enables the button again when a row is entered.
+            ' RowEnter enables the button again when a row is entered, or clicked: under Mono a click
+            ' into the current row (a grid of one row) enters none.
             btRemove.Enabled = False
 
         Catch ex As Exception
@@ -301,7 +302,7 @@ Partial Public Class frWorkgroupPermissions
     End Sub
 
 
-    Private Sub dgWrgrp_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWrgrp.RowEnter
+    Private Sub dgWrgrp_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWrgrp.RowEnter, dgWrgrp.CellClick
         btRemove.Enabled = True
     End Sub
     Private Sub btResetPermissions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btResetPermissions.Click

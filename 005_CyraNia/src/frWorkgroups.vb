@@ -35,6 +35,7 @@ Public Class frWorkgroups
             objTable.Locale = System.Globalization.CultureInfo.CurrentUICulture
             objAdapter.Fill(objTable)
             objBindingSource.DataSource = objTable
+            subLetGoNewRow(dgWorkgroups)
             dgWorkgroups.DataSource = objBindingSource
             Return True
         Catch ex As SqlException
@@ -387,7 +388,8 @@ Public Class frWorkgroups
     End Sub
     ''' <summary>
     ''' Reloads the grid, then strips its names from lstUsers so the two lists never share a user.
-    ''' Remove stays disabled until a grid row is entered.
+    ''' Remove stays disabled until a grid row is entered or clicked (under Mono a click into the
+    ''' current row, as in a grid of one row, enters none).
     ''' </summary>
     Private Sub subSyncUsers()
         Dim sId As String
@@ -432,7 +434,7 @@ Public Class frWorkgroups
             objConnection.Close()
         End If
     End Sub
-    Private Sub dgUsers_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgUsers.RowEnter
+    Private Sub dgUsers_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgUsers.RowEnter, dgUsers.CellClick
         btRemove.Enabled = True
     End Sub
     ''' <summary>

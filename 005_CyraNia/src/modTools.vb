@@ -78,12 +78,6 @@ Module modTools
     Sub subMustBeFromList(ByVal cmb As ComboBox)
     End Sub
     ''' <summary>
-    ''' Lets go of the row typed into a grid's new row once its edit has ended: under Mono a grid bound
-    ''' to a table fails when it moves on from that row, and then takes no further new row. The edit is
-    ''' cancelled; once the grid is done, the rows are read again (subGetData), the grid's new row is
-    ''' let go too, and the first row is entered, as when the screen opens.
-    ''' </summary>
-    ''' <summary>
     ''' The value of a grid row's first column. Under Mono the cell of a typed new row reads Nothing
     ''' while the typed value is in the row's table row, so a bound row is read from its table row.
     ''' </summary>
@@ -91,12 +85,26 @@ Module modTools
         If row.DataBoundItem Is Nothing Then Return row.Cells(0).Value
         Return CType(row.DataBoundItem, DataRowView)(0)
     End Function
+    ''' <summary>
+    ''' Lets go of the grid's new row before its list is bound again. Mono's grid keeps a new row that
+    ''' was entered (typed into, or only clicked) as a row being added (its field new_row_editing) and
+    ''' then shows the last row of the next list as its new row; the field is cleared first. A grid
+    ''' without that field is left as it is.
+    ''' </summary>
+    Sub subLetGoNewRow(ByVal dg As DataGridView)
+        Dim fi As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If fi IsNot Nothing Then fi.SetValue(dg, False)
+    End Sub
+    ''' <summary>
+    ''' Lets go of the row typed into a grid's new row once its edit has ended: under Mono a grid bound
+    ''' to a table fails when it moves on from that row, and then takes no further new row. The edit is
+    ''' cancelled; once the grid is done, the rows are read again (subGetData, which lets go of the
+    ''' grid's new row) and the first row is entered, as when the screen opens.
+    ''' </summary>
     Sub subEndNewRow(ByVal dg As DataGridView, ByVal subGetData As MethodInvoker)
         dg.CancelEdit()
         dg.BeginInvoke(New MethodInvoker(Sub()
                                              subGetData()
-                                             dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(0)
-                                             dg.CancelEdit()
                                              dg.CurrentCell = dg.Rows(0).Cells(0)
                                          End Sub))
     End Sub
