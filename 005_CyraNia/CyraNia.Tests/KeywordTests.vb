@@ -66,13 +66,18 @@ Public Class KeywordTests
     ''' </summary>
     Private Sub subTypeBelowTwo(ByVal dg As DataGridView, ByVal strCount As String, ByVal strExisting As String, ByVal n As Integer, ByVal ParamArray strNames() As String)
         For Each strName As String In strNames
-            subNewRow(dg, strName)
-            subWaitRows(fx.strDb, 1, strCount, strName)
-            subWaitUntil(Function() dg.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(0).Value) = strName), "The name listed")
+            subTypeStored(dg, strCount, strName)
         Next
         subNewRow(dg, strExisting)
         Assert.Equal("No Message Found - ID=" & n, fnAnswerMessageBox())
         Assert.Equal(1, fnCount(fx.strDb, strCount, strExisting))
+    End Sub
+
+    ''' <summary>Types the name into the grid's new row and waits until it is stored (the query counts it) and listed.</summary>
+    Private Sub subTypeStored(ByVal dg As DataGridView, ByVal strCount As String, ByVal strName As String)
+        subNewRow(dg, strName)
+        subWaitRows(fx.strDb, 1, strCount, strName)
+        subWaitUntil(Function() dg.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(0).Value) = strName), "The name listed")
     End Sub
 
     ''' <summary>A new category on the second tab, then a keyword in it on the first.</summary>
@@ -108,9 +113,7 @@ Public Class KeywordTests
     Public Sub Keywords_CategoriesListedWhenOpenedAgain()
         Dim fr As CyraNia.frKeywords = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
         subOnForm(fr, Sub() fr.TabCtrl.SelectedTab = fr.TabPage2)
-        subNewRow(fr.dgCategories, "Zoning")
-        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbDocKeywordsCategories WHERE CategoryName='Zoning'")
-        subWaitUntil(Function() fr.dgCategories.Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells(0).Value) = "Zoning"), "The category listed")
+        subTypeStored(fr.dgCategories, "SELECT COUNT(*) FROM tbDocKeywordsCategories WHERE CategoryName=@p0", "Zoning")
         subCloseForm(fr)
         fr = fnOpen(Of CyraNia.frKeywords)(fx.frMain, "tsKeywords")
         subOnForm(fr, Sub()
