@@ -89,14 +89,15 @@ Public Module AdminDriver
     End Sub
 
     ''' <summary>
-    ''' Types the text into the grid's new row and ends the edit, as the user's Return does; what the
-    ''' grid throws then (it ends the program) is kept in strOtherMessages.
+    ''' Types the text into the grid's new row (in its first column, or the one given) and ends the
+    ''' edit, as the user's Return does; what the grid throws then (it ends the program) is kept in
+    ''' strOtherMessages.
     ''' </summary>
-    Public Sub subNewRow(ByVal dg As DataGridView, ByVal strText As String)
+    Public Sub subNewRow(ByVal dg As DataGridView, ByVal strText As String, Optional ByVal intCol As Integer = 0)
         Dim f As Form = dg.FindForm
         subOnForm(f, Sub()
                          dg.Focus()
-                         dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(0)
+                         dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(intCol)
                          dg.BeginEdit(True)
                          dg.EditingControl.Text = strText
                          dg.NotifyCurrentCellDirty(True)

@@ -191,6 +191,31 @@ Public Class CardTests
     End Sub
 
     <Fact>
+    Public Sub TheCatalogueStoresEachSupplierTypedOnce()
+        Dim f As frInternalDoc = fnOpen(Of frInternalDoc)("btInternalDoc")
+        Dim tal As frTALVENOR = fnWaitForForm(Of frTALVENOR)()
+        fnNewCard(f, "Office supplies")
+        Dim cat As frHUCAparameters = fnClickFor(Of frHUCAparameters)(tal, "btCataloge")
+        ' Each name typed into the new row is stored active, and listed once; a duplicate is refused.
+        Dim strNames() As String = {"Steel Works", "Iron Mill", "Copper Co"}
+        For Each strName As String In strNames
+            subNewRow(cat.dgView, strName, 2)
+            subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM tbHU WHERE Type=1 AND Active=-1 AND Description=@p0", strName)
+        Next
+        subNewRow(cat.dgView, "Iron Mill", 2)
+        Assert.Equal("תיאור זה כבר קיים", fnAnswerMessageBox())
+        Dim strListed() As String = Nothing
+        subWaitUntil(Function()
+                         strListed = cat.dgView.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) Convert.ToString(r.Cells(2).Value)).ToArray()
+                         Return strListed.Length = fnCount(fx.strDb, "SELECT COUNT(*) FROM tbHU WHERE Type=1")
+                     End Function, "The catalogue's list")
+        Assert.All(strNames, Sub(strName) Assert.Single(strListed, strName))
+        subClick(cat, "btClose")
+        subWaitClosed(cat)
+        subCloseCard(f)
+    End Sub
+
+    <Fact>
     Public Sub TheCostDataPanelOpensBesideEachInternalDocument()
         For Each strSubject As String In {"Heating", "Lighting"}
             Dim f As frInternalDoc = fnOpen(Of frInternalDoc)("btInternalDoc")

@@ -158,12 +158,15 @@ Public Module Driver
 
     ''' <summary>
     ''' Waits until a form the predicate accepts is shown and returns it. Message boxes that come up
-    ''' meanwhile are kept in strOtherMessages and closed.
+    ''' meanwhile are kept in strOtherMessages and closed. Mono makes a form visible before its Load
+    ''' has run, and runs a test's call on the form while Load waits for a window to show; a form
+    ''' counts as shown once Mono marks it loaded (is_loaded), as a user sees it.
     ''' </summary>
     Public Function fnWaitFor(ByVal fnWanted As Func(Of Form, Boolean), ByVal strWhat As String) As Form
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Do While sw.Elapsed.TotalSeconds < 120
             For Each f As Form In fnOpenForms()
+                If Not CBool(If(fnField(f, "is_loaded"), True)) Then Continue For
                 If f.Visible AndAlso fnWanted(f) Then Return f
                 If f.Visible AndAlso fnIsMessageBox(f) AndAlso Not lstOtherMessages.Contains(f) Then
                     lstOtherMessages.Add(f)

@@ -5,7 +5,8 @@ Public Class frHUCAparameters
     Dim intRowIndex As Integer 'used in btDelete to delete selected row
     Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
         ' Closed rather than disposed: under Mono a dialog disposed while shown leaves the forms
-        ' it disabled (the card and its cost-data panel) disabled.
+        ' it disabled (the card and its cost-data panel) disabled. The panel disposes it once it
+        ' has closed (frTALVENOR.btCataloge_Click).
         Me.Close()
     End Sub
     Private Sub frHUCAparameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -94,6 +95,7 @@ Public Class frHUCAparameters
             table.Columns("Active").DefaultValue = -1
 
             bs.DataSource = table
+            subLetGoNewRow(dgView)
             dgView.DataSource = bs
 
             fnGetData = True
@@ -149,7 +151,7 @@ Public Class frHUCAparameters
             row = e.RowIndex
             ' active holds 0 or -1, the VB value of True. A DBNull or unchecked cell counts as
             ' inactive.
-            If IsDBNull(dgView.Rows(row).Cells(3).Value) OrElse Not CBool(dgView.Rows(row).Cells(3).Value) Then
+            If IsDBNull(fnRowValue(dgView.Rows(row), 3)) OrElse Not CBool(fnRowValue(dgView.Rows(row), 3)) Then
                 active = False
             Else
                 active = True
@@ -159,9 +161,9 @@ Public Class frHUCAparameters
 
             ' A DBNull ID marks a row that is not yet in the database. Such a row is inserted, and
             ' any other row is updated.
-            If IsDBNull(dgView.Rows(row).Cells(0).Value) Then
+            If IsDBNull(fnRowValue(dgView.Rows(row), 0)) Then
 
-                If IsDBNull(dgView.Rows(row).Cells(2).Value) Then
+                If IsDBNull(fnRowValue(dgView.Rows(row), 2)) Then
                     msg = "description cannot be empty"
                     msg = "תיאור הוא שדה חובה"
                     MessageBox.Show(msg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -171,16 +173,16 @@ Public Class frHUCAparameters
 
                 ' The apostrophes are doubled only for fnDescriptionExist, which builds its
                 ' criteria as text. The insert and update pass the raw cell value as a parameter.
-                Dim Description As String = Replace(dgView.Rows(row).Cells(2).Value, "'", "''")
+                Dim Description As String = Replace(fnRowValue(dgView.Rows(row), 2), "'", "''")
 
                 'check if Description exists
                 If fnDescriptionExist(Description, Type) > 0 Then
                     msg = "description exists"
                     msg = "תיאור זה כבר קיים"
                     MessageBox.Show(msg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ' A new row that duplicates an entry is removed from the grid, not kept with
-                    ' the typed text.
-                    dgView.Rows.Remove(dgView.Rows(row))
+                    ' A new row that duplicates an entry is let go (the list read again), not kept
+                    ' with the typed text.
+                    subEndNewRow(dgView, AddressOf fnGetData)
                     Exit Sub
                 End If
 
@@ -189,15 +191,17 @@ Public Class frHUCAparameters
                 connection.Open()
                 cmdWrite = New SqlCommand(Sql, connection)
                 cmdWrite.Parameters.AddWithValue("@Type", Type)
-                cmdWrite.Parameters.AddWithValue("@Description", CStr(dgView.Rows(row).Cells(2).Value))
+                cmdWrite.Parameters.AddWithValue("@Description", CStr(fnRowValue(dgView.Rows(row), 2)))
                 cmdWrite.Parameters.AddWithValue("@Active", active)
-                ' Writing the new identity into the hidden ID cell makes later edits of this row
-                ' take the update path.
-                dgView.Rows(row).Cells(0).Value = cmdWrite.ExecuteScalar
+                cmdWrite.ExecuteScalar()
                 connection.Close()
+                ' The typed row is let go and the list read again, which brings the new identity
+                ' into the hidden ID cell, so later edits of this row take the update path. A value
+                ' written into Mono's new row would start another.
+                subEndNewRow(dgView, AddressOf fnGetData)
             Else
-                i = CInt(dgView.Rows(row).Cells(0).Value)
-                If IsDBNull(dgView.Rows(row).Cells(2).Value) Then
+                i = CInt(fnRowValue(dgView.Rows(row), 0))
+                If IsDBNull(fnRowValue(dgView.Rows(row), 2)) Then
                     msg = "description cannot be empty"
                     msg = "תיאור הוא שדה חובה"
                     MessageBox.Show(msg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -207,7 +211,7 @@ Public Class frHUCAparameters
                     Exit Sub
                 End If
 
-                Dim Description As String = Replace(dgView.Rows(row).Cells(2).Value, "'", "''")
+                Dim Description As String = Replace(fnRowValue(dgView.Rows(row), 2), "'", "''")
 
                 ' A match is refused only when it is another entry's ID, so saving a row under its
                 ' own description passes.
@@ -226,7 +230,7 @@ Public Class frHUCAparameters
 
                 connection.Open()
                 cmdWrite = New SqlCommand(Sql, connection)
-                cmdWrite.Parameters.AddWithValue("@Description", CStr(dgView.Rows(row).Cells(2).Value))
+                cmdWrite.Parameters.AddWithValue("@Description", CStr(fnRowValue(dgView.Rows(row), 2)))
                 cmdWrite.Parameters.AddWithValue("@Active", active)
                 cmdWrite.Parameters.AddWithValue("@ID", i)
                 cmdWrite.ExecuteNonQuery()
@@ -249,10 +253,11 @@ Public Class frHUCAparameters
             ' The delete button uses this index rather than SelectedRows, so it must be updated on
             ' every row change.
             intRowIndex = e.RowIndex
-            ' A row typed but not yet stored has no description yet. The new row's Active value
+            ' A row typed but not yet stored has no description yet; under Mono it need not be the
+            ' grid's new row, and it reads as empty. The new row's Active value
             ' comes from the table's default (fnGetData): the new row holds no record to set it on.
             If Not dgView.Rows(e.RowIndex).IsNewRow Then
-                OriginalDescription = dgView.Rows(e.RowIndex).Cells(2).Value.ToString
+                OriginalDescription = Convert.ToString(dgView.Rows(e.RowIndex).Cells(2).Value)
             End If
 
         Catch ex As Exception

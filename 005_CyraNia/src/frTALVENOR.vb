@@ -178,6 +178,9 @@ Public Class frTALVENOR
 
     Private Sub btCataloge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCataloge.Click
         subStartForm(frHUCAparameters, Me, True)
+        ' Under Mono a dialog shown again runs its Load again, which cannot rebuild the columns of a
+        ' filled grid; the closed catalogue is disposed, so the next opening starts afresh.
+        frHUCAparameters.Dispose()
     End Sub
 
     Private Sub txtInvoiceSum_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtInvoiceSum.Validating

@@ -78,34 +78,39 @@ Module modTools
     Sub subMustBeFromList(ByVal cmb As ComboBox)
     End Sub
     ''' <summary>
-    ''' The value of a grid row's first column. Under Mono the cell of a typed new row reads Nothing
-    ''' while the typed value is in the row's table row, so a bound row is read from its table row.
+    ''' The value of a grid row's column (the first unless another is given). Under Mono the cell of a
+    ''' typed new row reads Nothing while the typed value is in the row's table row, so a bound row is
+    ''' read from its table row, in the field the column shows.
     ''' </summary>
-    Function fnRowValue(ByVal row As DataGridViewRow) As Object
-        If row.DataBoundItem Is Nothing Then Return row.Cells(0).Value
-        Return CType(row.DataBoundItem, DataRowView)(0)
+    Function fnRowValue(ByVal row As DataGridViewRow, Optional ByVal intColumn As Integer = 0) As Object
+        If row.DataBoundItem Is Nothing Then Return row.Cells(intColumn).Value
+        Return CType(row.DataBoundItem, DataRowView)(row.DataGridView.Columns(intColumn).DataPropertyName)
     End Function
     ''' <summary>
     ''' Lets go of the grid's new row before its list is bound again. Mono's grid keeps a new row that
     ''' was entered (typed into, or only clicked) as a row being added (its field new_row_editing) and
-    ''' then shows the last row of the next list as its new row; the field is cleared first. A grid
-    ''' without that field is left as it is.
+    ''' then shows the last row of the next list as its new row; the field is cleared first. While a
+    ''' typed row is being added the grid holds no new row of its own (editing_row), and a rebinding
+    ''' keeps the grid's last row as if it were one; that row is marked as the new row, so it goes. A
+    ''' grid without those fields is left as it is.
     ''' </summary>
     Sub subLetGoNewRow(ByVal dg As DataGridView)
         Dim fi As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         If fi IsNot Nothing Then fi.SetValue(dg, False)
+        fi = GetType(DataGridView).GetField("editing_row", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If fi IsNot Nothing AndAlso fi.GetValue(dg) Is Nothing AndAlso dg.Rows.Count > 0 Then fi.SetValue(dg, dg.Rows(dg.Rows.Count - 1))
     End Sub
     ''' <summary>
     ''' Lets go of the row typed into a grid's new row once its edit has ended: under Mono a grid bound
     ''' to a table fails when it moves on from that row, and then takes no further new row. The edit is
     ''' cancelled; once the grid is done, the rows are read again (subGetData, which lets go of the
-    ''' grid's new row) and the first row is entered, as when the screen opens.
+    ''' grid's new row) and the first row's first shown cell is entered, as when the screen opens.
     ''' </summary>
     Sub subEndNewRow(ByVal dg As DataGridView, ByVal subGetData As MethodInvoker)
         dg.CancelEdit()
         dg.BeginInvoke(New MethodInvoker(Sub()
                                              subGetData()
-                                             dg.CurrentCell = dg.Rows(0).Cells(0)
+                                             dg.CurrentCell = dg.Rows(0).Cells(dg.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index)
                                          End Sub))
     End Sub
     Function fnCheckConnection(ByVal strConnectionString As String) As Boolean
