@@ -121,6 +121,17 @@ Public Module AdminDriver
                                End Sub)
     End Sub
 
+    ''' <summary>Clicks the grid's cell with the mouse, as the user does: a cell of the current row enters no row.</summary>
+    Public Sub subClickCell(ByVal dg As DataGridView, ByVal intRow As Integer, ByVal intCol As Integer)
+        subOnForm(dg.FindForm, Sub()
+                                   Dim rc As Drawing.Rectangle = dg.GetCellDisplayRectangle(intCol, intRow, False)
+                                   Dim e As New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
+                                   For Each strMethod As String In {"OnMouseDown", "OnMouseUp"}
+                                       GetType(DataGridView).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dg, {e})
+                                   Next
+                               End Sub)
+    End Sub
+
     ''' <summary>Answers the input box the program shows next with this text.</summary>
     Public Sub subAnswerInputBox(ByVal strAnswer As String)
         Dim f As Form = fnWaitFor(Function(x) x.GetType Is GetType(Form) AndAlso x.AcceptButton IsNot Nothing, "An input box")
@@ -534,6 +545,27 @@ Public Class AdminTests
         subOnForm(fr, Sub() fr.dgUsers.Rows(0).Selected = True)
         subClick(fr, "btRemove")
         subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2")
+        subCloseWithSecurityUpdate(fr)
+    End Sub
+
+    ''' <summary>Workgroups: a user's only right on a workgroup, whose row is already the current one, is removed after a click on it.</summary>
+    <Fact>
+    Public Sub Workgroups_OnlyRightRemovedByAClick()
+        subExec(strDb, "DELETE FROM tbUsersPermissions WHERE SectionID=2")
+        Dim fr As CyraNia.frWorkgroups = fnOpen(Of CyraNia.frWorkgroups)(frMain, "tsWorkgroups")
+        subWaitUntil(Function() fr.dgWorkgroups.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value) = "Sales"), "Sales listed")
+        subSelectRow(fr.dgWorkgroups, "Sales")
+        subOnForm(fr, Sub() fr.lstUsers.SelectedItem = "Ann Lee")
+        subClick(fr, "btAdd")
+        subWaitRows(strDb, 1, "SELECT COUNT(*) FROM tbUsersPermissions WHERE EmployeeID='7' AND SectionID=2")
+        subWaitUntil(Function() fr.dgUsers.Rows.Count = 1, "The user's right listed")
+        Assert.False(fr.btRemove.Enabled)
+        subClickCell(fr.dgUsers, 0, 0)
+        subWaitUntil(Function() fr.btRemove.Enabled, "Remove on after the click")
+        ' The click on Remove takes the focus from the grid, which ends the edit the click began.
+        subOnForm(fr, Sub() fr.btRemove.Focus())
+        subClick(fr, "btRemove")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM tbUsersPermissions WHERE SectionID=2")
         subCloseWithSecurityUpdate(fr)
     End Sub
 
