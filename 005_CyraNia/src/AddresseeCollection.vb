@@ -51,7 +51,10 @@ Public Class AddresseeCollection
             End If
         End Get
         Set(ByVal Value As Addressee)
+            Dim old As Addressee = CType(List(index), Addressee)
+            HT.Remove(old.ID)
             List(index) = Value
+            HT(Value.ID) = Value
         End Set
     End Property
 End Class
