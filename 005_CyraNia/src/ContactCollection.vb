@@ -51,7 +51,10 @@ Public Class ContactCollection
             End If
         End Get
         Set(ByVal Value As Contact)
+            Dim old As Contact = CType(List(index), Contact)
             List(index) = Value
+            HT.Remove(old.ID)
+            HT(Value.ID) = Value
         End Set
     End Property
 
