@@ -30,6 +30,17 @@ Public Class FavoriteDocsCollection
         HT.Clear()
     End Sub
 
+    Default Public Overloads ReadOnly Property FileName(ByVal S As String) As FavoriteDoc
+        Get
+            Dim obj As Object = HT(S)
+            If obj Is Nothing Then
+                Return Nothing
+            Else
+                Return CType(obj, FavoriteDoc)
+            End If
+        End Get
+    End Property
+
     Default Public Overloads ReadOnly Property FileName(ByVal S As Integer) As FavoriteDoc
         Get
             Dim obj As Object = HT(S)
