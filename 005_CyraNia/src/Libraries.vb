@@ -104,7 +104,12 @@ Public Class PageSizeCollection
             If Obj Is Nothing Then Return Nothing Else Return CType(Obj, PageSize)
         End Get
         Set(ByVal Value As PageSize)
+            Dim oldPage As PageSize = CType(List(index), PageSize)
+            HT.Remove(oldPage.ID)
+            HT.Remove(oldPage.a.ToLower())
             List(index) = Value
+            HT(Value.ID) = Value
+            HT(Value.a.ToLower()) = Value
         End Set
     End Property
 End Class
@@ -175,7 +180,12 @@ Public Class PixelTypeCollection
             End If
         End Get
         Set(ByVal Value As PixelType)
+            Dim oldPixelType As PixelType = CType(List(index), PixelType)
+            HT.Remove(oldPixelType.ID)
+            HT.Remove(oldPixelType.Description.ToLower())
             List(index) = Value
+            HT(Value.ID) = Value
+            HT(Value.Description.ToLower()) = Value
         End Set
     End Property
 End Class
