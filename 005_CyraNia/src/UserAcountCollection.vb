@@ -51,10 +51,20 @@ Public Class UserAcountCollection
     ''' </summary>
     Public Sub Add(ByVal newUser As UserAccount)
 
+        Dim keys() As String = {newUser.ID.ToLower, newUser.FullName.ToLower, newUser.UserName.ToLower}
+        Dim added As Integer = 0
+        Try
+            For Each key As String In keys
+                UserIDHashtable.Add(key, newUser)
+                added += 1
+            Next
+        Catch
+            For i As Integer = 0 To added - 1
+                UserIDHashtable.Remove(keys(i))
+            Next
+            Throw
+        End Try
         List.Add(newUser)
-        UserIDHashtable.Add(newUser.ID.ToLower, newUser)
-        UserIDHashtable.Add(newUser.FullName.ToLower, newUser)
-        UserIDHashtable.Add(newUser.UserName.ToLower, newUser)
     End Sub
     ''' <summary>
     ''' Removal matches on every field, so a copy with any changed field is not found and throws
