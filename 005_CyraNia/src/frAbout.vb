@@ -104,6 +104,8 @@ Public NotInheritable Class frAbout
                 str = dr.Item("Physical_Name").ToString.ToLower & "  (" & dr.Item("db_size").ToString & " MB)" & vbNewLine
                 strFileName = strFileName & str
             End While
+            dr.Close()
+            objConnection.Close()
             Return strFileName
         Catch Ex As Exception
             objConnection.Close()
