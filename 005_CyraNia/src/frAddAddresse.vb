@@ -40,6 +40,7 @@ Public Class frAddAddresse
         " VALUES(@LetterID,@addressee,@email,@FullAddress); SELECT ID FROM addressee" & _
         " WHERE ID=@@IDENTITY"
 
+        Try
         sqlConn.Open()
         Dim sqlCmd As New SqlCommand(sqlStr, sqlConn)
         ' frOutletter must already show a saved letter, since its ID text becomes the LetterID.
@@ -50,7 +51,9 @@ Public Class frAddAddresse
         Dim lgID As Integer
         lgID = sqlCmd.ExecuteScalar
 
-        sqlConn.Close()
+        Finally
+            sqlConn.Close()
+        End Try
         ' The list is rebuilt from the reloaded collection rather than appended to, so it matches
         ' the database.
         fnCreateAddresseeCollection(frOutletter.txtID.Text)
