@@ -63,10 +63,11 @@ Public Class frAlerts
 
 
         ' Dir returns only the name of the first file matching the card's ID and extension with
-        ' any suffix, so the library path is added on the next line.
+        ' any suffix, so the library path is added on the next line; a card without a file gives a
+        ' task without a path.
         CardFile = Dir(path & "\" & dpID & dpEXT & ".*")
 
-        CardFile = path & "\" & CardFile
+        If CardFile <> "" Then CardFile = path & "\" & CardFile
 
         If fnCreateTask(txtStartDate.Value, txtDueDate.Value, txtAlertMsg.Text, dpSUBJECT, CardFile) Then
             fnMessageBox(fnGetMsg(MSG_CONFIRM_TASK_CREATION), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
@@ -106,6 +107,7 @@ Public Class frAlerts
                 .Items.Clear()
 
                 .BeginUpdate()
+                Try
 
                 For Each User In objUserAccounts
 
@@ -161,7 +163,7 @@ Public Class frAlerts
                                     End If
 
                                     If LibPermission = True Then
-                                        If SectionPermission = True Then
+                                        If SectionPermission = True And objUser.Section <> SectionID Then
                                             .Items.Add(objUser.FullName)
                                         End If
                                     End If
@@ -172,7 +174,9 @@ Public Class frAlerts
                     End Select
 
                 Next
-                .EndUpdate()
+                Finally
+                    .EndUpdate()
+                End Try
 
 
             End With

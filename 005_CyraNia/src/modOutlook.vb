@@ -137,11 +137,12 @@ Module modOutlook
             strPath = objDocLib.FullPath
 
 
-            ' Main document file. When nothing matches, the letter branch falls back to a
-            ' plain-text body without links.
+            ' Main document file. When nothing matches, the alert has no link to it and the letter
+            ' branch falls back to a plain-text body without links.
             strFileName = Dir(strPath & "\" & dpID & dpEXT & ".*")
             strMsgBody = strPath & "\" & strFileName
-            strFileInfo = "<a href='" & strMsgBody & "'>" & dpSUBJECT & "</a><p>"
+            strFileInfo = ""
+            If strFileName <> "" Then strFileInfo = "<a href='" & strMsgBody & "'>" & dpSUBJECT & "</a><p>"
 
             'Looks for the first matching file.
             DocName = Dir(strPath & "\" & dpID & dpEXT & "T*.*")
