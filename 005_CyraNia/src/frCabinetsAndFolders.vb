@@ -253,11 +253,11 @@ Public Class frCabinetsAndFolders
 
     Private Sub btDeleteCabinet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDeleteCabinet.Click
         Dim msg As String
-        msg = tvFolders.SelectedNode.FullPath + ControlChars.NewLine + fnGetMsg(16) + ControlChars.NewLine + fnGetMsg(17)
+        msg = tvCabinets.SelectedNode.FullPath + ControlChars.NewLine + fnGetMsg(16) + ControlChars.NewLine + fnGetMsg(17)
 
         If fnMessageBox(msg, "CyraNia", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
-            fnDeleteCabinet(tvFolders.SelectedNode.FullPath, connStr)
+            fnDeleteCabinet(tvCabinets.SelectedNode.FullPath, connStr)
             fnCreateCabinetTree()
             ' The folder tree is cleared so it shows nothing of the deleted cabinet.
             tvFolders.Nodes.Clear()
@@ -311,7 +311,7 @@ Public Class frCabinetsAndFolders
         tvCabinets.Focus()
         results = tvCabinets.Nodes.Find(strNodeName, True)  ' True = include all children
         If results.Length = 0 Then
-            tvCabinets.SelectedNode = tvFolders.Nodes(0)
+            tvCabinets.SelectedNode = tvCabinets.Nodes(0)
         Else
             tvCabinets.SelectedNode = results(0)
         End If
@@ -327,7 +327,7 @@ Public Class frCabinetsAndFolders
         Try
 
             ' The Escape key has been pressed to cancel the editing.
-            If e.Label.Length = 0 Then
+            If e.Label Is Nothing OrElse e.Label.Length = 0 Then
 
                 ' Stop editing without canceling the label change.
                 e.CancelEdit = True
@@ -352,7 +352,9 @@ Public Class frCabinetsAndFolders
             ' Rename buttons.
             tvCabinets.LabelEdit = False
         Catch ex As Exception
-
+            e.CancelEdit = True
+            tvCabinets.LabelEdit = False
+            MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -372,7 +374,7 @@ Public Class frCabinetsAndFolders
             With tvFolders
 
                 ' The Escape key has been pressed to cancel the editing.
-                If e.Label.Length = 0 Then
+                If e.Label Is Nothing OrElse e.Label.Length = 0 Then
 
                     ' Stop editing without canceling the label change.
                     e.CancelEdit = True
@@ -398,7 +400,9 @@ Public Class frCabinetsAndFolders
                 .LabelEdit = False
             End With
         Catch ex As Exception
-
+            e.CancelEdit = True
+            tvFolders.LabelEdit = False
+            MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -471,6 +475,7 @@ Public Class frCabinetsAndFolders
         Try
 
             bolCopy = True
+            bolMove = False
 
             If IsNothing(tvFolders.SelectedNode.Parent) Then
 
@@ -555,7 +560,7 @@ Public Class frCabinetsAndFolders
 
             If bolMove Then
                 ' Call the move function
-                If strOldParent = strNewCabinetPath Then
+                If strOldParent = strNewParentPath OrElse (intNewFolder = 1 AndAlso strOldParent = strNewCabinetPath) Then
                     fnMessageBox(fnGetMsg(19), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                     Me.Cursor = Cursors.Default
                     Exit Sub
@@ -623,6 +628,7 @@ Public Class frCabinetsAndFolders
         Try
 
             bolMove = True
+            bolCopy = False
 
             If IsNothing(tvFolders.SelectedNode.Parent) Then
 
@@ -701,12 +707,15 @@ Public Class frCabinetsAndFolders
 
             conSection.Open()
 
-            Dim strSQL As String
-            strSQL = "UPDATE [files] SET SEctionID=" & newSectionID & " WHERE FileID=@FileID"
-            cmdSection = New SqlCommand(strSQL, conSection)
-            cmdSection.Parameters.AddWithValue("@FileID", txtFolderID.Text)
-            cmdSection.ExecuteScalar()
-            conSection.Close()
+            Try
+                Dim strSQL As String
+                strSQL = "UPDATE [files] SET SEctionID=" & newSectionID & " WHERE FileID=@FileID"
+                cmdSection = New SqlCommand(strSQL, conSection)
+                cmdSection.Parameters.AddWithValue("@FileID", txtFolderID.Text)
+                cmdSection.ExecuteScalar()
+            Finally
+                conSection.Close()
+            End Try
 
             ' update folder collection
             fnCreateFolderCollection("")
@@ -808,18 +817,20 @@ Public Class frCabinetsAndFolders
             'Open the database
             connSqlConnection.Open()
 
-            cmdSqlCommand1 = New SqlCommand(strSQL1, connSqlConnection)
-            cmdSqlCommand1.Parameters.AddWithValue("@CabinetName", strCabinetName)
-            cmdSqlCommand1.ExecuteNonQuery()
+            Try
+                cmdSqlCommand1 = New SqlCommand(strSQL1, connSqlConnection)
+                cmdSqlCommand1.Parameters.AddWithValue("@CabinetName", strCabinetName)
+                cmdSqlCommand1.ExecuteNonQuery()
 
-            cmdSqlCommand2 = New SqlCommand(strSQL2, connSqlConnection)
-            ' Prefix match on FileName, so every folder row whose path starts with the cabinet
-            ' name gets the same Active value as the cabinet. Cabinet "Tax" gives "Tax%", covering
-            ' "Tax / Invoices".
-            cmdSqlCommand2.Parameters.AddWithValue("@CabinetPattern", strCabinetName & "%")
-            cmdSqlCommand2.ExecuteNonQuery()
-
-            connSqlConnection.Close()
+                cmdSqlCommand2 = New SqlCommand(strSQL2, connSqlConnection)
+                ' Prefix match on FileName, so every folder row whose path starts with the cabinet
+                ' name and the separator gets the same Active value as the cabinet. Cabinet "Tax"
+                ' gives "Tax /%", covering "Tax / Invoices".
+                cmdSqlCommand2.Parameters.AddWithValue("@CabinetPattern", strCabinetName & " /%")
+                cmdSqlCommand2.ExecuteNonQuery()
+            Finally
+                connSqlConnection.Close()
+            End Try
 
             ' Refresh collections
             fnCreateFolderCollection("")
