@@ -317,6 +317,7 @@ Public Class frContacts
             txtEmail3.ReadOnly = True
             txtMobile.ReadOnly = True
             txtNote.ReadOnly = False
+            btDeleteContact.Enabled = False
         Else
             txtFullName.ReadOnly = False
             txtOrganization.ReadOnly = False
@@ -368,7 +369,8 @@ Public Class frContacts
     End Sub
 
     ''' <summary>
-    ''' Only contacts with OutlookContact = "0" are written. Imported ones keep their values. The
+    ''' The note is written for every contact. The other fields are written only for contacts with
+    ''' OutlookContact = "0". Imported ones keep their other values. The
     ''' ContactID parameter hides the form field of the same name.
     ''' </summary>
     Private Sub subUpdateContact(ByVal ContactID As Integer)
@@ -377,6 +379,14 @@ Public Class frContacts
         Dim sSQL As String
 
         On Error Resume Next
+
+        sSQL = "UPDATE AddressBook SET note=@note WHERE ID=@ID"
+        connection.Open()
+        cms = New SqlCommand(sSQL, connection)
+        cms.Parameters.AddWithValue("@note", txtNote.Text)
+        cms.Parameters.AddWithValue("@ID", ContactID)
+        cms.ExecuteNonQuery()
+        connection.Close()
 
         If fnLookup("[OutlookContact]", "AddressBook", "ID=" & ContactID) = "0" Then
             sSQL = "UPDATE AddressBook SET [name]=@name,organization=@organization,telephone=@telephone" &
@@ -482,6 +492,7 @@ Public Class frContacts
     End Sub
 
     Private Sub lbGroups_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbGroups.SelectedIndexChanged
+        If lbGroups.SelectedIndex = -1 Then Exit Sub
         subPopulateGroupMembers()
     End Sub
 
@@ -540,6 +551,7 @@ Public Class frContacts
         Dim connection As New SqlConnection(connStr)
 
         Dim ContactID As Integer
+        If lbGroups.SelectedIndex = -1 Then Exit Sub
         Dim mList As MyList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
         Dim GroupID As Integer = mList.ItemData
 
@@ -564,9 +576,8 @@ Public Class frContacts
         Dim sSQL As String
         Dim connection As New SqlConnection(connStr)
 
-        ' This lookup runs before On Error Resume Next, so with no group selected the click
-        ' raises.
         Dim ContactID As Integer
+        If lbGroups.SelectedIndex = -1 Then Exit Sub
         Dim mList As MyList = CType(lbGroups.Items(lbGroups.SelectedIndex), MyList)
         Dim GroupID As Integer = mList.ItemData
         On Error Resume Next
