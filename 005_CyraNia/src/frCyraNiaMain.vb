@@ -13,6 +13,7 @@ Public Class frCyraNiaMain
         Dim strLastFolder As String
         Dim iCount As Integer
         Dim strMSG As String
+        Dim bolMenusSecured As Boolean = False
 
         Try
 
@@ -165,6 +166,7 @@ Public Class frCyraNiaMain
             SetNewCurrentLanguage()
             'menu options display according to security level
             fnMenuStatus()
+            bolMenusSecured = True
 
             strLastFolder = fnLookup("LastCabinet", "employees", "ID='" & modPublic.EmployeeID & "'")
             ' Non-numeric values, including an empty result, count as off. Any nonzero number
@@ -264,10 +266,11 @@ Public Class frCyraNiaMain
             Exit Sub
 
         Catch ex As Exception
-            ' A failure here leaves the main window open with whatever menus and collections were
-            ' loaded before it.
+            ' A failure after the menus are set by security level leaves the main window open with
+            ' whatever collections were loaded before it; an earlier failure ends the application.
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Cursor.Current = Cursors.Default
+            If Not bolMenusSecured Then Application.ExitThread()
         End Try
     End Sub
     Private Sub subMenuCaptions()
