@@ -163,12 +163,14 @@ Public Class frDocLib
                 MessageBox.Show(msg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
+            Using sqlConnection
             sqlConnection.Open()
             sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
             sqlCmd.Parameters.AddWithValue("@NewValue", If(strNewValue, ""))
             sqlCmd.Parameters.AddWithValue("@Criteria", If(Criteria, ""))
             sqlCmd.ExecuteScalar()
             sqlConnection.Close()
+            End Using
             ' The collection is rebuilt after every write, because the LibName lookups in this
             ' form find codes by the current description.
             fnCreateDocLibCollection("0000")
@@ -185,11 +187,13 @@ Public Class frDocLib
             Dim sqlCmd As SqlCommand
             ' LIKE matches patterns, so a code holding % or _ can delete more than one library.
             Dim sqlQuery = "DELETE FROM [DocLib] WHERE LibCode LIKE @Criteria"
+            Using sqlConnection
             sqlConnection.Open()
             sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
             sqlCmd.Parameters.AddWithValue("@Criteria", If(Criteria, ""))
             sqlCmd.ExecuteScalar()
             sqlConnection.Close()
+            End Using
             fnCreateDocLibCollection("0000")
             Return True
         Catch ex As Exception
@@ -217,7 +221,7 @@ Public Class frDocLib
             If cellIndex = 0 Then
                 fnUpdate(Str, "LibDescription", LibCode)
             ElseIf cellIndex = 2 Then
-                fnUpdate(Str, "DocumentPath", LibCode)
+                If Not fnUpdate(Str, "DocumentPath", LibCode) Then dgDocLibs.Rows(RowIndex).Cells(cellIndex).Value = oldName
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -236,6 +240,7 @@ Public Class frDocLib
             Dim sqlCmd As SqlCommand
             Dim sqlQuery As String
             Dim iNext As Integer = 0
+            Using sqlConnection
             sqlConnection.Open()
             ' LIKE treats % and _ in the code as wildcards, so a code holding them can match other
             ' libraries' rows.
@@ -256,11 +261,17 @@ Public Class frDocLib
             sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
             If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
 
+            sqlQuery = "SELECT  TOP(1) [LibCode] FROM [in letters nail] WHERE [LibCode] LIKE @LibCode"
+            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+            sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
+            If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
+
             sqlConnection.Close()
+            End Using
             Return iNext
         Catch exception As Exception
             MessageBox.Show(exception.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return 0
+            Return 1
         End Try
     End Function
 
@@ -285,7 +296,7 @@ Public Class frDocLib
             If Not IsNothing(str) Then
                 LibCode = objDocLibCollection.LibName(str).Code
                 ' Delete stays enabled only for a library other than lib1 that no record in the
-                ' three letter tables refers to.
+                ' four letter tables refers to.
                 If fnCheckForDelete(LibCode) > 0 Then
                     btDelete.Enabled = False
                 Else
@@ -308,7 +319,7 @@ Public Class frDocLib
             If fnMessageBox(myMsg, "CyraNia", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 rowindex = dgDocLibs.SelectedRows(0).Index
                 LibCode = objDocLibCollection.LibName(dgDocLibs.Rows(rowindex).Cells(0).Value).Code
-                fnDelete(LibCode)
+                If Not fnDelete(LibCode) Then Exit Sub
                 ' The database row is deleted first, then the grid row.
                 dgDocLibs.Rows.Remove(dgDocLibs.SelectedRows(0))
             End If
@@ -410,6 +421,7 @@ Public Class frDocLib
         Dim sqlQuery As String
         Dim iCount As Integer = 0
         Dim Files As Integer = 0
+        Using sqlConnection
         sqlConnection.Open()
         ' The four counts are added together. For example, 3 + 0 + 2 + 1 gives "Cards  6".
         sqlQuery = "select count(*) from [in letters] where LibCode=@LibCode"
@@ -429,6 +441,7 @@ Public Class frDocLib
         sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
         iCount += sqlCmd.ExecuteScalar
         sqlConnection.Close()
+        End Using
         Dim strPath As String = objDocLibCollection(strLibCode).FullPath
         ' GetFiles counts only files directly in the folder, not those in subfolders.
         Files = System.IO.Directory.GetFiles(strPath).Count
