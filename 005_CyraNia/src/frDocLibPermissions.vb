@@ -149,6 +149,7 @@ Public Class frDocLibPermissions
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            sqlConn.Close()
         End Try
     End Sub
 
@@ -241,6 +242,7 @@ Public Class frDocLibPermissions
 
         Catch exp As System.Exception
             MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            sqlConn.Close()
             fnAddPermission = False
         End Try
 
@@ -293,6 +295,7 @@ Public Class frDocLibPermissions
 
         Catch exp As System.Exception
             MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            sqlConn.Close()
         End Try
 
     End Sub
