@@ -122,7 +122,7 @@ Public Class frDocTemplateCategories
         Try
             If fnMessageBox(fnGetMsg(17), "CyraNia", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 Dim cmd As SqlCommand
-                Dim conn As SqlConnection = New SqlConnection(connStr)
+                Using conn As SqlConnection = New SqlConnection(connStr)
                 'declare command
                 conn.Open()
                 ' LibID is the one recorded in RowEnter for the selected row.
@@ -132,6 +132,7 @@ Public Class frDocTemplateCategories
 
                 cmd.ExecuteNonQuery()
                 conn.Close()
+                End Using
                 ' The collection is rebuilt before the grid reloads, because RowEnter and
                 ' CellBeginEdit map names to IDs through it.
                 fnCreateTemplateLibCollection("")
@@ -207,7 +208,7 @@ Public Class frDocTemplateCategories
             End If
             'declare command
             Dim cmd As SqlCommand
-            Dim conn As SqlConnection = New SqlConnection(connStr)
+            Using conn As SqlConnection = New SqlConnection(connStr)
             conn.Open()
             Dim strSQL As String = "INSERT INTO TemplateLib(libDescription) VALUES (@libDescription)"
 
@@ -216,6 +217,7 @@ Public Class frDocTemplateCategories
 
             cmd.ExecuteNonQuery()
             conn.Close()
+            End Using
             fnCreateTemplateLibCollection("")
             Return True
         Catch ex As Exception
@@ -237,7 +239,7 @@ Public Class frDocTemplateCategories
             End If
             'declare command
             Dim cmd As SqlCommand
-            Dim conn As SqlConnection = New SqlConnection(connStr)
+            Using conn As SqlConnection = New SqlConnection(connStr)
             conn.Open()
             Dim strSQL As String = "UPDATE [TemplateLib] SET [libDescription] = @libDescription WHERE LibID = " & LibID.ToString
 
@@ -246,6 +248,7 @@ Public Class frDocTemplateCategories
 
             cmd.ExecuteNonQuery()
             conn.Close()
+            End Using
             fnCreateTemplateLibCollection("")
             ' The templates screen is reloaded so that its rows show the new category name.
             frDocTemplates.subGetData()
