@@ -181,7 +181,7 @@ Public Class frDocTemplates
         On Error Resume Next
         ' A row without a TemplateDot file name cannot be opened, deleted, duplicated or updated,
         ' so all four buttons are disabled for it.
-        If IsDBNull(dgDocTemplates.SelectedRows(0).Cells(3).Value) = True Then 'TemplateDot is null
+        If IsDBNull(dgDocTemplates.Rows(e.RowIndex).Cells(3).Value) = True Then 'TemplateDot is null
             'disable open button
             btOpen.Enabled = False
             btDelete.Enabled = False
@@ -229,11 +229,16 @@ Public Class frDocTemplates
                 connection = New SqlConnection(connStr)
                 ' The id passes through CInt, so only an integer reaches the SQL text.
                 strSQL = "DELETE FROM [Templates] WHERE ID =" & CStr(intDBRow)
-                connection.Open()
-                command = New SqlCommand(strSQL, connection)
+                Try
+                    connection.Open()
+                    command = New SqlCommand(strSQL, connection)
 
-                command.ExecuteNonQuery()
-                connection.Close()
+                    Using command
+                        command.ExecuteNonQuery()
+                    End Using
+                Finally
+                    connection.Close()
+                End Try
                 'recreate collection
                 Call fnCreateTemplateCollection("")
 
