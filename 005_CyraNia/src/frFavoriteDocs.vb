@@ -172,7 +172,9 @@ Public Class frFavoriteDocs
                     .SuspendLayout()
                     ' An already open card of this type is closed first and then started again.
                     If fnIsFormOpen(.Name) Then .Close()
-                    subStartForm(frInLetter, Me, False)
+                End With
+                subStartForm(frInLetter, Me, False)
+                With frInLetter
                     .BringToFront()
                     ' The card number is set only after the form has been started.
                     .txtID.Text = lngDocID
@@ -182,7 +184,9 @@ Public Class frFavoriteDocs
                 With frOutletter
                     .SuspendLayout()
                     If fnIsFormOpen(.Name) Then .Close()
-                    subStartForm(frOutletter, Me, False)
+                End With
+                subStartForm(frOutletter, Me, False)
+                With frOutletter
                     .BringToFront()
                     .txtID.Text = lngDocID
                     .ResumeLayout()
@@ -191,7 +195,9 @@ Public Class frFavoriteDocs
                 With frInternalDoc
                     .SuspendLayout()
                     If fnIsFormOpen(.Name) Then .Close()
-                    subStartForm(frInternalDoc, Me, False)
+                End With
+                subStartForm(frInternalDoc, Me, False)
+                With frInternalDoc
                     .BringToFront()
                     .txtID.Text = lngDocID
                     .ResumeLayout()
