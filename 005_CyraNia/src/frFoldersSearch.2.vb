@@ -117,11 +117,12 @@ Partial Public Class frFoldersSearch
 
         'Make ALL ITEMs
         cmbCabinets.Items.Insert(0, "-ALL-")
+        Dim objDefaultCabinet As Object = cmbCabinets.Items.Item(Math.Min(1, cmbCabinets.Items.Count - 1))
         'Check if Last search is flagged to use the default or toolbar cabinet
         If LastCabinetFlag = -1 Or LastFolderFlag = -1 Then
-            cmbCabinets.Text = GetSetting("cyrania14", "defaults", "LastCabinet", cmbCabinets.Items.Item(1))
+            cmbCabinets.Text = GetSetting("cyrania14", "defaults", "LastCabinet", objDefaultCabinet)
         Else
-            cmbCabinets.Text = GetSetting("cyrania14", "defaults", "Cabinet", cmbCabinets.Items.Item(1))
+            cmbCabinets.Text = GetSetting("cyrania14", "defaults", "Cabinet", objDefaultCabinet)
         End If
 
         Dim intMonthsCount As Integer
@@ -141,7 +142,7 @@ Partial Public Class frFoldersSearch
         '-----------------Select the last used folder from the registry in tvFolders------
         If LastFolderFlag = -1 Then
             Dim strLastFolder As String
-            strLastFolder = GetSetting("cyrania14", "defaults", "LastFolder", cmbCabinets.Items.Item(1))
+            strLastFolder = GetSetting("cyrania14", "defaults", "LastFolder", objDefaultCabinet)
             strLastFolder = "/ " & Trim(Replace(strLastFolder, cmbCabinets.Text & " /", "", 1, 1, CompareMethod.Binary)) & " /"
             Dim objTreeNode As TreeNode
             Dim objTreeNodeRoot As TreeNode
@@ -340,7 +341,7 @@ Partial Public Class frFoldersSearch
             Cursor.Current = Cursors.Default
             Return True
         Catch exp As Exception
-
+            cnTemp.Close()
 
             MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -379,16 +380,16 @@ Partial Public Class frFoldersSearch
                 If cmbCareOf.Text = strAll Then
                     subPopulateCombo(cmbCareOf, strSql, connStr, "CareOf")
                 End If
-            ElseIf rbIn.Checked Then
-                strSql = "SELECT  DISTINCT CareOf FROM  tbFileContentTemp LEFT OUTER JOIN  " &
-                        " tbDocKeywords ON tbFileContentTemp.CodeType = tbDocKeywords.DocType AND tbFileContentTemp.id = tbDocKeywords.DocID WHERE (" &
-                        strKeyWordCriteria &
-                        ") AND  UserID='" & Replace(UserName, "'", "''") & "'  AND " & SearchCriteria &
-                        " GROUP BY id, [letter date],writer,subject,reference,classification,libcode,codetype,CareOf  HAVING Count(*) =" & lbKeywords.Items.Count.ToString
+            End If
+        ElseIf rbIn.Checked Then
+            strSql = "SELECT  DISTINCT CareOf FROM  tbFileContentTemp LEFT OUTER JOIN  " &
+                    " tbDocKeywords ON tbFileContentTemp.CodeType = tbDocKeywords.DocType AND tbFileContentTemp.id = tbDocKeywords.DocID WHERE (" &
+                    strKeyWordCriteria &
+                    ") AND  UserID='" & Replace(UserName, "'", "''") & "'  AND " & SearchCriteria &
+                    " GROUP BY id, [letter date],writer,subject,reference,classification,libcode,codetype,CareOf  HAVING Count(*) =" & lbKeywords.Items.Count.ToString
 
-                If cmbCareOf.Text = "" Then
-                    subPopulateCombo(cmbCareOf, strSql, connStr, "CareOf")
-                End If
+            If cmbCareOf.Text = "" Then
+                subPopulateCombo(cmbCareOf, strSql, connStr, "CareOf")
             End If
         End If
     End Sub
@@ -443,6 +444,7 @@ Partial Public Class frFoldersSearch
 
             subPopulateCombo(cmbKeyword, strSql, connStr, "keyword")
             cmbKeyword.Text = ""
+            Return True
         Catch exp As Exception
             MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
