@@ -316,16 +316,17 @@ Partial Public Class frFoldersSearch
         objConnection.Open()
         objDataReader = objCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ' The first id opens with AND and each later one with OR. For letters 5 and 7 this builds
-        ' " AND id=5 OR id=7", which the caller appends after its parenthesised criteria.
+        ' " AND (id=5 OR id=7)", which the caller appends after its parenthesised criteria.
         While objDataReader.Read()
             If NumberOfRecords = 0 Then
-                strID = strID & " AND id=" & objDataReader.Item("letterid").ToString
+                strID = strID & " AND (id=" & objDataReader.Item("letterid").ToString
             Else
                 strID = strID & " OR id=" & objDataReader.Item("letterid").ToString
             End If
             NumberOfRecords = NumberOfRecords + 1
         End While
         objDataReader.Close()
+        If NumberOfRecords > 0 Then strID = strID & ")"
         ' With no matching addressee the clause becomes " AND ID=0", so an addressee search that
         ' finds nothing still adds a condition rather than leaving the addressee out.
         If NumberOfRecords = 0 Then
