@@ -129,21 +129,27 @@ Partial Public Class frFoldersSearch
                 Case 1 'letter in
                     With frInLetter
                         If fnIsFormOpen(.Name) Then .Close()
-                        subStartForm(frInLetter, Me, False)
+                    End With
+                    subStartForm(frInLetter, Me, False)
+                    With frInLetter
                         .BringToFront()
                         .txtID.Text = idCard
                     End With
                 Case 2 'letter out
                     With frOutletter
                         If fnIsFormOpen(.Name) Then .Close()
-                        subStartForm(frOutletter, Me, False)
+                    End With
+                    subStartForm(frOutletter, Me, False)
+                    With frOutletter
                         .BringToFront()
                         .txtID.Text = idCard
                     End With
                 Case 4 'AP
                     With frInternalDoc
                         If fnIsFormOpen(.Name) Then .Close()
-                        subStartForm(frInternalDoc, Me, False)
+                    End With
+                    subStartForm(frInternalDoc, Me, False)
+                    With frInternalDoc
                         .BringToFront()
                         .txtID.Text = idCard
                     End With
@@ -162,13 +168,13 @@ Partial Public Class frFoldersSearch
         On Error Resume Next
         If dgView.SelectedCells.Count = 0 Then Exit Sub
 
-        Dim rowIndex = dgView.SelectedCells(0).RowIndex
+        Dim rowIndex = e.RowIndex
         dgView.Rows(rowIndex).Selected = True
         frMore.Dispose()
 
         ' A row with no id, such as the new-row placeholder, hides every card form instead of
         ' loading a card.
-        If IsNothing(dgView.SelectedRows(0).Cells(0).Value) Then
+        If IsNothing(dgView.Rows(rowIndex).Cells(0).Value) Then
             If fnIsFormOpen("frInLetter") Then
                 frInLetter.Visible = False
             End If
@@ -187,8 +193,8 @@ Partial Public Class frFoldersSearch
             Exit Sub
         End If
 
-        Dim idCard As Integer = dgView.SelectedRows(0).Cells(0).Value
-        Dim idCardType As Integer = dgView.SelectedRows(0).Cells(7).Value
+        Dim idCard As Integer = dgView.Rows(rowIndex).Cells(0).Value
+        Dim idCardType As Integer = dgView.Rows(rowIndex).Cells(7).Value
 
         fnCreateRecordCountLabel(bolFilter)
 
