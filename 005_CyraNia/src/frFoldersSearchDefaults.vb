@@ -94,7 +94,7 @@ Public Class frFoldersSearchDefaults
         Dim I As Integer   'counter 
         Dim sqlStr(10) As String 'sql query 
 
-        On Error Resume Next
+        On Error GoTo SaveFailed
 
         Cursor = System.Windows.Forms.Cursors.WaitCursor
 
@@ -102,16 +102,12 @@ Public Class frFoldersSearchDefaults
         sqlStr(2) = "UPDATE [employees] SET [Period]= @Period WHERE ID=@EmpID"
         sqlStr(3) = "UPDATE [employees] SET [RowAutoSize]= " & CInt(chkAutoSizeRow.Checked).ToString() & " WHERE ID=@EmpID"
 
-        LastCabinetFlag = CInt(chkCabinet.Checked)
         sqlStr(4) = "UPDATE [employees] SET [LastCabinet]= " & CInt(chkCabinet.Checked).ToString() & " WHERE ID=@EmpID"
 
-        LastFolderFlag = CInt(chkFolder.Checked)
         sqlStr(5) = "UPDATE [employees] SET [LastFolder]= " & CInt(chkFolder.Checked).ToString() & " WHERE ID=@EmpID"
 
-        LastDocTypeFlag = CInt(chkDocType.Checked)
         sqlStr(6) = "UPDATE [employees] SET [LastDocType]= " & CInt(chkDocType.Checked).ToString() & " WHERE ID=@EmpID"
 
-        ShowSubFoldersFlag = CInt(chkShowSubfolders.Checked)
         sqlStr(7) = "UPDATE [employees] SET [ShowSubFolders]= " & CInt(chkShowSubfolders.Checked).ToString() & " WHERE ID=@EmpID"
 
         sqlConnection.Open()
@@ -126,9 +122,20 @@ Public Class frFoldersSearchDefaults
 
         sqlConnection.Close()
 
+        LastCabinetFlag = CInt(chkCabinet.Checked)
+        LastFolderFlag = CInt(chkFolder.Checked)
+        LastDocTypeFlag = CInt(chkDocType.Checked)
+        ShowSubFoldersFlag = CInt(chkShowSubfolders.Checked)
+
         subUpdateRegistry()
 
         Cursor = System.Windows.Forms.Cursors.Default
+        Exit Sub
+
+SaveFailed:
+        sqlConnection.Close()
+        Cursor = System.Windows.Forms.Cursors.Default
+        MessageBox.Show(Err.Description, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class
