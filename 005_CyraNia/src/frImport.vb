@@ -27,13 +27,15 @@ Public Class frImport
                 If .ShowDialog = DialogResult.OK Then
                     FolderPath = .SelectedPath
                     txtSourceFolder.Text = FolderPath
+                Else
+                    FolderPath = txtSourceFolder.Text
                 End If
             End With
 
             lblRequiredSpace.Text = " "
 
             'save source path
-            SaveSetting("cyrania14", "defaults", "BulkImportPath", FolderPath)
+            If FolderPath <> "" Then SaveSetting("cyrania14", "defaults", "BulkImportPath", FolderPath)
 
             'provide array of directory filenames
             If FolderPath <> "" Then
@@ -191,7 +193,7 @@ Public Class frImport
     ''' this handler runs it again through the Else branch, which re-enables chkFolder.
     ''' </summary>
     Private Sub chkCabinet_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCabinet.CheckedChanged
-        If cmbCabinet.Text = "" Then
+        If cmbCabinet.Text = "" AndAlso chkCabinet.Checked = True Then
             chkCabinet.Checked = False
             Exit Sub
         End If
@@ -357,6 +359,10 @@ Public Class frImport
 
         'create new card
         NewCardID = fnNewCard(myDocType)
+        If NewCardID = 0 Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         'populate card
         myFileDateTime = FileDateTime(strFileNameFullPath)
@@ -368,7 +374,7 @@ Public Class frImport
         myFileNamePrefix = NewCardID & arDocTypeAbb
 
         'add file extension to numeric name
-        FileNewName = Replace(IO.Path.GetFileName(strFileNameFullPath), IO.Path.GetFileNameWithoutExtension(strFileNameFullPath), myFileNamePrefix)
+        FileNewName = myFileNamePrefix & IO.Path.GetExtension(strFileNameFullPath)
 
         'copy file to library
         File.Copy(strFileNameFullPath, IO.Path.Combine(myLibPath, FileNewName))
@@ -444,7 +450,7 @@ Public Class frImport
 
     Private Sub chkFolder_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFolder.CheckedChanged
 
-        If txtFolder.Text = "" Then
+        If txtFolder.Text = "" AndAlso chkFolder.Checked = True Then
             chkFolder.Checked = False
             Exit Sub
         End If
@@ -520,7 +526,8 @@ Public Class frImport
 
     ''' <summary>
     ''' With On Error Resume Next a failing statement is skipped and the loop carries on with the
-    ''' next one.
+    ''' next one; a file that is not copied is reported and stays in the list, and a card that
+    ''' cannot be created ends the import.
     ''' </summary>
     Private Sub subImport(ByVal strSourcePath As String, ByVal strTargetFolder As String) 'copy selected file(s) into selected doclib
         On Error Resume Next
@@ -595,6 +602,12 @@ Public Class frImport
 
             'create new card
             NewCardID = fnNewCard(myDocType)
+            If NewCardID = 0 Then
+                ProgressBar.Visible = False
+                lstFiles.ResumeLayout()
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End If
 
             'populate card
             myFileDate = FileDateTime(IO.Path.Combine(strSourcePath, (arFileNames(0))))
@@ -612,14 +625,19 @@ Public Class frImport
                 End If
 
                 'add file extension to numeric name
-                FileNewName = Replace(arFileNames(i), IO.Path.GetFileNameWithoutExtension(arFileNames(i)), myFileNamePrefix)
+                FileNewName = myFileNamePrefix & IO.Path.GetExtension(arFileNames(i))
 
                 'copy file to library
+                Err.Clear()
                 File.Copy(IO.Path.Combine(strSourcePath, (arFileNames(i))), IO.Path.Combine(myPath, FileNewName))
-                subAddToDocVersion(FileNewName, IO.Path.GetFileNameWithoutExtension(arFileNames(i)), myDocType, "Import", modTraceLog.BULK_IMPORT)
+                If Err.Number = 0 Then
+                    subAddToDocVersion(FileNewName, IO.Path.GetFileNameWithoutExtension(arFileNames(i)), myDocType, "Import", modTraceLog.BULK_IMPORT)
 
-                ' Removing by the stored bare name works because this mode lists bare names.
-                lstFiles.Items.Remove(arFileNames(i))
+                    ' Removing by the stored bare name works because this mode lists bare names.
+                    lstFiles.Items.Remove(arFileNames(i))
+                Else
+                    MessageBox.Show(Err.Description, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
                 ProgressBar.Value = i + 1
             Next
 
@@ -628,6 +646,7 @@ Public Class frImport
             For i = 0 To myDocCount - 1
                 'create new card
                 NewCardID = fnNewCard(myDocType)
+                If NewCardID = 0 Then Exit For
 
                 'populate card
                 myFileDate = FileDateTime(IO.Path.Combine(strSourcePath, (arFileNames(i))))
@@ -639,13 +658,18 @@ Public Class frImport
                 myFileNamePrefix = NewCardID & myAbb
 
                 'add file extension to numeric name
-                FileNewName = Replace(arFileNames(i), IO.Path.GetFileNameWithoutExtension(arFileNames(i)), myFileNamePrefix)
+                FileNewName = myFileNamePrefix & IO.Path.GetExtension(arFileNames(i))
 
                 'copy file to library
+                Err.Clear()
                 File.Copy(IO.Path.Combine(strSourcePath, (arFileNames(i))), IO.Path.Combine(myPath, FileNewName))
-                subAddToDocVersion(FileNewName, mySubject, myDocType, "Import", modTraceLog.BULK_IMPORT)
+                If Err.Number = 0 Then
+                    subAddToDocVersion(FileNewName, mySubject, myDocType, "Import", modTraceLog.BULK_IMPORT)
 
-                lstFiles.Items.Remove(arFileNames(i))
+                    lstFiles.Items.Remove(arFileNames(i))
+                Else
+                    MessageBox.Show(Err.Description, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
                 ProgressBar.Value = i + 1
             Next
 
@@ -692,9 +716,11 @@ Public Class frImport
             myCommand = New SqlCommand(mySQL, myConnect)
 
             myConnect.Open() ' Open the connection.
-
-            myCard = myCommand.ExecuteScalar 'add card and get card ID
-            myConnect.Close()
+            Try
+                myCard = myCommand.ExecuteScalar 'add card and get card ID
+            Finally
+                myConnect.Close()
+            End Try
 
             'add security (modSecurity)
             subAddSecurityToNewCard(myCard, DocType)
@@ -831,9 +857,9 @@ Public Class frImport
             mySQL = "INSERT INTO tbDocKeywords(DocID,DocType,DocKeywordID) VALUES(" & ID & "," & DocType & "," & KeywordID & ")"
             myCommand = New SqlCommand(mySQL, myConnect)
             myCommand.ExecuteNonQuery()
-
-            subAddParsedKeywords(ID, DocType, fnParseKeywords(ID, DocType))
         Next
+
+        subAddParsedKeywords(ID, DocType, fnParseKeywords(ID, DocType))
 
         myConnect.Close()
 
