@@ -152,8 +152,8 @@ Public Class frKeywords
 	' Modifications: 
 
 	Public Function fnNewCategory(strNewCategory As String) As Boolean
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			sqlCnx = New SqlConnection(connStr)
 			sqlCnx.Open()
 			Dim sqlInsert As String
@@ -166,6 +166,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 
@@ -178,14 +180,13 @@ Public Class frKeywords
 
 	Public Function fnNewKeyword(strNewKeyWord As String,
 								strCategory As String) As Boolean
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 
 			Dim CatID As Integer
 
-			strCategory = Replace(strCategory, "'", "''")
 			sqlCnx.Open()
 			Dim objKeywordCategory As KeywordCategories
 			objKeywordCategory = objKeywordCategories(strCategory)
@@ -202,6 +203,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 	'Purpose: Update an existing keyword 
@@ -211,13 +214,12 @@ Public Class frKeywords
 
 	Public Function fnUpdateKeyword(strNewKeyWord As String,
 								strCategory As String) As Boolean
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 
 			Dim catID As Integer
-			strCategory = Replace(strCategory, "'", "''")
 			sqlCnx.Open()
 			Dim objKeywordCategory As KeywordCategories
 			objKeywordCategory = objKeywordCategories(strCategory)
@@ -234,6 +236,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return True
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 
@@ -245,8 +249,8 @@ Public Class frKeywords
 	' Modifications: 
 
 	Public Function fnUpdateCategory(strNewCategory As String, ID As Integer) As Boolean
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 
@@ -261,6 +265,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 	' ================================================================
@@ -271,8 +277,8 @@ Public Class frKeywords
 	' Modifications: 
 
 	Public Function fnDeleteCategory(ID As Integer) As Boolean
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 
@@ -289,6 +295,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 	' ================================================================
@@ -299,8 +307,8 @@ Public Class frKeywords
 	' Modifications: 
 
 	Public Function fnDeleteKeyWord(ID As Integer) As Boolean
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 
@@ -317,6 +325,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 
@@ -363,6 +373,12 @@ Public Class frKeywords
 
 				' This refills the filter box and sets it back to "-ALL-".
 				fnPopulateSelectCategory()
+				' The keyword rows are reloaded so they show the current category names, and only
+				' then is a replaced name taken out of the category column.
+				fnGetKeywordsData()
+				If ID <> 0 Then
+					dgCombo.Items.Remove(strOldValue)
+				End If
 			Else
 				fnMessageBox(fnGetMsg(41), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 				dgCategories.CancelEdit()
@@ -378,8 +394,8 @@ Public Class frKeywords
 	Public Function fnCheckIfCategoryExists(strCategory As String) As Boolean
 		' Check in tbDocKeywordsCategories if there is already a record with this category
 		' If yes return true; if not return False
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 			Dim nRecords As Integer
@@ -404,13 +420,15 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 	Public Function fnCheckIfKeywordExists(strKeyword As String) As Boolean
 		' Check in tbDocKeywordsList if there is already a record with this keyword
 		' If yes return true; if not return False
+		Dim sqlCnx As SqlConnection = Nothing
 		Try
-			Dim sqlCnx As SqlConnection
 			Dim sqlCmd As SqlCommand
 			sqlCnx = New SqlConnection(connStr)
 			Dim nRecords As Integer
@@ -434,6 +452,8 @@ Public Class frKeywords
 		Catch exp As Exception
 			MessageBox.Show(exp.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
+		Finally
+			If sqlCnx IsNot Nothing Then sqlCnx.Dispose()
 		End Try
 	End Function
 
@@ -577,12 +597,16 @@ Public Class frKeywords
 	Private Sub TabCtrl_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabCtrl.SelectedIndexChanged
 		' The category filter only applies to the keywords tab, so it is hidden on the categories
 		' tab.
+		ID = 0
+		btDelete.Enabled = False
 		If TabCtrl.SelectedTab.Name = "TabPage1" Then
 			cmbSelectCategory.Visible = True
 			lblSelectCategory.Visible = True
+			If dgKeywords.CurrentRow IsNot Nothing Then dgKeywords_RowEnter(dgKeywords, New DataGridViewCellEventArgs(0, dgKeywords.CurrentRow.Index))
 		Else
 			cmbSelectCategory.Visible = False
 			lblSelectCategory.Visible = False
+			If dgCategories.CurrentRow IsNot Nothing Then dgCategories_RowEnter(dgCategories, New DataGridViewCellEventArgs(0, dgCategories.CurrentRow.Index))
 		End If
 
 	End Sub
