@@ -36,9 +36,9 @@ Public Class frKeywordsSelect
                 Case 8
                     txtBox = frImport.txtKeywords
                     btRemoveFromMykeywords.Visible = False
-                    ' This leaves one element in arKeywordID until the first add or remove
+                    ' This leaves arKeywordID empty until the first add or remove
                     ' rebuilds the array.
-                    ReDim arKeywordID(0)
+                    ReDim arKeywordID(-1)
             End Select
             'Specify Keywords
             cmbCategories.Items.Clear()
@@ -147,6 +147,7 @@ Public Class frKeywordsSelect
                 Next
                 txtBox.Text = strKeywords
             Case Else
+                If txtBox IsNot Nothing Then
                 strKeywords = fnParseKeywords(ID, ActiveCard)
                 txtBox.Text = strKeywords
                 subAddParsedKeywords(ID, ActiveCard, strKeywords)
@@ -154,6 +155,7 @@ Public Class frKeywordsSelect
                 ' value stored for this card.
                 If txtBox.Text <> oldKEYWORDS(ActiveCard) Then
                     bolDirty = True
+                End If
                 End If
         End Select
         subSavePosition(Me)
@@ -227,6 +229,8 @@ Public Class frKeywordsSelect
             subPopulateKeywords()
         Catch err As Exception
             connection.Close()
+            MessageBox.Show(err.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            subPopulateKeywords()
         End Try
     End Sub
     Private Sub btAddAll_Click(sender As Object, e As EventArgs) Handles btAddAll.Click
@@ -263,9 +267,9 @@ Public Class frKeywordsSelect
         Dim SQL As String
         Dim bi As DataGridViewRow
         Dim intDocID, DocType, keywordID As Integer
-        ' A failing statement is skipped and the loop moves on, so the cursor reset below always
-        ' runs.
-        On Error Resume Next
+        ' A failing statement stops the loop and jumps to the handler below, which resets the
+        ' cursor and shows the error.
+        On Error GoTo BulkError
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
         connection.Open()
         For Each bi In frFoldersSearch.dgView.SelectedRows
@@ -290,6 +294,11 @@ Public Class frKeywordsSelect
         Next
         connection.Close()
         Me.Cursor = Windows.Forms.Cursors.Default
+        Exit Sub
+BulkError:
+        connection.Close()
+        Me.Cursor = Windows.Forms.Cursors.Default
+        MessageBox.Show(Err.Description, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     Private Sub txtSearchKeyword_TextChanged(sender As Object, e As EventArgs) Handles txtSearchKeyword.TextChanged
