@@ -143,6 +143,7 @@ Public Class frLinkedDocs
 
                 ' Version 0 is the main document. Only higher versions are deleted as plain files.
                 If VerID > 0 Then
+                    Err.Clear()
                     Kill(strFilePath)
                     If Err.Number = 0 Then
                         dgDocVersions.Rows.Remove(Row)
@@ -344,7 +345,7 @@ Public Class frLinkedDocs
                     btDelete.Enabled = True
                     btRename.Enabled = True
 
-                    strFilePath = objDocVersionsCollection(dgDocVersions.SelectedRows(0).Cells(3).Value).FullPath
+                    strFilePath = objDocVersionsCollection(dgDocVersions.Rows(e.RowIndex).Cells(3).Value).FullPath
                     fileLength = My.Computer.FileSystem.GetFileInfo(strFilePath).Length
                     ' hh is the 12-hour clock with no AM/PM, so 14:30 shows as 02:30.
                     strLastModified = Format(System.IO.File.GetLastWriteTime(strFilePath), "dd-MMM-yy  hh:mm").ToString
@@ -405,13 +406,14 @@ Public Class frLinkedDocs
             Return objUserAccounts.UserID(EmployeeID).SecurityLevel
         End If
         ' "-1" maps to level 2 and "0" to level 1. Any other value falls through and the function
-        ' returns 0.
+        ' returns 1.
         If PermissionType = "-1" Then
             Return 2
         End If
         If PermissionType = "0" Then
             Return 1
         End If
+        Return 1
 
     End Function
 
