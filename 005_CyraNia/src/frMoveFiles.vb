@@ -155,9 +155,9 @@ Public Class frMoveFiles
                         CType(row.DataBoundItem, DataRowView).Delete()
                         i = i + 1
                     Next
+                    msgTxt = fnGetMsg(49)
+                    fnMessageBox(msgTxt, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 End If
-                msgTxt = fnGetMsg(49)
-                fnMessageBox(msgTxt, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             End If
             ProgressBar.Visible = False
             lblProgressBar.Text = ""
@@ -229,8 +229,9 @@ Public Class frMoveFiles
     End Sub
 
     Private Sub btMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btMove.Click
+        Dim dbCon As SqlClient.SqlConnection = Nothing
         Try
-            Dim dbCon As New SqlClient.SqlConnection(connStr)
+            dbCon = New SqlClient.SqlConnection(connStr)
             Dim strSQL As String
             Dim dbCMD As SqlClient.SqlCommand
             Dim IDF As Integer ' internal file number
@@ -300,13 +301,15 @@ Public Class frMoveFiles
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default
+            If dbCon IsNot Nothing Then dbCon.Close()
         End Try
 
     End Sub
 
     Private Sub btCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCopy.Click
+        Dim dbCon As SqlClient.SqlConnection = Nothing
         Try
-            Dim dbCon As New SqlClient.SqlConnection(connStr)
+            dbCon = New SqlClient.SqlConnection(connStr)
             Dim strSQL As String
             Dim dbCMD As SqlClient.SqlCommand
             Dim docLibCode, docLibName, docLibPath As String
@@ -416,13 +419,14 @@ Public Class frMoveFiles
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default
+            If dbCon IsNot Nothing Then dbCon.Close()
         End Try
     End Sub
 
     Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
-        ' On Error Resume Next lets a failed statement fall through to the next one, so one bad
-        ' row does not end the loop.
-        On Error Resume Next
+        ' On Error GoTo sends a failed statement to the handler below, which reports the error and
+        ' ends the loop.
+        On Error GoTo ErrHandler
         Dim dbCon As New SqlClient.SqlConnection(connStr)
         Dim strSQL As String
         Dim dbCMD As SqlClient.SqlCommand
@@ -474,11 +478,17 @@ Public Class frMoveFiles
             dbCon.Close()
         End If
         Me.Cursor = Cursors.Default
+        Exit Sub
+ErrHandler:
+        MessageBox.Show(Err.Description, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        dbCon.Close()
+        Me.Cursor = Cursors.Default
     End Sub
 
     Private Sub btRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRemove.Click
+        Dim dbCon As SqlClient.SqlConnection = Nothing
         Try
-            Dim dbCon As New SqlClient.SqlConnection(connStr)
+            dbCon = New SqlClient.SqlConnection(connStr)
             Dim strSQL As String
             Dim dbCMD As SqlClient.SqlCommand
             Dim cnt, IDF As Integer
@@ -525,6 +535,7 @@ Public Class frMoveFiles
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default
+            If dbCon IsNot Nothing Then dbCon.Close()
         End Try
     End Sub
 
@@ -601,8 +612,8 @@ Public Class frMoveFiles
                         currentNode.ForeColor = Color.Green
                     End If
                 End If
-                ' On the first pass parentNode is currentNode itself, so a folder shared with the
-                ' selected workgroup ends up green. Green is the only color tvFolders1_AfterSelect
+                ' On the first pass parentNode is currentNode itself, so an unlocked folder shared with
+                ' the selected workgroup ends up green. Green is the only color tvFolders1_AfterSelect
                 ' accepts as a move target.
                 If id_section <> 0 Then
                     currentNode.ForeColor = Color.Black
@@ -611,7 +622,7 @@ Public Class frMoveFiles
                         If parentNode.Tag = "locked" Then
                             parentNode.ForeColor = dpColorRed
                         End If
-                        If CDbl(objSectionCollection.SectionName(cmbWorkgroup.Text).ID) = id_section Then
+                        If CDbl(objSectionCollection.SectionName(cmbWorkgroup.Text).ID) = id_section AndAlso currentNode.Tag <> "locked" Then
                             currentNode.ForeColor = Color.Green
                         End If
                         parentNode = parentNode.Parent
@@ -629,6 +640,7 @@ Public Class frMoveFiles
             fnCreateTree1 = True
 
         Catch ex As Exception
+            TV.EndUpdate()
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             fnCreateTree1 = False
         End Try
@@ -647,8 +659,9 @@ Public Class frMoveFiles
     End Sub
 
     Private Sub btMoveToSection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btMoveToSection.Click
+        Dim dbCon As SqlClient.SqlConnection = Nothing
         Try
-            Dim dbCon As New SqlClient.SqlConnection(connStr)
+            dbCon = New SqlClient.SqlConnection(connStr)
             Dim strSQL As String
             Dim dbCMD As SqlClient.SqlCommand
             Dim cnt, IDF, count, intMoved As Integer
@@ -713,6 +726,7 @@ Public Class frMoveFiles
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default
+            If dbCon IsNot Nothing Then dbCon.Close()
         End Try
     End Sub
 
