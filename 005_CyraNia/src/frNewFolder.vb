@@ -7,6 +7,7 @@ Public Class frNewFolder
         txtDescription.Text = Trim(fnCheckNewName(txtDescription.Text))
 
         Cursor = Cursors.WaitCursor
+        Try
 
         ' check if it is a cabinet, folder or shared folder
         Select Case intNewFolder
@@ -144,7 +145,9 @@ Public Class frNewFolder
 
         End Select
 
-        Cursor = Cursors.Default
+        Finally
+            Cursor = Cursors.Default
+        End Try
 
     End Sub
 
