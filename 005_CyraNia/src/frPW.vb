@@ -65,12 +65,13 @@ Public Class frPW
             ' Only the row with UserName 'admin' is changed; if no such row exists nothing is
             ' updated, yet True is still returned.
             Dim sSQL As String = "UPDATE employees SET PW=@PW WHERE UserName='admin' "
-            Dim objCon As New SqlConnection(connStr)
-            Dim objCmd As New SqlCommand(sSQL, objCon)
-            objCmd.Parameters.AddWithValue("@PW", PW)
-            objCon.Open()
-            objCmd.ExecuteScalar()
-            objCon.Close()
+            Using objCon As New SqlConnection(connStr)
+                Dim objCmd As New SqlCommand(sSQL, objCon)
+                objCmd.Parameters.AddWithValue("@PW", PW)
+                objCon.Open()
+                objCmd.ExecuteScalar()
+                objCon.Close()
+            End Using
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
