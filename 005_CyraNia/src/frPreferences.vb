@@ -47,7 +47,7 @@ Public Class frPreferences
 
         chkAddKeywordToSubject.Visible = False
 
-        Dim AuditPeriod As VariantType
+        Dim AuditPeriod As Object
 
         ' Three modes. Admin with no EmployeeTemp edits the shared "0000" row. Admin with
         ' EmployeeTemp set edits that employee. Any other user edits their own EmployeeID.
@@ -125,7 +125,7 @@ Public Class frPreferences
         chkCabinet.Checked = fnLookup("LastCabinet", "employees", "ID='" & EmployeeTemp & "'")
         chkFolder.Checked = fnLookup("LastFolder", "employees", "ID='" & EmployeeTemp & "'")
         chkDocType.Checked = fnLookup("LastDocType", "employees", "ID='" & EmployeeTemp & "'")
-        chkShowSubfolders.Checked = fnLookup("ShowSubFolders", "employees", "ID='" & EmployeeID & "'")
+        chkShowSubfolders.Checked = fnLookup("ShowSubFolders", "employees", "ID='" & EmployeeTemp & "'")
         txtPeriod.Text = fnLookup("Period", "employees", "ID='" & EmployeeTemp & "'")
         chkAuditLog.Checked = fnLookup("ActivateAudit", "employees", "ID='0000'")
         ' A missing or non-numeric audit period is shown as 3 months.
@@ -498,7 +498,7 @@ Public Class frPreferences
         SQL(15) = "UPDATE [employees] SET [FolderOut]= " & strFolderOut & " WHERE ID='" & EmpID & "'"
 
         SQL(16) = "UPDATE [employees] SET [PageSize]= @Value WHERE ID='" & EmpID & "'"
-        Values(16) = txtAuditPeriod.Text
+        Values(16) = fnLookup("PageSize", "employees", "ID='" & EmpID & "'")
         SQL(17) = "UPDATE [employees] SET [Period]= @Value WHERE ID='" & EmpID & "'"
         Values(17) = txtPeriod.Text
 
