@@ -73,7 +73,7 @@ Public Class frScan
                 cmbPageSize.Text = objPageSizeCollection(CInt(objSqlReader.Item("PageSize"))).a
                 cmbRotation.Text = objSqlReader.Item("Rotation").ToString
                 txtMaxPages.Text = objSqlReader.Item("MaxPages").ToString
-                chkDuplex.Checked = CBool(objSqlReader.Item("Duplex"))
+                chkDuplex.Checked = CBool(objSqlReader.Item("Duplex")) AndAlso chkDuplex.Enabled
                 chkADF.Checked = CBool(objSqlReader.Item("ADF"))
                 chkPDF.Checked = CBool(objSqlReader.Item("Pdf"))
                 chkStamp.Checked = CBool(objSqlReader.Item("Stamp"))
@@ -130,15 +130,21 @@ Public Class frScan
 #Region "   docversion grid "
 
     ''' <summary>
-    ''' Rebuilds the version grid after a scan. When pages were appended and then converted to PDF,
-    ''' the selected row is removed, because the grid lists only .tif versions. It assumes a row is
-    ''' selected, which fnScan already requires before appending.
+    ''' Rebuilds the version grid from the files on disk after a scan; a TIFF converted to PDF is
+    ''' gone from it. The chosen version stays selected while it is listed.
     ''' </summary>
     Public Function fnDisplayLinkedDocs(ByVal AddToDoc As Boolean, ByVal PDF As Boolean) As Boolean
 
         fnCreateLinkedDocsCollection(txtCurrentLib, intCurrentID, intCurrentDocType, txtCurrentSubject)
 
+        Dim objSelectedVerID As Object = Nothing
+        If dgDocVersions.SelectedRows.Count > 0 Then objSelectedVerID = dgDocVersions.SelectedRows(0).Cells(0).Value
+        dgDocVersions.Rows.Clear()
         fnPopulateLinkedDocs()
+        dgDocVersions.ClearSelection()
+        For Each row As DataGridViewRow In dgDocVersions.Rows
+            If objSelectedVerID IsNot Nothing AndAlso CInt(row.Cells(0).Value) = CInt(objSelectedVerID) Then row.Selected = True
+        Next
         If dgDocVersions.Rows.Count = 0 Then
             dgDocVersions.Visible = False
             chkAddToDoc.Visible = False
@@ -148,16 +154,6 @@ Public Class frScan
             chkAddToDoc.Visible = True
             If AddToDoc Then
                 dgDocVersions.Visible = True
-                If PDF Then
-                    Dim RowIndex As Integer
-                    RowIndex = dgDocVersions.SelectedRows(0).Index
-                    dgDocVersions.Rows.RemoveAt(RowIndex)
-                    If dgDocVersions.Rows.Count = 0 Then
-                        chkAddToDoc.Checked = False
-                        chkAddToDoc.Visible = False
-                        dgDocVersions.Visible = False
-                    End If
-                End If
             Else
                 dgDocVersions.Visible = False
             End If
@@ -235,11 +231,15 @@ Public Class frScan
 #Region "    Select Scanner / Scan "
 
     ''' <summary>
-    ''' Settings are saved on every close, so bad text in the resolution, rotation or page fields
-    ''' raises an error here.
+    ''' Settings are saved on every close; bad text in the resolution, rotation or page fields is
+    ''' reported and the form still closes.
     ''' </summary>
     Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
-        fnSaveScanParameters()
+        Try
+            fnSaveScanParameters()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
         subSavePosition(Me)
         Me.Close()
     End Sub
@@ -396,6 +396,11 @@ Public Class frScan
         lblNumberOfPages.Visible = True
         lblNumberOfPages.Text = arCaptions(127) & " = " & CStr(TotalPages)
 
+        If TotalPages = 0 Then
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            Return False
+        End If
+
         ' FileName is reassigned to the converted file, so the version record points at the PDF
         ' rather than the TIFF. When the GdPicture registry flag is 0, fnImg2Pdf handles the stamp
         ' itself; otherwise the stamp is burned into the TIFF before conversion.
@@ -523,6 +528,7 @@ L1:
         Dim objSqlConnection As New SqlConnection(connStr)
 
         objSqlConnection.Open()
+        Try
 
         ' Checkbox values go through CInt, so checked is stored as -1 and unchecked as 0. CBool at
         ' load reads -1 back as True.
@@ -593,7 +599,9 @@ L1:
 
         End If
 
-        objSqlConnection.Close()
+        Finally
+            objSqlConnection.Close()
+        End Try
 
         Return True
 
