@@ -112,7 +112,7 @@ Public Class frSimilarWords
 
         Try
             If TmpWord <> "" Then
-                Dim dbConn As New SqlClient.SqlConnection(connStr)
+                Using dbConn As New SqlClient.SqlConnection(connStr)
                 Dim sqlStr As String = "INSERT INTO Keywords (Keyword) VALUES(@Keyword)"
                 Dim sqlCommand As New SqlClient.SqlCommand(sqlStr, dbConn)
                 sqlCommand.Parameters.AddWithValue("@Keyword", TmpWord)
@@ -137,6 +137,7 @@ Public Class frSimilarWords
                 dbConn.Open()
                 sqlCommand.ExecuteScalar()
                 dbConn.Close()
+                End Using
             End If
         Catch ex As Exception
             ' Error number 5 gets the same duplicate message as the lookup above. Other failures
@@ -155,7 +156,7 @@ Public Class frSimilarWords
                 Dim TmpWord As String = InputBox(arCaptions(181), "CyraNia")
                 TmpWord = Replace(TmpWord, "'", "")
                 If TmpWord <> "" Then
-                    Dim dbConn As New SqlClient.SqlConnection(connStr)
+                    Using dbConn As New SqlClient.SqlConnection(connStr)
                     Dim sqlStr As String = "INSERT INTO KeywordsSimilar (SimilarWord,KeyID) VALUES(@SimilarWord,@KeyID)"
                     Dim sqlCommand As New SqlClient.SqlCommand(sqlStr, dbConn)
                     sqlCommand.Parameters.AddWithValue("@SimilarWord", TmpWord)
@@ -163,6 +164,7 @@ Public Class frSimilarWords
                     dbConn.Open()
                     sqlCommand.ExecuteScalar()
                     dbConn.Close()
+                    End Using
                     fnGetDataWSimilarWords()
 
                     dgWordsSimilar.ClearSelection()
@@ -185,6 +187,10 @@ Public Class frSimilarWords
     End Sub
 
     Private Sub dgWord_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgWord.RowEnter
+        Me.BeginInvoke(New MethodInvoker(AddressOf subLoadSimilarWords))
+    End Sub
+
+    Private Sub subLoadSimilarWords()
         On Error Resume Next
         dgWordsSimilar.ClearSelection()
         fnGetDataWSimilarWords()
@@ -221,11 +227,12 @@ Public Class frSimilarWords
                 ' dgWordsSimilar.
                 dbConn.Open()
                 For Each dr As DataGridViewRow In dgWordsSimilar.SelectedRows
-                    ' The match is on the SimilarWord text alone. Rows with the same text under
-                    ' other keywords are deleted too.
-                    sqlStr = "DELETE FROM KeywordsSimilar WHERE SimilarWord=@SimilarWord"
+                    ' The match is on the SimilarWord text and KeyID, so only rows of this keyword
+                    ' are deleted.
+                    sqlStr = "DELETE FROM KeywordsSimilar WHERE SimilarWord=@SimilarWord AND KeyID=@KeyID"
                     sqlCommand = New SqlClient.SqlCommand(sqlStr, dbConn)
                     sqlCommand.Parameters.AddWithValue("@SimilarWord", dr.Cells(0).Value)
+                    sqlCommand.Parameters.AddWithValue("@KeyID", dr.Cells(1).Value)
                     sqlCommand.ExecuteScalar()
                 Next
                 dbConn.Close()
