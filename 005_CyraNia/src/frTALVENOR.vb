@@ -50,7 +50,7 @@ Public Class frTALVENOR
                     Case "txtInvoiceSum"
                         ' For example, 1234.5 is shown as "1,234.50". Maintenance would show
                         ' "1,234.5", and a dollar rate of 3.6 shows "3.600".
-                        ctrl.Text = Format(CSng(ctrl.Text), "###,##0.00")
+                        ctrl.Text = Format(CDec(ctrl.Text), "###,##0.00")
                     Case "txtMaintennance"
                         ctrl.Text = Format(CSng(ctrl.Text), "###,##0.##")
                     Case "txtDolarRate"
@@ -73,7 +73,6 @@ Public Class frTALVENOR
         ' An empty date is not checked and does not mark the card changed.
         If txtExpirayDate.Text <> "  /" Then
             If Not (e.IsValidInput) Then
-                bolDirty = False
                 Dim MaString As String
                 MaString = "Must be a valid date in the format MM/yyyy."
                 MessageBox.Show(MaString, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -101,10 +100,10 @@ Public Class frTALVENOR
             Dim strFinalExpiray As String
             Dim strCombos As String
             Dim strSql As String
-            ' The save runs only when bolDirty is set. A failed number or date check clears the
+            ' The save runs only when bolDirty is set. A failed number check clears the
             ' flag, so the next Deactivate saves nothing, not even fields changed earlier.
             If bolDirty Then
-                Dim myConnection As New System.Data.SqlClient.SqlConnection(connStr)
+                Using myConnection As New System.Data.SqlClient.SqlConnection(connStr)
                 Dim myCommand As New System.Data.SqlClient.SqlCommand
 
                 'Take all parameters
@@ -125,9 +124,9 @@ Public Class frTALVENOR
                 If txtInvoiceSum.Text = "" Then
                     strInvoiceSum = "NULL"
                 Else
-                    ' CSng turns the formatted text back into a bare number for the SQL text, so
+                    ' CDec turns the formatted text back into a bare number for the SQL text, so
                     ' "1,234.50" is written as 1234.5. An empty box is written as NULL.
-                    strInvoiceSum = CSng(txtInvoiceSum.Text)
+                    strInvoiceSum = CDec(txtInvoiceSum.Text)
                 End If
 
                 If txtMaintennance.Text = "" Then
@@ -170,6 +169,7 @@ Public Class frTALVENOR
                 ' The flag is cleared only after the update succeeds.
                 bolDirty = False
                 Beep()
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
