@@ -283,7 +283,10 @@ End Sub
 
 Private Sub txtUserName_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserName.Leave
     On Error Resume Next
-    If strOriginalValue = txtUserName.Text Then Exit Sub
+    If strOriginalValue = txtUserName.Text Then
+        SetNewCurrentLanguage()
+        Exit Sub
+    End If
 
     Dim strUpdateValue As String
     Dim strUpdateName As String
@@ -296,7 +299,9 @@ Private Sub txtUserName_Leave(ByVal sender As Object, ByVal e As System.EventArg
             Dim strMessage As String = fnGetMsg(75)
 
             fnMessageBox(strMessage, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
+            SetNewCurrentLanguage()
             txtUserName.Focus()
+            Exit Sub
         End If
         strUpdateName = "UserName"
         fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text)
@@ -317,10 +322,10 @@ End Sub
 ''' the error.
 ''' </summary>
 Function fnUpdate(ByVal strNewValue As String, ByVal strUpdateField As String, ByVal Criteria As String) As Boolean
+    Dim conn As SqlConnection = Nothing
     Try
 
         Dim command As SqlCommand
-        Dim conn As SqlConnection
         Dim sSQL As String
 
         conn = New SqlConnection(connStr)
@@ -336,6 +341,7 @@ Function fnUpdate(ByVal strNewValue As String, ByVal strUpdateField As String, B
 
         fnUpdate = True
     Catch ex As Exception
+        If conn IsNot Nothing Then conn.Close()
         MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Call modCreateCollections.fnCreateUsersCollection("")
         fnUpdate = False
@@ -467,7 +473,7 @@ End Sub
 
 Private Sub txtPW_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPW.Enter
     ' The box is cleared on entry, so a value loaded by RowEnter is never edited in place. Only
-    ' newly typed text reaches btApplyPW.
+    ' newly typed text reaches btApplyPW; the stored hash left in the box is refused there.
     txtPW.Text = ""
     txtPW.PasswordChar = "*"
     txtPW.ForeColor = Color.Black
@@ -549,7 +555,7 @@ Private Function fnRefreshGrid(ByVal strSortColumn As String, ByVal strSortOrder
 
     ' The accounts named xfer and admin never appear in the list, so they cannot be edited or
     ' deleted from this screen.
-    strSelectCommand = "SELECT  * FROM Employees WHERE  UserName <> 'xfer' AND UserName <> 'admin' AND section like'" & strSection & "' ORDER BY '" & strSortColumn & "' " & strSortOrder & ",Fname,Lname"
+    strSelectCommand = "SELECT  * FROM Employees WHERE  UserName <> 'xfer' AND UserName <> 'admin' AND section like'" & strSection & "' ORDER BY " & strSortColumn & " " & strSortOrder & ",Fname,Lname"
     Call GetData(strSelectCommand)
     Return True
 End Function
@@ -659,6 +665,10 @@ End Sub
 Private Sub btApplyPW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btApplyPW.Click
     Dim strUpdateValue As String
     Dim strUpdateName As String
+    If Me.txtPW.Text <> "" AndAlso Me.txtPW.Text = objUserAccounts(Me.txtUserName.Text).PW Then
+        txtPW.Focus()
+        Exit Sub
+    End If
     ' Only the hash of the trimmed text is stored, and a confirmed blank password stores the hash
     ' of "".
     strUpdateValue = Hash(Trim(Me.txtPW.Text))
@@ -666,7 +676,7 @@ Private Sub btApplyPW_Click(ByVal sender As System.Object, ByVal e As System.Eve
     If Me.txtPW.Text = "" Then
         Dim dr As DialogResult = MessageBox.Show("You are to apply a blank password." & vbCrLf & "are you sure", "CyraNia", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         If dr = Windows.Forms.DialogResult.Yes Then
-            fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text)
+            If Not fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text) Then Exit Sub
             Call modCreateCollections.fnCreateUsersCollection("")
             MessageBox.Show("A blank password was applied successefully", "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Information)
             txtPW.PasswordChar = ""
@@ -676,7 +686,7 @@ Private Sub btApplyPW_Click(ByVal sender As System.Object, ByVal e As System.Eve
             txtPW.Focus()
         End If
     Else
-        fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text)
+        If Not fnUpdate(strUpdateValue, strUpdateName, Me.txtID.Text) Then Exit Sub
         Call modCreateCollections.fnCreateUsersCollection("")
         txtPW.PasswordChar = "*"
         txtPW.ForeColor = Color.Black
@@ -760,9 +770,9 @@ End Sub
 
 Private Sub btNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btNew.Click
     'create new employee
+    Dim conn As SqlConnection = Nothing
     Try
         Dim command As SqlCommand
-        Dim conn As SqlConnection
         Dim sSQL, sID, sUserName, SectionID As String
         Dim intFolderID As Integer
         Dim strCabinet As String
@@ -845,6 +855,7 @@ Private Sub btNew_Click(ByVal sender As System.Object, ByVal e As System.EventAr
 
         txtFname.Select()
     Catch ex As Exception
+        If conn IsNot Nothing Then conn.Close()
         MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
 End Sub
