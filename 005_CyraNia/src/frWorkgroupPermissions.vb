@@ -156,7 +156,7 @@ Partial Public Class frWorkgroupPermissions
     Private Sub btAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAdd.Click
 
         Dim mycmd As SqlClient.SqlCommand
-        Dim myConnection As SqlClient.SqlConnection
+        Dim myConnection As SqlClient.SqlConnection = Nothing
         Dim strPermission As String
         Dim lngSectionID As Integer
         Dim strSectionDescription As String
@@ -194,6 +194,8 @@ Partial Public Class frWorkgroupPermissions
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If myConnection IsNot Nothing Then myConnection.Close()
         End Try
 
     End Sub
@@ -201,7 +203,7 @@ Partial Public Class frWorkgroupPermissions
     Private Sub btRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRemove.Click
 
         Dim mycmd As SqlClient.SqlCommand
-        Dim myConnection As SqlClient.SqlConnection
+        Dim myConnection As SqlClient.SqlConnection = Nothing
         Dim strPermission As String
         Dim lngSectionID As Integer
         Dim objRow As DataGridViewRow
@@ -237,6 +239,8 @@ Partial Public Class frWorkgroupPermissions
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If myConnection IsNot Nothing Then myConnection.Close()
         End Try
 
 
@@ -249,14 +253,16 @@ Partial Public Class frWorkgroupPermissions
         If e.ColumnIndex = 1 Then
 
             Dim mycmd As SqlClient.SqlCommand
-            Dim myConnection As SqlClient.SqlConnection
+            Dim myConnection As SqlClient.SqlConnection = Nothing
             Dim intWrgrpIndex As Integer
             Dim strSql As String
             Dim lngSectionID As Integer
 
             ' Under Option Strict Off, True converts to -1, so a stored 0 is written back as -1
             ' and any nonzero value as 0. The update runs as soon as the cell is entered, not when
-            ' the box is ticked.
+            ' the box is ticked; entered without the mouse, the box is set to the stored value (a
+            ' click into the box turns it itself).
+            Try
             intWrgrpIndex = dgWrgrp.Rows(e.RowIndex).Cells(1).Value
             If intWrgrpIndex = 0 Then
                 intWrgrpIndex = True
@@ -280,6 +286,13 @@ Partial Public Class frWorkgroupPermissions
             mycmd.ExecuteNonQuery()
 
             myConnection.Close()
+
+            If Control.MouseButtons = MouseButtons.None Then dgWrgrp.Rows(e.RowIndex).Cells(1).Value = CBool(intWrgrpIndex)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                If myConnection IsNot Nothing Then myConnection.Close()
+            End Try
            
         End If
 
