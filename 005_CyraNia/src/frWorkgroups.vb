@@ -270,7 +270,7 @@ Public Class frWorkgroups
     ''' </summary>
     Function fnUpdateWorkgroup(ByVal strNewworkgroup As String) As Boolean
         Try
-            If fnCountRecords("Section", "SectionDescription", strNewworkgroup) > 0 Then
+            If String.Compare(strNewworkgroup, strOldValue, True) <> 0 AndAlso fnCountRecords("Section", "SectionDescription", strNewworkgroup) > 0 Then
                 fnMessageBox(fnGetMsg(20), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Return False
             End If
@@ -409,6 +409,8 @@ Public Class frWorkgroups
     ''' <summary>
     ''' Any entry into the check box cell, by mouse or keyboard, writes the opposite value to the
     ''' database. 0 becomes -1; anything else, including True (which CInt turns into -1), becomes 0.
+    ''' Entered without the mouse, the box is set to the stored value; a click into the box turns
+    ''' it itself.
     ''' </summary>
     Private Sub dgUsers_CellEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgUsers.CellEnter
         If e.ColumnIndex = 1 Then
@@ -432,6 +434,7 @@ Public Class frWorkgroups
             objConnection.Open()
             objCommand.ExecuteNonQuery()
             objConnection.Close()
+            If Control.MouseButtons = MouseButtons.None Then dgUsers.Rows(e.RowIndex).Cells(1).Value = CBool(value)
         End If
     End Sub
     Private Sub dgUsers_RowEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgUsers.RowEnter, dgUsers.CellClick
