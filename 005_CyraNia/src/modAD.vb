@@ -9,7 +9,7 @@ Module modAD
     '
     Function GetDirectoryEntry() As DirectoryEntry
         '
-        Dim oDE As DirectoryEntry = New DirectoryEntry("LDAP://directory.example", "administrator", "<PASSWORD>")
+        Dim oDE As DirectoryEntry = New DirectoryEntry("LDAP://directory.example")
         oDE.AuthenticationType = AuthenticationTypes.Secure
         '
         Return oDE
