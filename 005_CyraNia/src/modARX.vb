@@ -4,21 +4,22 @@ Module modARX
 
         Try
             Dim lng As Integer
-            Dim strOmniSign As String
 
             Dim strTemp As String = My.Computer.FileSystem.SpecialDirectories.Temp
             Dim strTempPath As String = IO.Path.Combine(strTemp, IO.Path.GetFileName(strFullPath))
-            ' Both paths are quoted so that spaces in them survive the command line.
-            strOmniSign = """" & fnGetOmniSign() & """ """ & strTempPath & """"
 
             IO.File.Copy(strFullPath, strTempPath, True)
 
-            ' With Wait True and no timeout, Shell blocks until the tool exits and then returns 0,
-            ' not the tool's exit code.
-            lng = Shell(strOmniSign, AppWinStyle.NormalFocus, True)
+            ' The tool is run to completion and its exit code is read once it has exited. The path
+            ' is quoted so that spaces in it survive the command line.
+            Dim prc As Diagnostics.Process = Diagnostics.Process.Start(fnGetOmniSign(), """" & strTempPath & """")
+            prc.WaitForExit()
+            lng = prc.ExitCode
             If lng = 0 Then
                 Dim strSuccess As String = "Document signed successfully"
                 MessageBox.Show(strSuccess, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                Return False
             End If
 
             IO.File.Copy(strTempPath, strFullPath, True)
