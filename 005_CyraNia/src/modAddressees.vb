@@ -5,7 +5,7 @@ Module modAddressees
     '
     Public Sub subPopulateAddressesListBox(ByVal CardID As Integer)
         Try
-            Dim sqlr As SqlDataReader
+            Dim sqlr As SqlDataReader = Nothing
             Dim sqlCmd As SqlCommand
             Dim sqlConn As SqlConnection
             Dim tmpAddressee As Addressee
@@ -19,6 +19,7 @@ Module modAddressees
             sqlConn = New SqlConnection(connStr)
             sqlCmd = New SqlCommand(tmpCmd, sqlConn)
             '
+            Try
             sqlConn.Open()
             '
             sqlr = sqlCmd.ExecuteReader(CommandBehavior.CloseConnection)
@@ -50,7 +51,10 @@ Module modAddressees
                 frOutletter.lbAddressees.Items.Add(New MyList(tmpAddressee.Name, tmpAddressee.ID))
             Loop
             '
-            sqlConn.Close()
+            Finally
+                If sqlr IsNot Nothing Then sqlr.Close()
+                sqlConn.Close()
+            End Try
         Catch ex As Exception
             ' Any failure shows the message and leaves the rows already added in the list, so the
             ' list may be partly filled.
