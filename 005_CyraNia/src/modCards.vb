@@ -731,6 +731,7 @@ Module modCards
                                 .btSendMail.Enabled = False
                                 .btDelete.Enabled = False
                                 .btAlert.Enabled = False
+                                subButtons(DocType, fnCheckIntegrity(DocType))
 
                                 ' For a new out letter the tab pages stay disabled as well.
                                 If ID = 0 Then
@@ -1293,6 +1294,7 @@ Module modCards
 
         ' The unsaved-changes flag is cleared only after the update and the traces have run.
         bolDirty = False
+        Return True
     End Function
 
 
@@ -2128,8 +2130,8 @@ errHandler:
             DocType = objDocVersionsCollection(strFileName).DocType
             strVerPath = objDocVersionsCollection.verID(0).Subject
             strOldName = objDocVersionsCollection(strFileName).Subject
-            If strVersionName <> strOldName Then
-                subAddTrace(DocID, modTraceLog.CHANGE_VER_NAME, strDocPath, DocType, strVerPath, strOldName, strVersionName, "Rename version")
+            If strVerDescription <> strOldName Then
+                subAddTrace(DocID, modTraceLog.CHANGE_VER_NAME, strDocPath, DocType, strVerPath, strOldName, strVerDescription, "Rename version")
 
             End If
 
