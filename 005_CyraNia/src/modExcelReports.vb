@@ -42,6 +42,7 @@ Module modExcelReports
             conDB = New SqlConnection(connStr)
             ' Row 1 holds the folder path and row 2 the headers, so data starts at row 3.
             i = 3
+            Try
             For Each row In frFoldersSearch.dgView.Rows
                 objIDs = row.Cells(0).Value
                 docType = row.Cells(7).Value
@@ -103,6 +104,15 @@ Module modExcelReports
             ' The name has no extension, so the file is opened below with ".xlsx" added.
             xFileName = Path.Combine(sFolder, Format((Now), "dd_MM_yyyy_HH_mm_ss")).ToString
             objSheet.SaveAs(xFileName)
+            Catch
+                conDB.Close()
+                objBook.Close(False)
+                oExcel.Quit()
+                releaseObject(oExcel)
+                releaseObject(objBook)
+                releaseObject(objSheet)
+                Throw
+            End Try
             objBook.Close()
             oExcel.Quit()
             Cursor.Current = Cursors.Default
