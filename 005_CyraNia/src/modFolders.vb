@@ -49,6 +49,7 @@ Module modFolders
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            cnFolders.Close()
             fnGetFolders = N
         End Try
 L1:
@@ -140,6 +141,7 @@ L1:
                             ' with the user's SectionID gets the forbidden icon.
                             If objSharedFoldersCollection(CInt(arFolderTree(6, i))).SectionID <> SectionID Then
                                 objNode.StateImageKey = "data_forbidden.png"
+                                objNode.ForeColor = Color.White
                             Else
                                 objNode.ForeColor = Color.Black
                                 ' The walk climbs to, but does not include, the cabinet root. Each
@@ -159,6 +161,7 @@ L1:
                         ElseIf VER = 3 Then 'Assume The V is the V level
                             If objSharedFoldersCollection(CInt(arFolderTree(6, i))).SectionID <> SectionID Then
                                 objNode.StateImageKey = "data_forbidden.png"
+                                objNode.ForeColor = Color.White
                             Else
                                 objNode.ForeColor = Color.Black
                                 Dim tNode As TreeNode = objNode
@@ -219,6 +222,7 @@ L1:
             fnCreateTree = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            TV.EndUpdate()
             fnCreateTree = False
         End Try
 
@@ -487,6 +491,7 @@ L0:
         Exit Function
 
 L1:
+        If cnCabinets IsNot Nothing Then cnCabinets.Close()
         If Err.Number = 5 Then
             fnMessageBox(fnGetMsg(10), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Exit Function
@@ -1220,9 +1225,10 @@ L0:
             ' ORDER BY FileName places a folder before its subfolders. Each parent therefore
             ' exists before its children are added, and the rename prompt below fires on the top
             ' folder.
-            strCmdString = "SELECT * FROM [Files] WHERE FileName LIKE @OldPath + '%' AND FileCategoryID=@OldCabinet ORDER BY FileName"
+            strCmdString = "SELECT * FROM [Files] WHERE (FileName = @OldPath OR FileName LIKE @OldPath + ' /%') AND FileCategoryID=@OldCabinet ORDER BY FileName"
             cmdSelect = New SqlCommand(strCmdString, cnCopyFolder)
-            cmdSelect.Parameters.AddWithValue("@OldPath", If(strOldPath, ""))
+            ' A cabinet's path ends in " /", which is taken off so that its folders match.
+            cmdSelect.Parameters.AddWithValue("@OldPath", Trim(If(strOldPath, "").TrimEnd("/"c)))
             cmdSelect.Parameters.AddWithValue("@OldCabinet", If(strOldCabinet, ""))
             cnCopyFolder.Open()
 
@@ -1260,6 +1266,7 @@ L0:
                             ' already added stay.
                             If n(UBound(n)) = "" Then
                                 fnCopyFolder = False
+                                dgr.Close()
                                 Exit Function
                             End If
 
@@ -1277,6 +1284,7 @@ L0:
                             If intResult > 0 Then
                                 MessageBox.Show(fnGetMsg(9) & " - " & fnGetMsg(125), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 fnCopyFolder = False
+                                dgr.Close()
                                 Exit Function
                             End If
 
@@ -1288,6 +1296,7 @@ L0:
 
                 Catch ex As Exception
                     cnCopyFolder.Close()
+                    Throw
                 End Try
 
             Loop
@@ -1319,7 +1328,8 @@ L0:
             Dim intActive As Integer
 
             ' Example: with strOld "Cab / A" and strNew "Box / B / A", x is 8, so "Cab / A / X"
-            ' becomes "Box / B / A / X". Letters are matched with strOld, folders with strOldPath.
+            ' becomes "Box / B / A / X". Folders and letters are matched with strOldPath, the moved
+            ' folder and what lies under it.
             x = Len(strOld) + 1 'to remove old cabinet name then replace it with the new name
 
 
@@ -1350,22 +1360,21 @@ L0:
             cnMoveFolder.Open()
             cmd.Connection = cnMoveFolder
             cmd.Parameters.AddWithValue("@New", If(strNew, ""))
-            cmd.Parameters.AddWithValue("@Old", If(strOld, ""))
-            cmd.Parameters.AddWithValue("@OldPath", If(strOldPath, ""))
+            cmd.Parameters.AddWithValue("@OldPath", Trim(If(strOldPath, "").TrimEnd("/"c)))
             cmd.Parameters.AddWithValue("@Cabinet", If(strNewCabinet, ""))
 
             ' Folder rows also move to the new cabinet. The letter tables change only their path
             ' text, and fnSyncFolderID brings their FolderID in line with it.
-            cmd.CommandText = "UPDATE [files]  SET [filename] =@New+ SUBSTRING([filename]," & x.ToString & ",500) , FileCategoryID=@Cabinet WHERE  [FileName] LIKE @OldPath + '%'"
+            cmd.CommandText = "UPDATE [files]  SET [filename] =@New+ SUBSTRING([filename]," & x.ToString & ",500) , FileCategoryID=@Cabinet WHERE  ([FileName] = @OldPath OR [FileName] LIKE @OldPath + ' /%')"
             cmd.ExecuteNonQuery()
 
-            cmd.CommandText = "UPDATE [out letters]  SET [project] =@New+ SUBSTRING([project]," & x.ToString & ",500)  WHERE  [project] LIKE @Old + '%'"
+            cmd.CommandText = "UPDATE [out letters]  SET [project] =@New+ SUBSTRING([project]," & x.ToString & ",500)  WHERE  ([project] = @OldPath OR [project] LIKE @OldPath + ' /%')"
             cmd.ExecuteNonQuery()
 
-            cmd.CommandText = "UPDATE [out letters nail]  SET [project] =@New+ SUBSTRING([project]," & x.ToString & ",500)  WHERE  [project] LIKE @Old + '%'"
+            cmd.CommandText = "UPDATE [out letters nail]  SET [project] =@New+ SUBSTRING([project]," & x.ToString & ",500)  WHERE  ([project] = @OldPath OR [project] LIKE @OldPath + ' /%')"
             cmd.ExecuteNonQuery()
 
-            cmd.CommandText = "UPDATE [in letters]  SET [file] =@New+ SUBSTRING([file]," & x.ToString & ",500)  WHERE  [file] LIKE @Old + '%'"
+            cmd.CommandText = "UPDATE [in letters]  SET [file] =@New+ SUBSTRING([file]," & x.ToString & ",500)  WHERE  ([file] = @OldPath OR [file] LIKE @OldPath + ' /%')"
             cmd.ExecuteNonQuery()
 
             cnMoveFolder.Close()
@@ -1915,6 +1924,7 @@ L0:
             intCount = fnCountFoldersRecursive(node)
             intTotal = intTotal + intCount
         Next
+        fnCountFoldersRecursive = intTotal + 1
     End Function
 
     Public Sub ClearBackColor(ByVal nodes As TreeNodeCollection)
