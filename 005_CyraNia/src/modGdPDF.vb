@@ -75,7 +75,8 @@ Module modGdPDF
                             Else
                                 Application.DoEvents()
 
-                                If myPdf.SaveToFile(strPdfName) <> GdPictureStatus.OK Then
+                                gst = myPdf.SaveToFile(strPdfName)
+                                If gst <> GdPictureStatus.OK Then
                                     MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     strResult = ""
 
@@ -84,10 +85,10 @@ Module modGdPDF
                                 myPdf.CloseDocument()
                                 GdPatent.ReleaseGdPictureImage(imgTiff)
 
-                                ' Success is judged by the PDF being on disk, not by the save
-                                ' status, and this check overwrites the "" set above. The source
+                                ' Success needs an OK save status and the PDF being on disk,
+                                ' and this check overwrites the "" set above. The source
                                 ' TIFF is deleted only here. Dir returns "" when no file matches.
-                                If Dir(strPdfName) <> "" Then
+                                If gst = GdPictureStatus.OK AndAlso Dir(strPdfName) <> "" Then
                                     Kill(ImageFullPath)
                                     strResult = strPdfName
                                 Else
@@ -115,13 +116,13 @@ Module modGdPDF
                                 Application.DoEvents()
                             Next
                             If Not blnPageFailed Then
-                                myPdf.SaveToFile(strPdfName)
-                                If myPdf.GetStat() <> GdPictureStatus.OK Then
+                                gst = myPdf.SaveToFile(strPdfName)
+                                If gst <> GdPictureStatus.OK Then
                                     MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End If
                                 myPdf.CloseDocument()
                                 GdPatent.ReleaseGdPictureImage(imgTiff)
-                                If Dir(strPdfName) <> "" Then
+                                If gst = GdPictureStatus.OK AndAlso Dir(strPdfName) <> "" Then
                                     Kill(ImageFullPath)
                                     strResult = strPdfName
                                 Else
@@ -142,6 +143,8 @@ Module modGdPDF
             End If
             Return strResult
         Catch ex As Exception
+            frMsg.Dispose()
+            System.Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -216,6 +219,8 @@ Module modGdPDF
             Return strResult
 
         Catch ex As Exception
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            frMsg.Dispose()
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -237,6 +242,7 @@ Module modGdPDF
             & Space(4) & dtDate _
             & Space(4) & StrOrgName & Space(4)
         Dim tempPath As String = Nothing
+        Dim doc As Integer = 0
 
         Dim LicenseManager As New LicenseManager
         LicenseManager.RegisterKEY(gdKeyTwain9)
@@ -257,7 +263,7 @@ Module modGdPDF
 
         Try
 
-            Dim doc As Integer = GdInstance.CreateGdPictureImageFromFile(ImageFullPath)
+            doc = GdInstance.CreateGdPictureImageFromFile(ImageFullPath)
 
             If GdInstance.TiffIsMultiPage(doc) Then
                 Dim numPages As Integer = GdInstance.TiffGetPageCount(doc)
@@ -282,6 +288,7 @@ Module modGdPDF
                     tempPath = IO.Path.Combine(Path.GetTempPath(), IO.Path.GetFileName(ImageFullPath))
                     GdInstance.TiffSaveMultiPageToFile(doc, tempPath, TiffCompression.TiffCompressionLZW)
                     GdInstance.ReleaseGdPictureImage(doc)
+                    doc = 0
                 End If
             Else
                 ' A single page is stamped "1/1", without the spaces used in the multipage form.
@@ -295,6 +302,7 @@ Module modGdPDF
                     tempPath = IO.Path.Combine(Path.GetTempPath(), IO.Path.GetFileName(ImageFullPath))
                     GdInstance.SaveAsTIFF(doc, tempPath, TiffCompression.TiffCompressionLZW)
                     GdInstance.ReleaseGdPictureImage(doc)
+                    doc = 0
                 End If
             End If
 
@@ -311,6 +319,10 @@ Module modGdPDF
             System.Windows.Forms.Cursor.Current = Cursors.Default
 
         Catch ex As Exception
+            If doc <> 0 Then GdInstance.ReleaseGdPictureImage(doc)
+            GdInstance.Dispose()
+            frMsg.Dispose()
+            System.Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -370,7 +382,8 @@ Module modGdPDF
                             Else
                                 Application.DoEvents()
 
-                                If myPdf.SaveToFile(strPdfName) <> GdPictureStatus.OK Then
+                                gst = myPdf.SaveToFile(strPdfName)
+                                If gst <> GdPictureStatus.OK Then
                                     MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     strResult = ""
 
@@ -379,9 +392,9 @@ Module modGdPDF
                                 myPdf.CloseDocument()
                                 GdPatent.ReleaseGdPictureImage(imgTiff)
 
-                                ' Success is judged by the PDF being on disk, not by the save
-                                ' status. The source TIFF is deleted only here.
-                                If Dir(strPdfName) <> "" Then
+                                ' Success needs an OK save status and the PDF being on disk.
+                                ' The source TIFF is deleted only here.
+                                If gst = GdPictureStatus.OK AndAlso Dir(strPdfName) <> "" Then
                                     Kill(ImageFullPath)
                                     strResult = strPdfName
                                 Else
@@ -407,13 +420,13 @@ Module modGdPDF
                                 Application.DoEvents()
                             Next
                             If Not blnPageFailed Then
-                                myPdf.SaveToFile(strPdfName)
-                                If myPdf.GetStat() <> GdPictureStatus.OK Then
+                                gst = myPdf.SaveToFile(strPdfName)
+                                If gst <> GdPictureStatus.OK Then
                                     MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End If
                                 myPdf.CloseDocument()
                                 GdPatent.ReleaseGdPictureImage(imgTiff)
-                                If Dir(strPdfName) <> "" Then
+                                If gst = GdPictureStatus.OK AndAlso Dir(strPdfName) <> "" Then
                                     Kill(ImageFullPath)
                                     strResult = strPdfName
                                 Else
@@ -432,6 +445,8 @@ Module modGdPDF
             End If
             Return strResult
         Catch ex As Exception
+            frMsg.Dispose()
+            System.Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
