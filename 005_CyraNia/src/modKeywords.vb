@@ -21,12 +21,15 @@ Module modKeywords
         End Select
 
         strSQL = "UPDATE " & strTable & "SET Keywords=@Keywords WHERE id=" & ID.ToString
-        dbConn.Open()
-        dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
-        ' A Nothing list is stored as an empty string, not as NULL.
-        dbComm.Parameters.AddWithValue("@Keywords", If(strKeywordsList, String.Empty))
-        dbComm.ExecuteNonQuery()
-        dbConn.Close()
+        Try
+            dbConn.Open()
+            dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
+            ' A Nothing list is stored as an empty string, not as NULL.
+            dbComm.Parameters.AddWithValue("@Keywords", If(strKeywordsList, String.Empty))
+            dbComm.ExecuteNonQuery()
+        Finally
+            dbConn.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -43,6 +46,7 @@ Module modKeywords
         Dim strList As String
         Dim strUpdateSQL As String
 
+        Try
         'in
         strSQL = "SELECT ID FROM [in letters]"
         Cursor.Current = Cursors.WaitCursor
@@ -101,5 +105,11 @@ Module modKeywords
         Loop
         dbConn.Close()
         Cursor.Current = Cursors.Default
+        Finally
+            If drConn IsNot Nothing Then drConn.Close()
+            dbConn2.Close()
+            dbConn.Close()
+            Cursor.Current = Cursors.Default
+        End Try
     End Sub
 End Module
