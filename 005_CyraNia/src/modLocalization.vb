@@ -61,6 +61,7 @@ Module modLocalization
             " FROM tbCaptions"
         cmd = New SqlCommand(sqlselect, conn)
         conn.Open()
+        Try
 
         ' read the result of sql
         Dim reader As SqlDataReader = cmd.ExecuteReader()
@@ -74,7 +75,9 @@ Module modLocalization
             arCaptions(intKey) = reader("strCaption").ToString()
         End While
         reader.Close()
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
     End Sub
     Public Function fnGetMsg(ID As Integer) As String
         ' Rebuilds the shared connStr on every call.
