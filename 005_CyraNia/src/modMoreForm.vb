@@ -214,18 +214,18 @@ Module modMoreForm
         On Error Resume Next
         With frMore
             arTXT(0) = frMore.txtBox0.Text
-            ' These quote-doubled values go only into the subject text; the columns get the raw
+            ' These values go only into the subject text; the columns get the raw
             ' box text through the parameters below.
-            arTXT(1) = Replace(.txtBox1.Text, "'", "''") & IIf(.txtBox1.Text = "", "", strMore)
-            arTXT(2) = Replace(.txtBox2.Text, "'", "''") & IIf(.txtBox2.Text = "", "", strMore)
-            arTXT(3) = Replace(.txtBox3.Text, "'", "''") & IIf(.txtBox3.Text = "", "", strMore)
-            arTXT(4) = Replace(.txtBox4.Text, "'", "''") & IIf(.txtBox4.Text = "", "", strMore)
-            arTXT(5) = Replace(.txtBox5.Text, "'", "''") & IIf(.txtBox5.Text = "", "", strMore)
-            arTXT(6) = Replace(.txtBox6.Text, "'", "''") & IIf(.txtBox6.Text = "", "", strMore)
-            arTXT(7) = Replace(.txtBox7.Text, "'", "''") & IIf(.txtBox7.Text = "", "", strMore)
-            arTXT(8) = Replace(.txtBox8.Text, "'", "''") & IIf(.txtBox8.Text = "", "", strMore)
-            arTXT(9) = Replace(.txtBox9.Text, "'", "''") & IIf(.txtBox9.Text = "", "", strMore)
-            arTXT(10) = Replace(.txtBox10.Text, "'", "''") & IIf(.txtBox10.Text = "", "", strMore)
+            arTXT(1) = .txtBox1.Text & IIf(.txtBox1.Text = "", "", strMore)
+            arTXT(2) = .txtBox2.Text & IIf(.txtBox2.Text = "", "", strMore)
+            arTXT(3) = .txtBox3.Text & IIf(.txtBox3.Text = "", "", strMore)
+            arTXT(4) = .txtBox4.Text & IIf(.txtBox4.Text = "", "", strMore)
+            arTXT(5) = .txtBox5.Text & IIf(.txtBox5.Text = "", "", strMore)
+            arTXT(6) = .txtBox6.Text & IIf(.txtBox6.Text = "", "", strMore)
+            arTXT(7) = .txtBox7.Text & IIf(.txtBox7.Text = "", "", strMore)
+            arTXT(8) = .txtBox8.Text & IIf(.txtBox8.Text = "", "", strMore)
+            arTXT(9) = .txtBox9.Text & IIf(.txtBox9.Text = "", "", strMore)
+            arTXT(10) = .txtBox10.Text & IIf(.txtBox10.Text = "", "", strMore)
 
             strFldValues = " SET TXT_1=@TXT_1,TXT_2=@TXT_2,TXT_3=@TXT_3,TXT_4=@TXT_4,TXT_5=@TXT_5," &
                         "TXT_6=@TXT_6,TXT_7=@TXT_7,TXT_8=@TXT_8,TXT_9=@TXT_9,TXT_10=@TXT_10"
@@ -242,19 +242,17 @@ Module modMoreForm
             strTitleNEW = vbCrLf & "#" & strMore & arTXT(1) & arTXT(2) & arTXT(3) & arTXT(4) & arTXT(5) & arTXT(6) & arTXT(7) & arTXT(8) & arTXT(9) & arTXT(10) & "#"
         End If
 
+        On Error GoTo L0
         Select Case DocType
             Case 1
                 strCmdTyp = "UPDATE [in letters] "
                 NewCardID = frInLetter.txtID.Text
-                frInLetter.txtSubject.Text = arTXT(0) & strTitleNEW
             Case 2
                 strCmdTyp = "UPDATE [out letters] "
                 NewCardID = frOutletter.txtID.Text
-                frOutletter.txtSubject.Text = arTXT(0) & strTitleNEW
             Case 4
                 strCmdTyp = "UPDATE [out letters nail] "
                 NewCardID = frInternalDoc.txtID.Text
-                frInternalDoc.txtSubject.Text = arTXT(0) & strTitleNEW
         End Select
 
         strCmd = strCmdTyp & strFldValues & " WHERE ID=" & NewCardID
@@ -275,11 +273,24 @@ Module modMoreForm
         objSqlCmd.ExecuteNonQuery()
         objSqlCn.Close()
 
+        Select Case DocType
+            Case 1
+                frInLetter.txtSubject.Text = arTXT(0) & strTitleNEW
+            Case 2
+                frOutletter.txtSubject.Text = arTXT(0) & strTitleNEW
+            Case 4
+                frInternalDoc.txtSubject.Text = arTXT(0) & strTitleNEW
+        End Select
+
         'update
         Call fnUpdateCard(NewCardID, DocType, DocType, arTXT(0) & strTitleNEW, "NA")
+        Exit Sub
+L0:
+        MessageBox.Show(Err.Description, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error) : objSqlCn.Close()
     End Sub
     Private Sub subNewCaption(TagID As Integer, Caption As String, Section As Integer)
         Dim objSqlCmd As SqlClient.SqlCommand
+        Dim bolStored As Boolean
         Dim objSqlCn As New SqlClient.SqlConnection(connStr)
         ' Resume Next at L0 skips any failing statement, such as the insert, and runs the next
         ' one, so the caption update is still attempted.
@@ -300,10 +311,12 @@ Module modMoreForm
 
         objSqlCmd = New SqlClient.SqlCommand(strUpdate, objSqlCn)
         objSqlCmd.Parameters.AddWithValue("@Caption", Caption)
-        objSqlCmd.ExecuteNonQuery()
+        bolStored = objSqlCmd.ExecuteNonQuery() > 0
 
         objSqlCn.Close()
         Cursor.Current = Cursors.Default
+        On Error GoTo 0
+        If Not bolStored Then Throw New InvalidOperationException("Caption was not saved.")
         Exit Sub
 L0:
         Resume Next
@@ -316,9 +329,10 @@ L0:
             strNewCakption = InputBox(fnGetMsg(7), fnGetMsg(8))
             ' An empty entry, which InputBox also returns on Cancel, leaves the caption unchanged.
             If strNewCakption = "" Then Exit Sub
+            Err.Clear()
             Call subNewCaption(lbl.Tag, strNewCakption, SectionID)
-            ' The label shows the new text even if storing it failed, because errors are skipped.
-            lbl.Text = strNewCakption
+            ' The label shows the new text only when storing it succeeded.
+            If Err.Number = 0 Then lbl.Text = strNewCakption
         End If
     End Sub
     Public Sub subGetCaptions()
