@@ -232,9 +232,9 @@ Partial Module modOffice
                         bm(16, 2) = objFolderCollection.FullPath(.txtFolder.Text).CabinetID
                         bm(17, 2) = .txtFolder.Text
                         bm(19, 2) = .txtID.Text
-                        ' Val reads the digits at the end of the new path. A path ending in 3
+                        ' fnGetTrailingNumber reads the digits at the end of the new path. A path ending in 3
                         ' gives 3; one ending in a letter gives 0.
-                        bm(20, 2) = Val(StrReverse(myOriginalFullPath))
+                        bm(20, 2) = fnGetTrailingNumber(myOriginalFullPath)
                         bm(31, 2) = .txtNote.Text
                         bm(32, 2) = String.Empty  'Card Body
 
@@ -283,7 +283,7 @@ Partial Module modOffice
                         bm(16, 2) = objFolderCollection.FullPath(.txtFolder.Text).CabinetID
                         bm(17, 2) = .txtFolder.Text
                         bm(19, 2) = .txtID.Text
-                        bm(20, 2) = Val(StrReverse(myOriginalFullPath))
+                        bm(20, 2) = fnGetTrailingNumber(myOriginalFullPath)
                         bm(31, 2) = .txtNote.Text
                         bm(32, 2) = String.Empty
 
@@ -400,6 +400,14 @@ Partial Module modOffice
         Return fnLookup(strFieldname, tblName, "ID=" & ID)
     End Function
 
+    Private Function fnGetTrailingNumber(ByVal strPath As String) As Double
+        Dim n As Integer = 0
+        Do While n < strPath.Length AndAlso strPath(strPath.Length - 1 - n) >= "0"c AndAlso strPath(strPath.Length - 1 - n) <= "9"c
+            n += 1
+        Loop
+        Return Val(strPath.Substring(strPath.Length - n))
+    End Function
+
 
     ''' <summary>
     ''' Always reads the internal document form and checks for the "M" file, whatever CardType is.
@@ -471,7 +479,7 @@ Partial Module modOffice
                 bm(16, 2) = objFolderCollection.FullPath(.txtFolder.Text).CabinetID
                 bm(17, 2) = .txtFolder.Text
                 bm(19, 2) = .txtID.Text
-                bm(20, 2) = Val(StrReverse(myOriginalFullPath))
+                bm(20, 2) = fnGetTrailingNumber(myOriginalFullPath)
                 bm(31, 2) = .txtNote.Text
                 bm(32, 2) = String.Empty
 
@@ -687,7 +695,7 @@ Partial Module modOffice
         Catch ex As Exception
 
             Call MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
+            Return Nothing
         End Try
 
     End Function
@@ -700,7 +708,7 @@ Partial Module modOffice
             Select Case strExtention
                 Case ".doc", ".docx", ".txt", ".log"
                     fnLoadWord()
-                    oWord.Documents.Open(strFullPath)
+                    Dim oPdfDoc As Word.Document = oWord.Documents.Open(strFullPath)
                     ' Drops the extension so the PDF save adds its own. For example,
                     ' "D:\out\a.doc" becomes "D:\out\a", and Word writes "D:\out\a.pdf".
                     strNewFullPath = System.IO.Path.GetDirectoryName(strNewFullPath) & "\" & System.IO.Path.GetFileNameWithoutExtension(strNewFullPath)
@@ -708,10 +716,15 @@ Partial Module modOffice
 
                     oWord.Visible = False
                     oWord.WindowState = WdWindowState.wdWindowStateMinimize
-                    ' Quit discards unsaved changes in every document open in this Word instance,
-                    ' which may be a session the user already had open before fnLoadWord attached
-                    ' to it.
-                    oWord.Quit(Microsoft.Office.Interop.Word.WdSaveOptions.wdDoNotSaveChanges)
+                    ' Only the converted document is closed. Word is quit only when no document is
+                    ' left in it, so a session the user already had open before fnLoadWord
+                    ' attached to it keeps its work.
+                    oPdfDoc.Close(WdSaveOptions.wdDoNotSaveChanges)
+                    If oWord.Documents.Count = 0 Then
+                        oWord.Quit(Microsoft.Office.Interop.Word.WdSaveOptions.wdDoNotSaveChanges)
+                    Else
+                        oWord.Visible = True
+                    End If
                 Case ".xls", ".xlsx", ".pot", ".potx"
 
             End Select
@@ -747,7 +760,7 @@ Partial Module modOffice
         If Not CBool(myPDF) Then
             fnPrintPDF = strInputFile
         Else
-            strOutputFile = Replace(strInputFile, strExtension, ".pdf")
+            strOutputFile = IO.Path.ChangeExtension(strInputFile, ".pdf")
 
             If System.IO.File.Exists(strOutputFile) Then
                 ' The source is deleted only once the PDF is found. Otherwise "" is returned and
@@ -779,6 +792,8 @@ Partial Module modOffice
 
         Dim XCreate As Object
         Dim X As Object
+        Dim oapp As Excel.Application = Nothing
+        Dim objppt As PowerPoint.Application = Nothing
         XCreate = CreateObject("doc_Creator.Application")
         ' A GUID name in docCreator's temp folder keeps separate conversions from sharing a spool
         ' file. It is deleted after CREATE.
@@ -795,7 +810,6 @@ Partial Module modOffice
 
                 Case ".xls", ".xlsx", ".xlsm", ".xlsb"
 
-                    Dim oapp As Excel.Application
                     Dim WB As Excel.Workbook
                     oapp = CreateObject("Excel.Application")
 
@@ -830,8 +844,8 @@ Partial Module modOffice
                     wapp.DisplayAlerts = WdAlertLevel.wdAlertsNone
 
                     ' From here to the end of the function, errors are skipped instead of jumping
-                    ' to Error_Handler. Failures in the Word and PowerPoint branches and in the
-                    ' docCreator steps below never reach the handler.
+                    ' to Error_Handler. Failures in this Word branch and in the docCreator steps
+                    ' below never reach the handler.
                     On Error Resume Next
                     wdoc = wapp.Documents.Open(strFullInputPath, False, True)
                     If Err.Number <> 0 Then
@@ -866,7 +880,6 @@ Partial Module modOffice
 
                 Case ".ppt", ".pptx", ".pptm"
 
-                    Dim objppt As PowerPoint.Application
                     Dim objpr As PowerPoint.Presentation
 
                     objppt = CreateObject("PowerPoint.Application")
@@ -922,6 +935,9 @@ Error_Handler:
         Else
             MsgBox(Err.Description & " " & Str(Err), MsgBoxStyle.Critical, "CyraNia")
         End If
+        If Not oapp Is Nothing Then oapp.Quit()
+        If Not objppt Is Nothing Then objppt.Quit()
+        If Not String.IsNullOrEmpty(strOutputFile) Then System.IO.File.Delete(strOutputFile)
         Resume Error_Handler_Exit
 
     End Function
@@ -931,8 +947,9 @@ Error_Handler:
 
         fnLoadWord()
         Dim strVersion As String = oWord.Version
-        ' Closes Word even when fnLoadWord attached to a session the user had open.
-        oWord.Quit()
+        ' Closes Word only when it holds no documents, so a session the user had open keeps its
+        ' work.
+        If oWord.Documents.Count = 0 Then oWord.Quit()
         Return strVersion
 
     End Function
