@@ -10,7 +10,7 @@ Module modPDF
         Dim strExt As String = IO.Path.GetExtension(strInputFile)
         ' The output keeps the input's folder and name with a .pdf extension, e.g. scan01.tif
         ' becomes scan01.pdf.
-        Dim strOutputFile As String = Replace(strInputFile, strExt, ".pdf")
+        Dim strOutputFile As String = IO.Path.ChangeExtension(strInputFile, ".pdf")
         Dim obj = CreateObject("APToolkit.Object")
         ' A return code of 1 means success. Other codes are reported below.
         Dim rv As Long = obj.TIFFToPDF(strInputFile, strOutputFile)
@@ -66,6 +66,7 @@ PDFError:
         ' The PDF is built in memory because the input file is also the destination. It is saved
         ' only after the input is closed.
         rv = pdf.OpenOutputFile("memory")
+        rv = pdf.OpenInputFile(strOutput)
         'sets font name and font size
         FontName = "Arial"
         FontSize = "8"

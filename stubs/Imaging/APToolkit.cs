@@ -54,13 +54,21 @@ namespace APToolkit
             return 1;
         }
 
-        /// <summary>Opens the PDF as the input file and returns its page count.</summary>
+        /// <summary>The page count of the PDF; it does not open the PDF as the input file.</summary>
         public int NumPages(string inputFile)
+        {
+            using (MemoryStream ms = new MemoryStream(File.ReadAllBytes(inputFile)))
+            using (PdfDocument pdf = PdfReader.Open(ms, PdfDocumentOpenMode.Import))
+                return pdf.PageCount;
+        }
+
+        /// <summary>Opens the PDF as the input file that CopyForm copies from.</summary>
+        public int OpenInputFile(string inputFile)
         {
             CloseInputFile();
             using (MemoryStream ms = new MemoryStream(File.ReadAllBytes(inputFile)))
                 input = PdfReader.Open(ms, PdfDocumentOpenMode.Import);
-            return input.PageCount;
+            return 0;
         }
 
         /// <summary>Starts the output: "memory" keeps it for SaveMemoryToDisk, else a file path.</summary>
