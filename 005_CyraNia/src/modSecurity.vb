@@ -42,17 +42,18 @@ Module modSecurity                              'CyraNia-SecurityModule
         Try
             If VER = 3 Then
 
-                Dim conn As New SqlConnection(connStr)
-                Dim cmd As New SqlCommand()
-                cmd.CommandType = CommandType.StoredProcedure
-                cmd.CommandText = "spDocPermissionsSharedFoldersCard"
-                cmd.Connection = conn
-                cmd.Parameters.AddWithValue("@DocID", ID)
-                cmd.Parameters.AddWithValue("@DocType", DocType)
+                Using conn As New SqlConnection(connStr)
+                    Dim cmd As New SqlCommand()
+                    cmd.CommandType = CommandType.StoredProcedure
+                    cmd.CommandText = "spDocPermissionsSharedFoldersCard"
+                    cmd.Connection = conn
+                    cmd.Parameters.AddWithValue("@DocID", ID)
+                    cmd.Parameters.AddWithValue("@DocType", DocType)
 
-                conn.Open()
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                    conn.Open()
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
+                End Using
             End If
 
         Catch ex As Exception
@@ -83,16 +84,17 @@ Module modSecurity                              'CyraNia-SecurityModule
 
         Try
             If VER = 3 Then
-                Dim conn As New SqlConnection(connStr)
-                Dim cmd As New SqlCommand()
-                cmd.CommandType = CommandType.StoredProcedure
-                cmd.CommandText = "spDocPermissionsRemoveAll"
-                cmd.Connection = conn
-                cmd.CommandTimeout = intTimeOut
+                Using conn As New SqlConnection(connStr)
+                    Dim cmd As New SqlCommand()
+                    cmd.CommandType = CommandType.StoredProcedure
+                    cmd.CommandText = "spDocPermissionsRemoveAll"
+                    cmd.Connection = conn
+                    cmd.CommandTimeout = intTimeOut
 
-                conn.Open()
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                    conn.Open()
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
+                End Using
             End If
 
 
@@ -105,16 +107,17 @@ Module modSecurity                              'CyraNia-SecurityModule
     Public Sub subResetSharedPermissions()
         Try
             If VER = 3 Then
-                Dim conn As New SqlConnection(connStr)
-                Dim cmd As New SqlCommand()
-                cmd.CommandType = CommandType.StoredProcedure
-                cmd.CommandText = "spDocPermissionsSharedFolders"
-                cmd.Connection = conn
-                cmd.CommandTimeout = intTimeOut
+                Using conn As New SqlConnection(connStr)
+                    Dim cmd As New SqlCommand()
+                    cmd.CommandType = CommandType.StoredProcedure
+                    cmd.CommandText = "spDocPermissionsSharedFolders"
+                    cmd.Connection = conn
+                    cmd.CommandTimeout = intTimeOut
 
-                conn.Open()
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                    conn.Open()
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
+                End Using
             End If
 
 
@@ -127,16 +130,17 @@ Module modSecurity                              'CyraNia-SecurityModule
     Public Sub subResetDocPermissions()
         Try
             If VER = 3 Then
-                Dim conn As New SqlConnection(connStr)
-                Dim cmd As New SqlCommand()
-                cmd.CommandType = CommandType.StoredProcedure
-                cmd.CommandText = "spDocPermissionsAdmin"
-                cmd.Connection = conn
-                cmd.CommandTimeout = intTimeOut
+                Using conn As New SqlConnection(connStr)
+                    Dim cmd As New SqlCommand()
+                    cmd.CommandType = CommandType.StoredProcedure
+                    cmd.CommandText = "spDocPermissionsAdmin"
+                    cmd.Connection = conn
+                    cmd.CommandTimeout = intTimeOut
 
-                conn.Open()
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                    conn.Open()
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
+                End Using
             End If
 
 
@@ -240,16 +244,17 @@ err_:
     Public Sub subResetDocPermissionsPersonal()
         Try
             If VER = 3 Then
-                Dim conn As New SqlConnection(connStr)
-                Dim cmd As New SqlCommand()
-                cmd.CommandType = CommandType.StoredProcedure
-                cmd.CommandText = "spDocPermissionsPersonal"
-                cmd.Connection = conn
+                Using conn As New SqlConnection(connStr)
+                    Dim cmd As New SqlCommand()
+                    cmd.CommandType = CommandType.StoredProcedure
+                    cmd.CommandText = "spDocPermissionsPersonal"
+                    cmd.Connection = conn
 
 
-                conn.Open()
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                    conn.Open()
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
+                End Using
             End If
 
 
