@@ -11,7 +11,7 @@ Public Class frInstallSQL
 
     Private Function fnRunProcess(ByVal strCmd As String, ByVal strArg As String) As Integer
         Dim pInfo As System.Diagnostics.ProcessStartInfo
-        Dim p As System.Diagnostics.Process
+        Dim p As System.Diagnostics.Process = Nothing
         Dim ReturnValue As Integer = -1
         Try
             p = System.Diagnostics.Process.Start(strCmd, strArg)
@@ -28,6 +28,8 @@ Public Class frInstallSQL
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If p IsNot Nothing Then p.Dispose()
         End Try
     End Function
 
