@@ -13,12 +13,21 @@ Public Class DocLibCollection
         End Get
     End Property
     Public Sub Add(ByVal newDocLib As DocLib)
-        List.Add(newDocLib)
         ' A value equal to any key already stored, even from another field, makes Hashtable.Add
-        ' throw.
-        HT.Add(newDocLib.Code.ToLower, newDocLib)
-        HT.Add(newDocLib.Name.ToLower, newDocLib)
-        HT.Add(newDocLib.FullPath.ToLower, newDocLib)
+        ' throw; the keys added before it are taken out again and the list is left as it was.
+        Dim strKeys() As String = {newDocLib.Code.ToLower, newDocLib.Name.ToLower, newDocLib.FullPath.ToLower}
+        Dim i As Integer
+        Try
+            For i = 0 To strKeys.Length - 1
+                HT.Add(strKeys(i), newDocLib)
+            Next
+        Catch
+            For j As Integer = 0 To i - 1
+                HT.Remove(strKeys(j))
+            Next
+            Throw
+        End Try
+        List.Add(newDocLib)
     End Sub
     Public Sub Remove(ByVal oldDocLib As DocLib)
         List.Remove(oldDocLib)
