@@ -129,6 +129,7 @@ Public Class ExcelRibbon
                 subFormInitialize()
             Else
                 frMain.Close()
+                Exit Sub
             End If
 
             subFormInitialize()
