@@ -34,12 +34,22 @@ Public Class UserAcountCollection
     End Property
 
     Public Sub Add(ByVal newUser As UserAccount)
-        List.Add(newUser)
         ' Three lowercased keys share one table; a second user with the same full name makes Add
-        ' throw, leaving it in the list.
-        UserIDHashtable.Add(newUser.ID.ToLower, newUser)
-        UserIDHashtable.Add(newUser.FullName.ToLower, newUser)
-        UserIDHashtable.Add(newUser.UserName.ToLower, newUser)
+        ' throw, and the keys added before it are taken out again, so the list stays as it was.
+        Dim keys() As String = {newUser.ID.ToLower, newUser.FullName.ToLower, newUser.UserName.ToLower}
+        Dim added As Integer = 0
+        Try
+            For Each key As String In keys
+                UserIDHashtable.Add(key, newUser)
+                added += 1
+            Next
+        Catch
+            For i As Integer = 0 To added - 1
+                UserIDHashtable.Remove(keys(i))
+            Next
+            Throw
+        End Try
+        List.Add(newUser)
 
     End Sub
     Public Sub Remove(ByVal oldUser As UserAccount)
