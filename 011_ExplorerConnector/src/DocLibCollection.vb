@@ -16,11 +16,21 @@ Public Class DocLibCollection
     End Property
 
     Sub Add(ByVal newDocLib As DocLib)
+        ' Keys go in first, so a repeated key throws before the list holds the item; code "HR"
+        ' with name "hr" both become "hr", so such a library throws too.
+        AddKeys(newDocLib)
         List.Add(newDocLib)
-        ' A repeated key throws after the list already holds the item; code "HR" with name "hr"
-        ' both become "hr".
-        DocLibHashtable.Add(newDocLib.Code.ToLower, newDocLib)
-        DocLibHashtable.Add(newDocLib.Name.ToLower, newDocLib)
+    End Sub
+
+    Private Sub AddKeys(ByVal entry As DocLib)
+        Dim codeKey As String = entry.Code.ToLower
+        objDocLibHashTable.Add(codeKey, entry)
+        Try
+            objDocLibHashTable.Add(entry.Name.ToLower, entry)
+        Catch
+            objDocLibHashTable.Remove(codeKey)
+            Throw
+        End Try
     End Sub
 
     Sub Remove(ByVal oldDocLib As DocLib)
@@ -53,7 +63,16 @@ Public Class DocLibCollection
             Return CType(obj, DocLib)
         End Get
         Set(ByVal Value As DocLib)
-            ' Changes only the list; the old keys still find the previous library.
+            ' Moves the keys from the previous library to the new one, then changes the list.
+            Dim oldDocLib As DocLib = CType(List.Item(index), DocLib)
+            DocLibHashtable.Remove(oldDocLib.Code.ToLower)
+            DocLibHashtable.Remove(oldDocLib.Name.ToLower)
+            Try
+                AddKeys(Value)
+            Catch
+                AddKeys(oldDocLib)
+                Throw
+            End Try
             List.Item(index) = Value
         End Set
     End Property
