@@ -13,10 +13,19 @@ Public Class UserAcountCollection
     End Property
 
     Public Sub Add(ByVal newUser As UserAccount)
+        AddKeys(newUser)
         List.Add(newUser)
-        UserIDHashtable.Add(newUser.ID, newUser)
+    End Sub
+
+    Private Sub AddKeys(ByVal entry As UserAccount)
+        UserIDHashtable.Add(entry.ID, entry)
         ' Keys are case-sensitive and share one table with IDs, so a repeated ID or name throws.
-        UserIDHashtable.Add(newUser.FullName, newUser)
+        Try
+            UserIDHashtable.Add(entry.FullName, entry)
+        Catch
+            UserIDHashtable.Remove(entry.ID)
+            Throw
+        End Try
     End Sub
 
     Public Sub Remove(ByVal oldUser As UserAccount)
@@ -54,6 +63,16 @@ Public Class UserAcountCollection
             Return CType(obj, UserAccount)
         End Get
         Set(ByVal Value As UserAccount)
+            ' Moves the keys from the previous user to the new one, then changes the list.
+            Dim oldUser As UserAccount = CType(List.Item(index), UserAccount)
+            If oldUser.ID IsNot Nothing Then UserIDHashtable.Remove(oldUser.ID)
+            UserIDHashtable.Remove(oldUser.FullName)
+            Try
+                AddKeys(Value)
+            Catch
+                AddKeys(oldUser)
+                Throw
+            End Try
             List.Item(index) = Value
         End Set
     End Property
