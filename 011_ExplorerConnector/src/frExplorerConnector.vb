@@ -107,6 +107,7 @@ Public Class frExplorerConnector
                     strMsg = "No permission to add to CyraNia"
                     MessageBox.Show(strMsg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Application.Exit()
+                    Exit Sub
                 End If
                 oUserAccount = objUserAccounts(UserID)
                 'User is in here so assign the sectionID
@@ -172,6 +173,7 @@ Public Class frExplorerConnector
                 errMsg = "Folder or File not found or access denied"
                 MessageBox.Show(errMsg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Application.Exit()
+                Exit Sub
             End If
 
             subUpdateMirror(txtSubject, lblFileSize, RTL)
@@ -220,9 +222,13 @@ Public Class frExplorerConnector
         If fnCheckConnection(connStr) Then
             Me.SuspendLayout()
             fnFormInitialize()
+            ' Application.Exit in fnFormInitialize has closed and disposed the form.
+            If Me.IsDisposed Then Exit Sub
             Me.ResumeLayout()
 
-        Else : Me.Close()
+        Else
+            Me.Close()
+            Exit Sub
         End If
 
         'Check whether Keywords are required
