@@ -6,7 +6,7 @@ Module modAddToCyraNia
 
     ''' <summary>
     ''' Runs the filing steps in order on one open connection and returns the new card ID, or 0 when
-    ''' the card could not be created or any step throws.
+    ''' the card could not be created, its file could not be copied, or any step throws.
     ''' </summary>
     Public Function fnCreateNewCard(ByVal strConnectionString As String) As Integer
         Dim intCardID As Integer
@@ -25,6 +25,8 @@ Module modAddToCyraNia
                     Dim msg As String = "Access denied to a folder or file"
                     MessageBox.Show(msg, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     frExplorerConnector.Close()
+                    conn.Close()
+                    Return 0
                 End If
                 fnAddKeywords(conn, intCardID)
 
@@ -141,8 +143,8 @@ Module modAddToCyraNia
             strFileType = Path.GetExtension(strDocFullPath)
             Dim strDocName As String = Path.GetFileName(strDocFullPath)
             ' GetExtension includes the dot, so "report.pdf" on card 512 gives "512M.pdf", while a
-            ' file with no extension gives "512Mxxx".
-            If strFileType = "" Then strFileType = "xxx"
+            ' file with no extension gives "512M.xxx".
+            If strFileType = "" Then strFileType = ".xxx"
             strDocLib = objDocLibs.LibName(frExplorerConnector.cmbDocLib.Text).FullPath
 
             strTargetFullPath = strDocLib & "\" & CardID.ToString & "M" & strFileType 'Monitor
