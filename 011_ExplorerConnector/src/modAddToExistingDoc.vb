@@ -151,7 +151,7 @@ Module modAddToExistingDoc
             strFilePath = Dir(strDocLibPath & "\" & ID & strExistinCardID & ".*", vbNormal)
             If strFilePath = "" Then
                 If strDocExtension = "" Then
-                    strDocExtension = "xxx"
+                    strDocExtension = ".xxx"
                 End If
                 DestinationDoc = strDocLibPath & "\" & Trim(ID) & strExistinCardID & strDocExtension
                 strSourceDocLibPath = Path.GetFileName(strDocFullPath)
@@ -159,6 +159,7 @@ Module modAddToExistingDoc
                 strFilePath = Dir(strDocLibPath & "\" & ID & strExistinCardID & "T*.*", vbNormal)
                 If strFilePath = "" Then
                     DestinationDoc = strDocLibPath & "\" & Trim(ID) & strExistinCardID & "T1" & strDocExtension
+                    strSourceDocLibPath = Path.GetFileName(strDocFullPath)
                 Else
                     ' Val reads the digits after the T and stops at the first non-digit, so
                     ' "123RT3.pdf" gives 3.
@@ -181,7 +182,7 @@ Module modAddToExistingDoc
 
             If frExplorerConnector.chkZip.Checked Then
                 'Destination doc should have zip as extension
-                DestinationDoc = Replace(DestinationDoc, strDocExtension, ".zip")
+                If strDocExtension = "" Then DestinationDoc &= ".zip" Else DestinationDoc = Replace(DestinationDoc, strDocExtension, ".zip")
                 If bolCompressFolder Then
                     Call fnZipDirectory(strDocFullPath, DestinationDoc, fnCompLevel)
                 Else
@@ -211,6 +212,8 @@ Module modAddToExistingDoc
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
+        Finally
+            connection.Close()
         End Try
     End Function
 
@@ -230,6 +233,9 @@ Module modAddToExistingDoc
             connection.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            command.Dispose()
+            connection.Close()
         End Try
     End Function
 
