@@ -15,18 +15,21 @@ Module modCaptions
         If Locale = "NA" Then Locale = "english"
 
         ' The locale names a column of tbCaptionConnectors. Doubling "]" keeps the value inside
-        ' the bracketed identifier. There is no Try here, so a missing column throws to the
-        ' caller.
+        ' the bracketed identifier. A missing column still throws to the caller, after the
+        ' reader and connection are closed.
         stSQL = "SELECT ID, [" & Replace(Locale.ToLower, "]", "]]") & "] AS strCaption FROM tbCaptionConnectors"
         command = New SqlClient.SqlCommand(stSQL, connection)
-        connection.Open()
-        myReader = command.ExecuteReader()
-        While myReader.Read()
-            intID = myReader.Item("ID")
-            arCaptions(intID) = myReader.Item("strCaption").ToString
-        End While
-        myReader.Close()
-        connection.Close()
+        Try
+            connection.Open()
+            myReader = command.ExecuteReader()
+            While myReader.Read()
+                intID = myReader.Item("ID")
+                arCaptions(intID) = myReader.Item("strCaption").ToString
+            End While
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            connection.Close()
+        End Try
 
     End Sub
 
