@@ -185,6 +185,7 @@ Module modExplorer
             While sqlReader.Read
                 lstCollection.Add(sqlReader(SearchField).ToString)
             End While
+            sqlReader.Close()
             If lstCollection.Count = 0 Then Exit Sub
             lst.Text = lstCollection(0)
             lst.Items.Clear()
@@ -211,6 +212,7 @@ Module modExplorer
             While sqlReader.Read
                 strName = sqlReader(SearchField).ToString
             End While
+            sqlReader.Close()
             Return Trim(strName)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -255,6 +257,7 @@ Lookup:
             cmd.Parameters.AddWithValue("@varDateLastModified", If(varDateLastModifed, ""))
             cmd.Parameters.AddWithValue("@varDateLastAccessed", If(varDateLastAccessed, ""))
             cmd.ExecuteScalar()
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -263,8 +266,10 @@ Lookup:
         'Used
         If My.Computer.FileSystem.DirectoryExists(strDocPath) = True Then
             ctrl.Enabled = True
+            Return True
         Else
             ctrl.Enabled = False
+            Return False
         End If
     End Function
     Public Function fnConnectionString(strType As String) As String
