@@ -107,6 +107,9 @@ Module modFolders
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             fnGetFolders = count
 
+        Finally
+            If Not IsNothing(dr) Then dr.Close()
+            SQLcnn.Close()
         End Try
 
 
@@ -266,6 +269,7 @@ Module modFolders
             fnCreateTree = True
 
         Catch ex As Exception
+            TV.EndUpdate()
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             fnCreateTree = False
 
@@ -370,6 +374,7 @@ Module modFolders
                 cmd.ExecuteScalar()
 
             Next
+            fnAddMoreFolders = True
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
