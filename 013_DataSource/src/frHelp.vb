@@ -27,7 +27,7 @@ Public Class frHelp
                     Me.Height = 560
                     Me.Width = 560
                     txtHelp.LoadFile(Path & "\DS1" & ".rtf")
-                Case 0, 2, 3
+                Case 0, 2, 3, 4, 5, 6, 7, 8
                     Me.Height = 360
                     Me.Width = 560
                     txtHelp.LoadFile(Path & "\DS2" & ".rtf")
