@@ -113,7 +113,7 @@ Public Class frInitialize
         lblVer.Text = ""
     End Sub
     Private Sub btTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btTest.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
         bolRunTest = True
         ''Check valid dbase selection 
         If cmbServer.Text = "" Then
@@ -157,6 +157,10 @@ Public Class frInitialize
             bolLinkStatus = False
         End If
         Me.Cursor = Cursors.Default
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MessageBox.Show(Err.Description, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
     Function fnUpdateRegistry()
         If bolLinkStatus Then
@@ -599,13 +603,13 @@ Public Class frInitialize
                     con.Open()
                     cmd.ExecuteNonQuery()
                     con.Close()
+                    MessageBox.Show("Dbase Collation successfully set", Logo, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
                 frMsg.Dispose()
                 Me.Cursor = Cursors.Default
             Else
                 MessageBox.Show("Wrong Password", Logo, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
-            MessageBox.Show("Dbase Collation successfully set", Logo, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Cursor = Cursors.Default
@@ -617,7 +621,7 @@ Public Class frInitialize
     End Sub
 
     Private Function fnRunProcess(ByVal strCmd As String, ByVal strArg As String) As Integer
-        Dim p As System.Diagnostics.Process
+        Dim p As System.Diagnostics.Process = Nothing
         Dim exitCode As Integer = -1
         Try
             p = System.Diagnostics.Process.Start(strCmd, strArg)
@@ -629,6 +633,8 @@ Public Class frInitialize
             Return exitCode
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If p IsNot Nothing Then p.Dispose()
         End Try
     End Function
 
@@ -662,6 +668,7 @@ Public Class frInitialize
             If (.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                 Dim strSelectedFile = .FileName
                 Cursor = Cursors.WaitCursor
+                subClearTable("[addressee]")
                 subClearTable("[in letters]")
                 subClearTable("[in letters nail]")
                 subClearTable("[out letters]")
@@ -908,7 +915,7 @@ Public Class frInitialize
             strTmp(1) = Trim(oleReader("id").ToString)
             clDate = Format(oleReader("date"), "yyyy-MM-dd")
             strTmp(3) = Trim(oleReader("classification").ToString)
-            strTmp(4) = Replace(Trim(oleReader("reference")), "'", "")
+            strTmp(4) = Replace(Trim(oleReader("reference").ToString), "'", "")
             strTmp(5) = Trim(oleReader("writer").ToString)
             strTmp(6) = Trim(oleReader("file").ToString)
             strTmp(7) = Trim(oleReader("section").ToString)
@@ -947,7 +954,7 @@ Public Class frInitialize
             strTmp(1) = Trim(oleReader("id").ToString)
             clDate2 = Format(oleReader("date"), "yyyy-MM-dd")
             strTmp(3) = Trim(oleReader("classification").ToString)
-            strTmp(4) = Replace(Trim(oleReader("reference")), "'", "")
+            strTmp(4) = Replace(Trim(oleReader("reference").ToString), "'", "")
             strTmp(5) = Trim(oleReader("writer").ToString)
             strTmp(6) = Trim(oleReader("file").ToString)
             strTmp(7) = Trim(oleReader("section").ToString)
@@ -983,7 +990,7 @@ Public Class frInitialize
 
             strTmp(1) = Trim(oleReader("id").ToString)
             strTmp(2) = Trim(oleReader("LetterID").ToString)
-            strTmp(3) = IIf(IsDBNull(oleReader("addressee")), "", Replace(Trim(oleReader("addressee")), "'", "-"))
+            strTmp(3) = IIf(IsDBNull(oleReader("addressee")), "", Replace(Trim(oleReader("addressee").ToString), "'", "-"))
             If IsDBNull(oleReader("FullAddress")) Then
                 strTmp(4) = "-"
             Else
@@ -1013,8 +1020,8 @@ Public Class frInitialize
             lDate = Format(oleReader("letter date"), "yyyy-MM-dd")
             carofDate = Format(oleReader("care of date"), "yyyy-MM-dd")
             strTmp(2) = Trim(oleReader("classification").ToString)
-            strTmp(3) = Replace(Trim(oleReader("subject")), "'", "")
-            strTmp(4) = Replace(Trim(oleReader("writer")), "'", "")
+            strTmp(3) = Replace(Trim(oleReader("subject").ToString), "'", "")
+            strTmp(4) = Replace(Trim(oleReader("writer").ToString), "'", "")
             strTmp(5) = Trim(oleReader("file").ToString)
             strTmp(6) = Trim(oleReader("section").ToString)
             strTmp(7) = Trim(oleReader("reference").ToString)
@@ -1095,7 +1102,7 @@ Public Class frInitialize
             strTmp(1) = Trim(oleReader("ID").ToString)
             strTmp(2) = Trim(oleReader("TemplateName").ToString)
             strTmp(3) = Trim(oleReader("TemplateLib").ToString)
-            strTmp(4) = Replace(Trim(oleReader("description")), "'", "")
+            strTmp(4) = Replace(Trim(oleReader("description").ToString), "'", "")
             strTmp(5) = Trim(oleReader("templateDot").ToString)
             strTmp(6) = Trim(oleReader("dateStyle").ToString)
 
@@ -1391,6 +1398,7 @@ Public Class frInitialize
         '------Import tbSharedFolders()
         '-------------------------------
         strTable = "[tbSharedFolders]"
+        subClearTable(strTable)
         strSelCmd = "select * from " & strTable
         oleCmd = New OleDb.OleDbCommand(strSelCmd, oleCon)
         oleReader = oleCmd.ExecuteReader()
@@ -1437,7 +1445,7 @@ Public Class frInitialize
         Do While oleReader.Read
 
             strTmp(1) = Trim(oleReader("FolderID").ToString)
-            strTmp(2) = Trim(oleReader("UserName"))
+            strTmp(2) = Trim(oleReader("UserName").ToString)
             If IsDBNull(oleReader("Lock")) Then
                 strTmp(3) = String.Empty
             Else
@@ -1452,7 +1460,7 @@ Public Class frInitialize
 
             strIns = "UPDATE " & strTable & " SET [DateStamp]=@p1  WHERE FolderID = @p2"
             Cmd = New SqlCommand(strIns, Scon)
-            subAddImportParameters(Cmd, Format(oleReader("DateStamp"), "yyyy-MM-dd hh:mm:ss"), strTmp(1))
+            subAddImportParameters(Cmd, Format(oleReader("DateStamp"), "yyyy-MM-dd HH:mm:ss"), strTmp(1))
             strResult = Cmd.ExecuteScalar
         Loop
         ''---------------------------------------------------
@@ -1465,8 +1473,8 @@ Public Class frInitialize
 
         Do While oleReader.Read
 
-            strTmp(2) = IO.Path.GetFileName(oleReader("Docpath"))
-            strTmp(1) = oleReader("UserName")
+            strTmp(2) = IO.Path.GetFileName(oleReader("Docpath").ToString)
+            strTmp(1) = oleReader("UserName").ToString
             If IsDBNull(oleReader("Lock")) Then
                 strTmp(3) = String.Empty
             Else
@@ -1482,7 +1490,7 @@ Public Class frInitialize
 
             strIns = "UPDATE tbFavoriteDocs SET [DateStamp]=@p1  WHERE FileName = @p2"
             Cmd = New SqlCommand(strIns, Scon)
-            subAddImportParameters(Cmd, Format(oleReader("DateStamp"), "yyyy-MM-dd hh:mm:ss"), strTmp(2))
+            subAddImportParameters(Cmd, Format(oleReader("DateStamp"), "yyyy-MM-dd HH:mm:ss"), strTmp(2))
             strResult = Cmd.ExecuteScalar
         Loop
 
