@@ -495,8 +495,8 @@ err_:
 
             ' ALTER DATABASE ... COLLATE needs exclusive access. The database is switched to
             ' SINGLE_USER first, and ROLLBACK IMMEDIATE drops other sessions and rolls back their
-            ' open work. If the COLLATE step throws, the MULTI_USER step is skipped and the
-            ' database stays in single-user mode.
+            ' open work. If the COLLATE step throws, the MULTI_USER step is run from the Catch
+            ' block, so the database does not stay in single-user mode.
             cmd.CommandText = ("USE [master] " & "ALTER DATABASE  " & fnQuoteName(frInitialize.cmbDbList.Text) & " SET SINGLE_USER WITH ROLLBACK IMMEDIATE")
             cmd.ExecuteNonQuery()
             cmd.Dispose()
@@ -516,7 +516,17 @@ err_:
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If db.State = Data.ConnectionState.Open Then
+                Try
+                    cmd.CommandText = ("USE [master] " & "ALTER DATABASE  " & fnQuoteName(frInitialize.cmbDbList.Text) & " SET MULTI_USER WITH ROLLBACK IMMEDIATE")
+                    cmd.ExecuteNonQuery()
+                Catch ex2 As Exception
+                    MessageBox.Show(ex2.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
+            End If
             Return False
+        Finally
+            db.Dispose()
         End Try
 
     End Function
@@ -1403,7 +1413,11 @@ err_:
             ' not T-SQL, so the file must not contain them. Exceptions other than the two caught
             ' below go to the caller.
             cmd = New SqlCommand(strSP, db)
-            cmd.ExecuteNonQuery()
+            Try
+                cmd.ExecuteNonQuery()
+            Finally
+                db.Close()
+            End Try
 
             db.Close()
 
@@ -1694,17 +1708,19 @@ err_:
 
         dr = cmd.ExecuteReader
 
+        Dim bolLdfFound As Boolean = False
         If Not IsNothing(dr) Then
             While dr.Read
                 strSQLServerPath = dr("physical_name").ToString.ToLower
                 ' Later rows overwrite earlier ones. Any file that is neither .mdf nor .ldf writes
-                ' NA to the LDF entry, replacing a value stored by an earlier row. Results go only
+                ' NA to the LDF entry only while no .ldf row has been read. Results go only
                 ' to the registry; the function's return value is never set.
                 If InStr(strSQLServerPath, ".mdf") > 0 Then
                     SaveSetting(RegSection, "locations", "MDF", strSQLServerPath)
                 ElseIf InStr(strSQLServerPath, ".ldf") > 0 Then
                     SaveSetting(RegSection, "locations", "LDF", strSQLServerPath)
-                Else
+                    bolLdfFound = True
+                ElseIf Not bolLdfFound Then
                     SaveSetting(RegSection, "locations", "LDF", "NA")
                 End If
             End While
@@ -1738,16 +1754,16 @@ err_:
     End Sub
     Public Sub subResetColumnCollation()
 
+        Dim db As SqlConnection = New SqlConnection(fnConnectionString)
+        ' A second connection is needed because the open reader keeps db busy until dr.Close.
+        Dim db2 As SqlConnection = New SqlConnection(fnConnectionString)
+        Dim dr As SqlDataReader = Nothing
         Try
             Dim cmd As SqlCommand
-            Dim db As SqlConnection = New SqlConnection(fnConnectionString)
-            ' A second connection is needed because the open reader keeps db busy until dr.Close.
-            Dim db2 As SqlConnection = New SqlConnection(fnConnectionString)
 
             Dim s As String = "SELECT TABLE_NAME, COLUMN_NAME, DATA_TYPE, CHARACTER_MAXIMUM_LENGTH, COLLATION_NAME " & _
                     " FROM viewColumnCollation ORDER BY TABLE_NAME"
             cmd = New SqlCommand(s, db)
-            Dim dr As SqlDataReader
             db.Open()
             db2.Open()
             dr = cmd.ExecuteReader()
@@ -1759,7 +1775,9 @@ err_:
                 ' gives "ALTER TABLE [tbCaptions] ALTER COLUMN [hebrew] nvarchar(250) COLLATE
                 ' database_default". The per-language collations that subCreateLocaleTables gives
                 ' the caption tables are replaced too.
-                ColDef = dr("DATA_TYPE").ToString & "(" & dr("CHARACTER_MAXIMUM_LENGTH").ToString & ")"
+                Dim strLen As String = dr("CHARACTER_MAXIMUM_LENGTH").ToString
+                If strLen = "-1" Then strLen = "max"
+                ColDef = dr("DATA_TYPE").ToString & "(" & strLen & ")"
                 s = "ALTER TABLE " & fnQuoteName(TabName) & " ALTER COLUMN " & fnQuoteName(ColName) & " " & ColDef & " COLLATE database_default"
                 cmd = New SqlCommand(s, db2)
                 ' The first ALTER that throws, for example on a column used by an index or
@@ -1772,6 +1790,10 @@ err_:
         Catch ex As Exception
 
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            db.Close()
+            db2.Close()
         End Try
 
     End Sub
