@@ -21,14 +21,28 @@ Public Class DocLibCollection
    Public Sub Add(ByVal newDocLib As DocLib)
 
 
-      List.Add(newDocLib)
       ' Code, Name and FullPath share one table, so each must differ, ignoring case, from the
-      ' others and from every stored key, or Hashtable.Add throws ArgumentException with the
-      ' library already in the list.
-      HT.Add(newDocLib.Code.ToLower(), newDocLib)
-      HT.Add(newDocLib.Name.ToLower(), newDocLib)
-      HT.Add(newDocLib.FullPath.ToLower(), newDocLib)
+      ' others and from every stored key, or Hashtable.Add throws ArgumentException with
+      ' neither store changed.
+      AddKeys(newDocLib)
+      List.Add(newDocLib)
 
+   End Sub
+
+
+   Private Sub AddKeys(ByVal objDocLib As DocLib)
+      Dim strKeys() As String = {objDocLib.Code.ToLower(), objDocLib.Name.ToLower(), objDocLib.FullPath.ToLower()}
+      Dim i As Integer
+      Try
+         For i = 0 To strKeys.Length - 1
+            HT.Add(strKeys(i), objDocLib)
+         Next
+      Catch
+         For j As Integer = 0 To i - 1
+            HT.Remove(strKeys(j))
+         Next
+         Throw
+      End Try
    End Sub
 
 
@@ -115,7 +129,17 @@ Public Class DocLibCollection
       Set(ByVal Value As DocLib)
 
 
-         ' Replaces the list entry only; HT keys still point at the previous library.
+         ' Replaces the list entry and moves the HT keys from the previous library to the new one.
+         Dim oldDocLib As DocLib = CType(List(index), DocLib)
+         HT.Remove(oldDocLib.Code.ToLower())
+         HT.Remove(oldDocLib.Name.ToLower())
+         HT.Remove(oldDocLib.FullPath.ToLower())
+         Try
+            AddKeys(Value)
+         Catch
+            AddKeys(oldDocLib)
+            Throw
+         End Try
          List(index) = Value
 
 
