@@ -16,14 +16,20 @@ Public Class KeywordCategoriesCollection
 
    Public Sub Add(ByVal newKeywordCategory As KeywordCategories)
 
+      ' Add to the hashtable
+      Dim strNameKey As String = newKeywordCategory.Name.ToLower()
+      KeywordCategoriesHashtable.Add(strNameKey, newKeywordCategory)
+      ' ID is stored unchanged, not lowercased; a repeated Name or ID makes Hashtable.Add throw
+      ' and the category is kept in neither the table nor the list.
+      Try
+         KeywordCategoriesHashtable.Add(newKeywordCategory.ID, newKeywordCategory)
+      Catch
+         KeywordCategoriesHashtable.Remove(strNameKey)
+         Throw
+      End Try
+
       ' Add to the list
       List.Add(newKeywordCategory)
-
-      ' Add to the hashtable
-      KeywordCategoriesHashtable.Add(newKeywordCategory.Name.ToLower(), newKeywordCategory)
-      ' ID is stored unchanged, not lowercased; a repeated Name or ID makes Hashtable.Add throw
-      ' with the category already in the list.
-      KeywordCategoriesHashtable.Add(newKeywordCategory.ID, newKeywordCategory)
 
 
    End Sub
@@ -83,7 +89,7 @@ Public Class KeywordCategoriesCollection
    End Property
 
    ''' <summary>
-   ''' The setter replaces the list entry only; the table keeps the old category under its keys.
+   ''' The setter replaces the list entry and moves the table keys from the old category to the new.
    ''' </summary>
    Public Overloads Property Item(ByVal index As Integer) As KeywordCategories
       Get
@@ -97,6 +103,12 @@ Public Class KeywordCategoriesCollection
          End If
       End Get
       Set(ByVal Value As KeywordCategories)
+
+         Dim objOldCategory As KeywordCategories = CType(List(index), KeywordCategories)
+         KeywordCategoriesHashtable.Remove(objOldCategory.Name.ToLower())
+         KeywordCategoriesHashtable.Remove(objOldCategory.ID)
+         KeywordCategoriesHashtable(Value.Name.ToLower()) = Value
+         KeywordCategoriesHashtable(Value.ID) = Value
 
          ' Set the item in the list at the specified index
          List(index) = Value
