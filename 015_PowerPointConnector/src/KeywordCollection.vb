@@ -16,14 +16,19 @@ Public Class KeywordCollection
    ' Add one keyword
    Public Sub Add(ByVal newKeyword As KeyWord)
 
-      ' Add to the list
-      List.Add(newKeyword)
-
       ' Add to the hashtable
       KeywordHashtable.Add(newKeyword.Keyword.ToLower(), newKeyword)
-      ' Text and ID share the table; a repeat of either throws ArgumentException after the list
+      ' Text and ID share the table; a repeat of either throws ArgumentException before the list
       ' add.
-      KeywordHashtable.Add(newKeyword.ID, newKeyword)
+      Try
+         KeywordHashtable.Add(newKeyword.ID, newKeyword)
+      Catch
+         KeywordHashtable.Remove(newKeyword.Keyword.ToLower())
+         Throw
+      End Try
+
+      ' Add to the list
+      List.Add(newKeyword)
 
    End Sub
 
@@ -80,7 +85,7 @@ Public Class KeywordCollection
 
 
    ''' <summary>
-   ''' The setter touches only the list; the table keeps the old keyword.
+   ''' The setter replaces the keyword in both the list and the table.
    ''' </summary>
    Public Overloads Property Item(ByVal index As Integer) As KeyWord
       Get
@@ -95,8 +100,15 @@ Public Class KeywordCollection
       End Get
       Set(ByVal Value As KeyWord)
 
+         Dim objOld As KeyWord = CType(List(index), KeyWord)
+         KeywordHashtable.Remove(objOld.Keyword.ToLower())
+         KeywordHashtable.Remove(objOld.ID)
+
          ' Set the item in the list at the specified index
          List(index) = Value
+
+         KeywordHashtable(Value.Keyword.ToLower()) = Value
+         KeywordHashtable(Value.ID) = Value
 
       End Set
    End Property
