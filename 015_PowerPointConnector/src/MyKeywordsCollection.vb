@@ -16,11 +16,11 @@ Public Class MyKeywordsCollection
    ' Add one keyword
    Public Sub Add(ByVal newKeyword As MyKeywords)
 
-      ' Add to the list
-      List.Add(newKeyword)
-
       ' Add to the hashtable
       KeywordHashtable.Add(newKeyword.Keyword.ToLower(), newKeyword)
+
+      ' Add to the list
+      List.Add(newKeyword)
 
    End Sub
 
@@ -62,7 +62,7 @@ Public Class MyKeywordsCollection
    End Property
 
    ''' <summary>
-   ''' The setter replaces the list entry only; the table still maps the old text.
+   ''' The setter replaces the list entry and moves the table mapping to the new text.
    ''' </summary>
    Default Public Overloads Property Item(ByVal index As Integer) As MyKeywords
       Get
@@ -76,6 +76,16 @@ Public Class MyKeywordsCollection
          End If
       End Get
       Set(ByVal Value As MyKeywords)
+
+         Dim oldKeyword As MyKeywords = CType(List(index), MyKeywords)
+         Dim newKey As String = Value.Keyword.ToLower()
+
+         If oldKeyword.Keyword.ToLower() = newKey Then
+            KeywordHashtable(newKey) = Value
+         Else
+            KeywordHashtable.Add(newKey, Value)
+            KeywordHashtable.Remove(oldKeyword.Keyword.ToLower())
+         End If
 
          ' Set the item in the list at the specified index
          List(index) = Value
