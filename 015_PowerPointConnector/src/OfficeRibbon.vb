@@ -42,6 +42,7 @@ Public Class OfficeRibbon
                 Call subFormInitialize()
             Else
                 frMain.Close()
+                Exit Sub
             End If
 
 
