@@ -90,7 +90,7 @@ Public Class frFolders
 
 
             ' If no node is selected, the property access throws and the Catch shows the message.
-            If tvFolders.SelectedNode.Name = "root" Then Exit Sub
+            If tvFolders.SelectedNode.Name = "root" Or tvFolders.SelectedNode.Tag = "locked" Then Exit Sub
             If FoundAt = -1 Then
                 txtMainFolder.Text = tvFolders.SelectedNode.FullPath
                 frMain.txtCabinet.Text = lstCabinets.SelectedItem
