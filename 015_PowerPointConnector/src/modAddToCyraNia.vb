@@ -78,6 +78,7 @@ Module modAddToCyraNia
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK,
                 MessageBoxIcon.Error)
+            conn.Close()
             Return 0
         Finally
             ' Runs on success and on error, so the wait cursor is always reset.
