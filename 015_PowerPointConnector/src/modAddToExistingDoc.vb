@@ -165,6 +165,7 @@ Module modAddToExistingDoc
         Try
 
             TargetFolder = fnFindDocLib(cardID, CardType)
+            If TargetFolder = "-" Then Exit Function
 
             ' Here we store the document in appropriate folder - 
             ' TargetFolder  
@@ -198,6 +199,7 @@ Module modAddToExistingDoc
 
                 strExt = Microsoft.VisualBasic.FileSystem.Dir(TargetDocName & ".*")
                 strExt = Path.GetExtension(strExt)
+                WordFile = TargetDocName & strExt
 
                 If frMain.chkAddToTask.Checked = True Then
                     fnAddToOutlookTasks(TargetDocName & strExt)
@@ -256,8 +258,8 @@ Module modAddToExistingDoc
 
             connInst.Open()
 
-            ' WordFile was set before any save, so it names the base file that existed at that
-            ' moment.
+            ' WordFile names the card's base file: the one that existed before the save, or the one
+            ' just saved when the card had none.
             fnAddToTraceLog(connInst, 2, cardID, CardType, "", WordFile)
 
             connInst.Close()
@@ -267,6 +269,8 @@ Module modAddToExistingDoc
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK,
                MessageBoxIcon.Error)
+        Finally
+            connInst.Dispose()
         End Try
 
     End Function
