@@ -23,6 +23,7 @@ Module modCaptions
 
         cmdCaption = New SqlClient.SqlCommand(strSQL, cnCaption)
         cnCaption.Open()
+        Try
         rsCaption = cmdCaption.ExecuteReader()
         Do While rsCaption.Read()
 
@@ -33,8 +34,10 @@ Module modCaptions
 
         Loop
 
-        rsCaption.Close()
-        cnCaption.Close()
+        Finally
+            If rsCaption IsNot Nothing Then rsCaption.Close()
+            cnCaption.Close()
+        End Try
     End Sub
 
     Public Sub subSetCaptions()
