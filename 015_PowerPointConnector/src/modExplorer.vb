@@ -57,7 +57,9 @@ Module modExplorer
             cmb.Focus()
             cmb.DroppedDown = True
             Cursor.Current = Cursors.Arrow
+            Return False
         End If
+        Return True
     End Function
 
     Public Function fnCheckConnection(ByVal strConnectionString As String) As Boolean
@@ -88,6 +90,7 @@ Module modExplorer
             objUser = Nothing
             cmd = New SqlCommand(strSql, conn)
             conn.Open()
+            Try
             reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             While reader.Read()
                 objUser.ID = reader.Item("ID").ToString
@@ -103,7 +106,9 @@ Module modExplorer
                 objUser.PW = reader.Item("PW").ToString
                 objUserAccounts.Add(objUser)
             End While
+            Finally
             conn.Close()
+            End Try
             Return True
 
         Catch ex As Exception
@@ -265,6 +270,8 @@ Module modExplorer
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
@@ -288,6 +295,8 @@ Module modExplorer
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
             strRet = "NA"
+        Finally
+            conn.Close()
         End Try
 
         Return strRet
@@ -359,6 +368,7 @@ Module modExplorer
             mycommand.Parameters.AddWithValue("@DateLastModified", If(Datelastmodified, String.Empty))
             mycommand.Parameters.AddWithValue("@DateLastAccessed", If(Datelastaccessed, String.Empty))
             mycommand.ExecuteScalar()
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
