@@ -56,6 +56,8 @@ Module modFolders
             fnGetFolders = COUNTER
 
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
+            cn.Close()
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             fnGetFolders = COUNTER
         End Try
@@ -217,6 +219,7 @@ Module modFolders
                 cmdSQL = New SqlCommand(strSQL, conn)
                 cmdSQL.ExecuteScalar()
             Next
+            fnAddMoreFolders = True
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
