@@ -32,11 +32,14 @@ Module modKeywords
         strSQL = "UPDATE " & strLetterTable & "SET Keywords=@Keywords WHERE id=" & ID.ToString
         strResult = strSQL
         cn.Open()
-        cmd = New SqlCommand(strResult, cn)
-        ' Nothing is saved as an empty string.
-        cmd.Parameters.AddWithValue("@Keywords", If(strKeywordsList, ""))
-        cmd.ExecuteNonQuery()
-        cn.Close()
+        Try
+            cmd = New SqlCommand(strResult, cn)
+            ' Nothing is saved as an empty string.
+            cmd.Parameters.AddWithValue("@Keywords", If(strKeywordsList, ""))
+            cmd.ExecuteNonQuery()
+        Finally
+            cn.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -50,7 +53,7 @@ Module modKeywords
         '            This is used in conjuntion with  OCR
         ' --------------------------------------------------------------------------------
         Try
-            Dim cn As New SqlConnection(connStr)
+            Using cn As New SqlConnection(connStr)
             Dim cmd As New SqlCommand
             Dim DocKeywordID As Integer
             Dim strKeywordsList As String = ""
@@ -78,6 +81,7 @@ Module modKeywords
             Else
                 fnParseKeywords = strKeywordsList
             End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
