@@ -444,6 +444,7 @@ Public Class frIn
         '--------------------------------------------------------------------------------------- IF NO CARD ID EXISTS RETURN
         If txtCardID.Text = String.Empty Then GoTo line0
         '------------------------------------------------------------------------------------- CONVERT CardID TO NUMERIC 
+        If Not IsNumeric(txtCardID.Text) Then GoTo line0
         Dim strCardID As Integer = CInt(txtCardID.Text)
         '-------------------------------------------- WAIT CURSOR
         Cursor.Current = Cursors.WaitCursor
