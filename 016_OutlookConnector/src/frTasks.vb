@@ -12,8 +12,9 @@ Public Class frTasks
     Private Sub btApplyTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btApplyTask.Click
         Dim arLines() As String = txtMessage.Lines
         Dim numLines As Integer
+        strMessage = String.Empty
         For numLines = 0 To arLines.GetUpperBound(0)
-            ' Appends to whatever strMessage already holds, so lines "Hi" and "Bye" add
+            ' Rebuilds strMessage from the lines, so lines "Hi" and "Bye" give
             ' "Hi<p>Bye<p>".
             strMessage = strMessage & arLines(numLines) & "<p>"
         Next
