@@ -73,6 +73,7 @@ Module modAddToCyraNia
             Return 0
 
         Finally
+            conn.Close()
             Cursor.Current = Cursors.Default
         End Try
     End Function
