@@ -127,6 +127,7 @@ Module modAddToExistingDoc
 
         Try
             strMyTargetLib = fnFindDocLib(cardID, CardType)
+            If strMyTargetLib = "-" Then Exit Function
 
             Select Case CardType
                 Case 4
@@ -160,11 +161,12 @@ Module modAddToExistingDoc
             ' "123RT1", "123RT2" and so on, whatever their extension.
             strFile = Dir(docname & ".*", vbNormal)
 
-            ' This path is built from the base-file lookup only, so the trace log records it
-            ' rather than the revision file just written.
+            ' This path names the card's base file: the trace log records it and subSendAlert links
+            ' it and the "T" versions beside it. With no base file yet, the file saved below is it.
             strTargetFullPath = strMyTargetLib & "\" & strFile
             If strFile = "" Then
                 objSafeMailItem.SaveAs(docname & myExtension, myTargetFormat)
+                strTargetFullPath = docname & myExtension
                 If frMain.chkAddToTask.Checked Then Call fnAddToOutlookTasks(docname & myExtension)
                 Call fnAddAttachments(strMyTargetLib, CInt(cardID), CardType, False, 1, connection)
             Else
@@ -231,6 +233,8 @@ Module modAddToExistingDoc
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia14", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            connection.Dispose()
         End Try
 
     End Function
