@@ -16,15 +16,19 @@ Module modCaptions
         ' passed as a parameter.
         CommandText = "SELECT ID, [" & Locale.ToLower().Replace("]", "]]") & "] AS strCaption FROM tbCaptionConnectors"
         command = New SqlCommand(CommandText, connection)
-        connection.Open()
-        DataReader = command.ExecuteReader()
-        While (DataReader.Read())
-            ' Each ID is used directly as an index, so it must lie within arCaptions' bounds.
-            recId = DataReader("ID")
-            arCaptions(recId) = DataReader("strCaption").ToString
-        End While
-        DataReader.Close()
-        connection.Close()
+        DataReader = Nothing
+        Try
+            connection.Open()
+            DataReader = command.ExecuteReader()
+            While (DataReader.Read())
+                ' Each ID is used directly as an index, so it must lie within arCaptions' bounds.
+                recId = DataReader("ID")
+                arCaptions(recId) = DataReader("strCaption").ToString
+            End While
+        Finally
+            If DataReader IsNot Nothing Then DataReader.Close()
+            connection.Close()
+        End Try
     End Sub
 
     Public Sub subSetCaptions()
