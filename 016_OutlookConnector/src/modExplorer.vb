@@ -105,7 +105,8 @@ Module modExplorer
     Public Function fnMustBeFromList(ByVal cmb As System.Windows.Forms.ComboBox) As Boolean
         ' FindStringExact ignores case, so typed text counts as from the list when it equals an
         ' entry apart from case. On a miss the list is dropped open for a choice.
-        If cmb.FindStringExact(cmb.Text) = -1 Then
+        fnMustBeFromList = cmb.FindStringExact(cmb.Text) <> -1
+        If Not fnMustBeFromList Then
             MessageBox.Show("Must be from list", Logo, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             cmb.Focus()
             cmb.DroppedDown = True
@@ -147,6 +148,7 @@ Module modExplorer
             End With
 
             cnUsers.Open()
+            Try
             myReader = cmdUsers.ExecuteReader(CommandBehavior.CloseConnection)
 
             While myReader.Read
@@ -166,8 +168,9 @@ Module modExplorer
                 objUserAccounts.Add(objUserAccount)
 
             End While
-
+            Finally
             cnUsers.Close()
+            End Try
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
@@ -353,6 +356,7 @@ Module modExplorer
             While myReader.Read
                 AccountName.Add(myReader.Item(SearchField).ToString)
             End While
+            myReader.Close()
             ' With no rows the list is left as it was.
             If AccountName.Count = 0 Then Exit Sub
             ' The first value is put in the text before the items are replaced.
@@ -385,6 +389,7 @@ Module modExplorer
                 ' Only the last row's value is kept; with no rows the result is "NA".
                 strString = myReader.Item(SearchField).ToString
             End While
+            myReader.Close()
             fnFind = Trim(strString)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Logo, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
@@ -465,9 +470,11 @@ Module modExplorer
                 .AddWithValue("@varDateLastAccessed", If(strLastAccessTime, ""))
             End With
             cmd.ExecuteScalar()
+            Return True
         Catch ex As Exception
             ' Errors are only shown; nothing is rethrown.
             MessageBox.Show(ex.Message, Logo, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+            Return False
         End Try
     End Function
     Public Function fnConnectionString(ByVal strType As String) As String
@@ -650,8 +657,8 @@ Module modExplorer
         subSetHeader()
 
         ' Populate keyword categories
-        strGsql = "Select '-1' AS CategoryID,'" & arCaptions(2) & "' AS  CategoryName FROM [tbDocKeywordsCategories] " & _
-        "UNION Select '0' AS CategoryID,'" & arCaptions(53) & "' AS  CategoryName FROM [tbDocKeywordsCategories] " & _
+        strGsql = "Select '-1' AS CategoryID,'" & Replace(arCaptions(2), "'", "''") & "' AS  CategoryName FROM [tbDocKeywordsCategories] " & _
+        "UNION Select '0' AS CategoryID,'" & Replace(arCaptions(53), "'", "''") & "' AS  CategoryName FROM [tbDocKeywordsCategories] " & _
         "UNION Select CategoryID,CategoryName FROM [tbDocKeywordsCategories] ORDER BY CategoryName"
 
         fnCreateKeywordCategoriesCollection(strGsql)
