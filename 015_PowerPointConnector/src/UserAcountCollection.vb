@@ -16,15 +16,26 @@ Public Class UserAcountCollection
 
    Public Sub Add(ByVal newUser As UserAccount)
 
+      ' Add to the hashtable
+      ' ID, FullName and UserName share the table lowercased; two users with the same full name,
+      ' or a UserName equal to an ID, make Add throw, and the keys added before it are taken out
+      ' again, so the list stays as it was.
+      Dim keys() As String = {newUser.ID.ToLower(), newUser.FullName.ToLower(), newUser.UserName.ToLower()}
+      Dim added As Integer = 0
+      Try
+         For Each key As String In keys
+            UserIDHashtable.Add(key, newUser)
+            added += 1
+         Next
+      Catch
+         For i As Integer = 0 To added - 1
+            UserIDHashtable.Remove(keys(i))
+         Next
+         Throw
+      End Try
+
       ' Add to the list
       List.Add(newUser)
-
-      ' Add to the hashtable
-      UserIDHashtable.Add(newUser.ID.ToLower(), newUser)
-      ' ID, FullName and UserName share the table lowercased; two users with the same full name,
-      ' or a UserName equal to an ID, make Add throw after the list add.
-      UserIDHashtable.Add(newUser.FullName.ToLower(), newUser)
-      UserIDHashtable.Add(newUser.UserName.ToLower(), newUser)
 
    End Sub
 
