@@ -14,11 +14,16 @@ Public Class KeywordCategoriesCollection
     End Property
 
     Sub Add(ByVal newKeywordCategory As KeywordCategories)
-        List.Add(newKeywordCategory)
         KeywordCategoriesHashtable.Add(newKeywordCategory.Name.ToLower(), newKeywordCategory)
-        ' The name key goes in first, so a duplicate ID throws with the name key and list entry
-        ' already stored.
-        KeywordCategoriesHashtable.Add(newKeywordCategory.ID, newKeywordCategory)
+        ' The name key goes in first, so a duplicate ID throws after the name key is taken out
+        ' again, and the list does not hold the category.
+        Try
+            KeywordCategoriesHashtable.Add(newKeywordCategory.ID, newKeywordCategory)
+        Catch
+            KeywordCategoriesHashtable.Remove(newKeywordCategory.Name.ToLower())
+            Throw
+        End Try
+        List.Add(newKeywordCategory)
     End Sub
 
     Sub Remove(ByVal oldKeywordCategory As KeywordCategories)
@@ -74,10 +79,15 @@ Public Class KeywordCollection
     End Property
 
     Sub Add(ByVal newKeyword As KeyWord)
-        List.Add(newKeyword)
         KeywordHashtable.Add(newKeyword.Keyword.ToLower(), newKeyword)
         ' Integer and String keys never collide, so keyword "12" and ID 12 can both be present.
-        KeywordHashtable.Add(newKeyword.ID, newKeyword)
+        Try
+            KeywordHashtable.Add(newKeyword.ID, newKeyword)
+        Catch
+            KeywordHashtable.Remove(newKeyword.Keyword.ToLower())
+            Throw
+        End Try
+        List.Add(newKeyword)
     End Sub
 
     Sub Remove(ByVal oldKeyword As KeyWord)
@@ -133,8 +143,8 @@ Public Class MyKeywordsCollection
     End Property
 
     Sub Add(ByVal newKeyword As MyKeywords)
-        List.Add(newKeyword)
         KeywordHashtable.Add(newKeyword.Keyword.ToLower(), newKeyword)
+        List.Add(newKeyword)
     End Sub
 
     Sub Remove(ByVal oldKeyword As MyKeywords)
