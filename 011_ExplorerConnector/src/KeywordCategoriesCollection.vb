@@ -16,9 +16,9 @@ Public Class KeywordCategoriesCollection
     End Property
 
     Public Sub Add(ByVal newKeywordCategory As KeywordCategories)
-        List.Add(newKeywordCategory)
-        ' Hashtable.Add throws on a repeated name after List.Add has already kept the category.
+        ' Hashtable.Add throws on a repeated name before List.Add keeps the category.
         KeywordCategoriesHashtable.Add(newKeywordCategory.Name.ToLower, newKeywordCategory)
+        List.Add(newKeywordCategory)
     End Sub
 
     Public Sub Remove(ByVal oldKeywordCategory As KeywordCategories)

@@ -14,11 +14,16 @@ Public Class KeywordCollection
     End Property
 
     Public Sub Add(ByVal newKeyword As KeyWord)
-        List.Add(newKeyword)
-        ' The lowercased word and the ID share one table, so either repeated key throws after the
-        ' list already holds the keyword.
+        ' The lowercased word and the ID share one table, so either repeated key throws before the
+        ' list holds the keyword, and a word key already added is taken out again.
         KeywordHashtable.Add(newKeyword.Keyword.ToLower, newKeyword)
-        KeywordHashtable.Add(newKeyword.ID, newKeyword)
+        Try
+            KeywordHashtable.Add(newKeyword.ID, newKeyword)
+        Catch
+            KeywordHashtable.Remove(newKeyword.Keyword.ToLower)
+            Throw
+        End Try
+        List.Add(newKeyword)
     End Sub
 
     Public Sub Remove(ByVal oldKeyword As KeyWord)

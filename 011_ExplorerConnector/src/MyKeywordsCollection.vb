@@ -13,10 +13,10 @@ Public Class MyKeywordsCollection
     End Property
 
     Public Sub Add(ByVal newKeyword As MyKeywords)
-        List.Add(newKeyword)
-        ' Keys are lowercased words, so a word repeated in any case throws after List.Add has kept
+        ' Keys are lowercased words, so a word repeated in any case throws before List.Add keeps
         ' it.
         KeywordHashtable.Add(newKeyword.Keyword.ToLower, newKeyword)
+        List.Add(newKeyword)
     End Sub
 
     Public Sub Remove(ByVal oldKeyword As MyKeywords)
