@@ -170,15 +170,15 @@ Public Class frDocVersions
         Dim fullpath As String
         Dim DocVer As DocVersion
         Dim bytesize As Long
-        DocVer = objDocVersionsCollection.verID(CInt(dgDocVersions.SelectedRows(0).Cells(0).Value))
+        DocVer = objDocVersionsCollection.verID(CInt(dgDocVersions.Rows(e.RowIndex).Cells(0).Value))
         fullpath = DocVer.FullPath
         If IsNothing(fullpath) Then Exit Sub
         Me.lblLastModified.Text = ""
-        Me.txtCurrentDwscription.Text = dgDocVersions.SelectedRows(0).Cells(1).Value
-        Me.txtNewDescription.Text = dgDocVersions.SelectedRows(0).Cells(1).Value
+        Me.txtCurrentDwscription.Text = dgDocVersions.Rows(e.RowIndex).Cells(1).Value
+        Me.txtNewDescription.Text = dgDocVersions.Rows(e.RowIndex).Cells(1).Value
         ' Version 0 can never be deleted; the button is disabled here and btDelete_Click also
         ' requires VerID above 0.
-        If dgDocVersions.SelectedRows(0).Cells(0).Value = 0 Then
+        If dgDocVersions.Rows(e.RowIndex).Cells(0).Value = 0 Then
             btDelete.Enabled = False
         Else
             btDelete.Enabled = True
@@ -241,6 +241,7 @@ Public Class frDocVersions
             ' 57.
             CardID = CInt(Val(DocVer.FileName))
             If VerID > 0 Then
+                Err.Clear()
                 Kill(SourceFullPath)
 
                 If Err.Number = 0 Then
@@ -307,10 +308,13 @@ Public Class frDocVersions
                         If Val(oWord.Version) > 13 Then
                             oWord.Documents.Open(SourceFullPath)
                             oWord.ActiveDocument.ExportAsFixedFormat(TargetFullPath_Pdf, Microsoft.Office.Interop.Word.WdExportFormat.wdExportFormatPDF)
-                            oWord.Quit()
+                            ' Word is quit only when no document is left in it, so a session the
+                            ' user already had open keeps its work.
+                            oWord.ActiveDocument.Close(False)
+                            If oWord.Documents.Count = 0 Then oWord.Quit()
                             TargetFullPath_Withextension = TargetFullPath_Pdf
                         Else
-                            oWord.Quit()
+                            If oWord.Documents.Count = 0 Then oWord.Quit()
                             Exit Sub
                         End If
 
@@ -473,7 +477,9 @@ Public Class frDocVersions
                         If fnIsFormOpen(.Name) Then
                             .Close()
                         End If
-                        Call subStartForm(frInLetter, curentControl, False)
+                    End With
+                    Call subStartForm(frInLetter, curentControl, False)
+                    With frInLetter
                         .BringToFront()
                         .txtID.Text = newID
 
@@ -484,7 +490,9 @@ Public Class frDocVersions
                         If fnIsFormOpen(.Name) Then
                             .Close()
                         End If
-                        Call subStartForm(frOutletter, curentControl, False)
+                    End With
+                    Call subStartForm(frOutletter, curentControl, False)
+                    With frOutletter
                         .BringToFront()
                         .txtID.Text = newID
                     End With
@@ -494,7 +502,9 @@ Public Class frDocVersions
                         If fnIsFormOpen(.Name) Then
                             .Close()
                         End If
-                        Call subStartForm(frInternalDoc, curentControl, False)
+                    End With
+                    Call subStartForm(frInternalDoc, curentControl, False)
+                    With frInternalDoc
                         .BringToFront()
                         .txtID.Text = newID
 
