@@ -67,6 +67,7 @@ Module modTALVENOR
             ' Cell 0 of each selected grid row must hold the letter ID. The same connection object
             ' opens and closes on every pass, so the Close at the end of each pass is required
             ' before the next Open.
+            Try
             For Each row As DataGridViewRow In frFoldersSearch.dgView.SelectedRows
                 intID = row.Cells(0).Value
                 strSQL = "SELECT * FROM [out letters nail] WHERE ID=" & intID
@@ -127,6 +128,15 @@ Module modTALVENOR
             strXlsFileName = (Path.Combine(strFilePath, Format(Now, "dd_MM_yyyy_HH_mm_ss"))).ToString()
 
             WS.SaveAs(strXlsFileName)
+            Catch
+                dbConn.Close()
+                WB.Close(False)
+                oExcel.Quit()
+                releaseObject(oExcel)
+                releaseObject(WB)
+                releaseObject(WS)
+                Throw
+            End Try
             WB.Close()
             ' Excel is quit before its COM references are released.
             oExcel.Quit()
