@@ -40,12 +40,13 @@ Module modKeywords
         strCmd = "UPDATE " & strTable & "SET Keywords=@Keywords WHERE id=" & ID.ToString
 
         conn.Open()
-
-        cmd = New SqlClient.SqlCommand(strCmd, conn)
-        cmd.Parameters.AddWithValue("@Keywords", If(strKeywordsList, ""))
-        cmd.ExecuteNonQuery()
-
-        conn.Close()
+        Try
+            cmd = New SqlClient.SqlCommand(strCmd, conn)
+            cmd.Parameters.AddWithValue("@Keywords", If(strKeywordsList, ""))
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
@@ -96,6 +97,8 @@ Module modKeywords
         Catch ex As Exception
             MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+        Finally
+            If conn IsNot Nothing Then conn.Close()
         End Try
 
     End Function
