@@ -133,6 +133,8 @@ Public Class ExcelRibbon
             End If
 
             subFormInitialize()
+            ' A user without permission to file was told so, and the form is not shown.
+            If objUserAccounts.UserID(UserID).SecurityLevel = 1 Then Exit Sub
             subSetupForm()
             frMain.ShowDialog()
         Catch ex As Exception

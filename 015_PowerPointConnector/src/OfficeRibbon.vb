@@ -47,6 +47,8 @@ Public Class OfficeRibbon
 
 
             Call subFormInitialize()
+            ' A user without permission to file was told so, and the form is not shown.
+            If objUserAccounts.UserID(UserID).SecurityLevel = 1 Then Exit Sub
             Call subSetupForm()
             frMain.ShowDialog()
         Catch ex As System.Exception

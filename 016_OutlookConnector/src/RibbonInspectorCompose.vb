@@ -42,6 +42,8 @@ Public Class RibbonInspectorCompose
         ' The message has not been sent yet, so today's date is used.
         dtMailDate = DateValue(Now)
         subFormInitialize()
+        ' A user without permission to file was told so, and the form is not shown.
+        If objUserAccounts.UserID(UserID).SecurityLevel = 1 Then Exit Sub
         frMain.TopMost = True
         subSetupForm()
         frMain.Show()

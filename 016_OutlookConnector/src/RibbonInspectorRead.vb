@@ -147,6 +147,8 @@ Public Class RibbonInspectorRead
         End If
         modExplorer.frMain.btAddToCyraNia.Tag = 18
         modExplorer.subFormInitialize()
+        ' A user without permission to file was told so, and the form is not shown.
+        If modExplorer.objUserAccounts.UserID(modExplorer.UserID).SecurityLevel = 1 Then Exit Sub
         ' TopMost is set before Show so the form opens above the message window.
         modExplorer.frMain.TopMost = True
         modCaptions.subSetupForm()
