@@ -201,6 +201,14 @@ Public Class AdminTests
 
         subClick(fr, "btLock")
         subWaitRows(strDb, 0, "SELECT Active FROM files WHERE FileName='Projects / Letters'")
+
+        ' The cabinet's lock leaves the folders of a cabinet whose name begins with its name.
+        subExec(strDb, "INSERT INTO FilesCategory(FileCategoryID, FileCategory) VALUES ('Projects Old', '')")
+        subExec(strDb, "INSERT INTO files(FileName, FileCategoryID, SectionID, Active) VALUES ('Projects Old / Plans', 'Projects Old', 1, -1)")
+        subSelectNode(fr, fr.tvCabinets, "Projects")
+        subClick(fr, "btLockCabinet")
+        subWaitRows(strDb, 0, "SELECT COUNT(*) FROM files WHERE FileCategoryID='Projects' AND Active=-1")
+        Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Projects Old / Plans' AND Active=-1"))
         subCloseWithSecurityUpdate(fr)
         Assert.Empty(strOtherMessages)
     End Sub
@@ -274,7 +282,7 @@ Public Class AdminTests
     ''' <summary>A folder with its sub folders copied into another cabinet.</summary>
     <Fact>
     Public Sub CabinetsAndFolders_Copy()
-        fnNewCabinet("Archive", "2020", "2020 / Q1")
+        fnNewCabinet("Archive", "2020", "2020 / Q1", "20201")
         Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Current")
         subSelectNode(fr, fr.tvCabinets, "Archive")
         subSelectNode(fr, fr.tvFolders, "Archive / 2020")
@@ -284,7 +292,10 @@ Public Class AdminTests
         subSelectNode(fr, fr.tvFolders, "Current")
         subClick(fr, "btPaste")
         subWaitRows(strDb, 1, "SELECT COUNT(*) FROM files WHERE FileName='Current / 2020 / Q1' AND FileCategoryID='Current'")
+        subOnForm(fr, Sub() fr.Refresh())
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Archive / 2020 / Q1'"))
+        ' The folder beside it whose name begins with its name is not copied.
+        Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Current / 20201'"))
         subCloseWithSecurityUpdate(fr)
     End Sub
 
@@ -391,6 +402,12 @@ Public Class AdminTests
         Assert.Equal("New password was applied successefully", fnAnswerMessageBox())
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM employees WHERE ID=@p0 AND Fname='John' AND Lname='Smith' AND UserName='jsmith' AND section=1 AND SecurityLevel=3 AND PW=@p1",
                                 strID, CyraNia.modSecurity.Hash("pw-2024")))
+        ' The stored password that the user's row shows in the box is not applied again.
+        subOnForm(fr, Sub() fr.subSelectRow("alee"))
+        subOnForm(fr, Sub() fr.subSelectRow("jsmith"))
+        subClick(fr, "btApplyPW")
+        subOnForm(fr, Sub() fr.Refresh())
+        Assert.Equal(CyraNia.modSecurity.Hash("pw-2024"), fnScalar(strDb, "SELECT PW FROM employees WHERE ID=@p0", strID))
         Assert.Equal(1, fnCount(strDb, "SELECT COUNT(*) FROM tbDocLibPermissions WHERE LibCode='Lib1' AND UserID=@p0", strID))
 
         ' The user's rights on another workgroup's cards (Corporate).
@@ -482,6 +499,8 @@ Public Class AdminTests
     ''' <summary>Users: a user's preferences, set by the administrator from the users screen.</summary>
     <Fact>
     Public Sub Users_PreferencesOfAUser()
+        subExec(strDb, "UPDATE employees SET ShowSubFolders=-1, PageSize=50 WHERE ID='7'")
+        subExec(strDb, "UPDATE employees SET ShowSubFolders=0 WHERE ID='0000'")
         Dim fr As CyraNia.frUsers = fnOpen(Of CyraNia.frUsers)(frMain, "tsUserAccounts")
         subOnForm(fr, Sub() fr.subSelectRow("alee"))
         subClick(fr, "btPreferences")
@@ -491,6 +510,8 @@ Public Class AdminTests
         subWaitClosed(frPref)
         Assert.Equal("9", fnScalar(strDb, "SELECT Period FROM employees WHERE ID='7'").ToString)
         Assert.NotEqual("9", fnScalar(strDb, "SELECT Period FROM employees WHERE ID='0000'").ToString)
+        ' The user's own subfolder setting stays, and the page size, which the screen does not show.
+        Assert.Equal("-1 50", fnScalar(strDb, "SELECT CAST(ShowSubFolders AS nvarchar) + ' ' + CAST(PageSize AS nvarchar) FROM employees WHERE ID='7'").ToString)
         subCloseWithSecurityUpdate(fr)
     End Sub
 
