@@ -142,7 +142,7 @@ Public Class AdministrationTests
     ''' <summary>Chosen files of a folder imported as out letters, each a card with the addressee "Import".</summary>
     <Fact>
     Public Sub Import_SelectedFilesAsOutLetters()
-        Dim fr As CyraNia.frImport = fnOpenImport(fnSourceFolder("Letters", "to bank.txt", "to tax office.txt"), False)
+        Dim fr As CyraNia.frImport = fnOpenImport(fnSourceFolder("Letters", "to bank.txt", "to tax office.txt", "t.txt"), False)
         subOnForm(fr, Sub()
                           fr.cmbDocType.Text = "Out letters"
                           fr.cmbWriter.SelectedIndex = 0
@@ -150,11 +150,16 @@ Public Class AdministrationTests
                           fr.txtFolder.Text = "General / General"
                           fr.lstFiles.SelectedIndex = 0
                           fr.lstFiles.SetSelected(1, True)
+                          fr.lstFiles.SetSelected(2, True)
                       End Sub)
         subClick(fr, "btImport")
         subWaitUntil(Function() fnCount(fx.strDb, "SELECT COUNT(*) FROM [out letters] c INNER JOIN addressee a ON a.LetterID=c.ID WHERE a.addressee='Import' AND c.reference LIKE 'to %'") = 2, "The out letters")
         Dim intID As Integer = fnCount(fx.strDb, "SELECT ID FROM [out letters] WHERE reference='to bank'")
         Assert.True(File.Exists(Path.Combine(fx.strLib, intID & "R.txt")))
+        ' A name found again in its extension is named by the card all the same.
+        subWaitUntil(Function() fnCount(fx.strDb, "SELECT COUNT(*) FROM [out letters] WHERE reference='t'") = 1, "The out letter of t.txt")
+        intID = fnCount(fx.strDb, "SELECT ID FROM [out letters] WHERE reference='t'")
+        subWaitUntil(Function() File.Exists(Path.Combine(fx.strLib, intID & "R.txt")), "The library file of t.txt")
         subOnForm(fr, Sub() Assert.Equal(0, fr.lstFiles.Items.Count))
         subClick(fr, "btClose")
         subWaitClosed(fr)
