@@ -180,8 +180,17 @@ Public Class CardTests
         subRaise(tal, tal, "OnDeactivate")
         ' The panel follows the card shown: a new card has no cost data, and the first one's come back
         subClick(f, "btNew")
-        fnNewCard(f, "Second contract")
+        Dim intSecond As Integer = fnNewCard(f, "Second contract")
         subOnForm(tal, Sub() Assert.Equal("", tal.cmbSupplier.Text))
+        ' An invoice sum of millions is shown and stored to the cent.
+        subOnForm(tal, Sub()
+                           tal.txtInvoiceSum.Focus()
+                           tal.txtInvoiceSum.Text = "1234567.89"
+                           tal.txtMaintennance.Focus()
+                       End Sub)
+        subRaise(tal, tal, "OnDeactivate")
+        subOnForm(tal, Sub() Assert.Equal("1,234,567.89", tal.txtInvoiceSum.Text))
+        Assert.Equal("1234567.89", fnRow("SELECT CAST(intInvoiceSum AS nvarchar(20)) FROM [out letters nail] WHERE id=@p0", intSecond))
         subShowCard(f, intID)
         subOnForm(tal, Sub() Assert.Equal("Acme", tal.cmbSupplier.Text))
         subCloseCard(f)
