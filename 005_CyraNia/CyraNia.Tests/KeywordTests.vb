@@ -159,6 +159,15 @@ Public Class KeywordTests
         subAnswerInputBox("automobile")
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM KeywordsSimilar s INNER JOIN KeyWords k ON k.KeyID=s.KeyID WHERE k.Keyword='car' AND s.SimilarWord='automobile'")
         subOnForm(fr, Sub() Assert.Equal("automobile", fr.dgWordsSimilar.Rows(0).Cells(0).Value))
+
+        ' Deleted from "car", the similar word stays with another word that has it too.
+        subExec(fx.strDb, "INSERT INTO KeyWords(Keyword) VALUES ('truck')")
+        subExec(fx.strDb, "INSERT INTO KeywordsSimilar(SimilarWord, KeyID) SELECT 'automobile', KeyID FROM KeyWords WHERE Keyword='truck'")
+        subOnForm(fr, Sub() fr.dgWordsSimilar.Rows(0).Selected = True)
+        subClick(fr, "btDeleteSimilarWords")
+        fnAnswerMessageBox("Yes")
+        subWaitRows(fx.strDb, 0, "SELECT COUNT(*) FROM KeywordsSimilar s INNER JOIN KeyWords k ON k.KeyID=s.KeyID WHERE k.Keyword='car' AND s.SimilarWord='automobile'")
+        Assert.Equal(1, fnCount(fx.strDb, "SELECT COUNT(*) FROM KeywordsSimilar s INNER JOIN KeyWords k ON k.KeyID=s.KeyID WHERE k.Keyword='truck' AND s.SimilarWord='automobile'"))
         subCloseForm(fr)
     End Sub
 
