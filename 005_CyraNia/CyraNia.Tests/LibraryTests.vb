@@ -3,9 +3,10 @@ Imports Xunit
 
 ''' <summary>
 ''' One CyraNia, started by the administrator on a database of its own, for the document libraries,
-''' the preferences and the contacts of the Tools menu: Library 1's folder, two more libraries (one
-''' used by a card; the library screen reads them when first opened), a user, and the Outlook
-''' stand-in's mailbox with a contacts folder of two vCards; all under one temporary folder.
+''' the preferences and the contacts of the Tools menu: Library 1's folder, three more libraries (one
+''' used by a card, one by an attachment; the library screen reads them when first opened), a user,
+''' and the Outlook stand-in's mailbox with a contacts folder of two vCards; all under one temporary
+''' folder.
 ''' </summary>
 Public Class LibraryFixture
     Implements IDisposable
@@ -26,11 +27,13 @@ Public Class LibraryFixture
             "TEL;TYPE=WORK:03-1111111" & vbCrLf & "TEL;TYPE=CELL:052-2222222" & vbCrLf & "END:VCARD" & vbCrLf &
             "BEGIN:VCARD" & vbCrLf & "FN:Omer Tal" & vbCrLf & "TEL;TYPE=WORK:03-3333333" & vbCrLf & "END:VCARD" & vbCrLf)
         subExec(strDb, "UPDATE DocLib SET DocumentPath=@p0 WHERE LibCode='Lib1'", strLib)
-        For Each strName As String In {"archive", "spare"}
+        For Each strName As String In {"archive", "spare", "attached"}
             Directory.CreateDirectory(Path.Combine(strWork, strName))
         Next
         subExec(strDb, "INSERT INTO DocLib(LibCode,LibDescription,DocumentPath) VALUES ('Lib7','Archive',@p0), ('Lib8','Spare',@p1)", Path.Combine(strWork, "archive"), Path.Combine(strWork, "spare"))
         subExec(strDb, "INSERT INTO [out letters](reference, LibCode, CodeType) VALUES ('kept', 'Lib7', 2)")
+        subExec(strDb, "INSERT INTO DocLib(LibCode,LibDescription,DocumentPath) VALUES ('Lib9','Attached',@p0)", Path.Combine(strWork, "attached"))
+        subExec(strDb, "INSERT INTO [in letters nail](LibCode) VALUES ('Lib9')")
         subExec(strDb, "INSERT INTO employees (ID,Fname,Lname,section,position,UserName,SecurityLevel) VALUES ('0001','Dana','Writer',1,-1,'dana',3)")
         SaveSetting("cyrania14", "Office", "OutlookFolder", Path.Combine(strWork, "Outlook"))
         frMain = fnStartCyraNia(strDb, t)
@@ -111,6 +114,9 @@ Public Class LibraryTests
         Dim fr As CyraNia.frDocLib = fnOpen(Of CyraNia.frDocLib)(fx.frMain, "tsDocLibraries")
         subSelectRow(fr.dgDocLibs, "Archive")
         Assert.False(fr.btDelete.Enabled)
+        ' A library that only attachments use is in use as well.
+        subSelectRow(fr.dgDocLibs, "Attached")
+        Assert.False(fr.btDelete.Enabled)
         subSelectRow(fr.dgDocLibs, "Spare")
         Assert.True(fr.btDelete.Enabled)
         subClick(fr, "btDelete")
@@ -154,11 +160,13 @@ Public Class LibraryTests
         subOnForm(fr, Sub()
                           fr.txtPhone.Text = "03-5551234"
                           fr.txtMobile.Text = "050-1234567"
+                          fr.txtNote.Text = "Call after ten"
                           fr.lbContacts.Focus()
                       End Sub)
         Dim intID As Integer = fnCount(fx.strDb, "SELECT ID FROM AddressBook WHERE [name]='Ruth Baker'")
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM AddressBook WHERE ID=@p0 AND telephone='03-5551234'", intID)
         Assert.Equal("050-1234567", fnScalar(fx.strDb, "SELECT PhoneNumber FROM Phones WHERE ID=@p0 AND description='mobile'", intID))
+        Assert.Equal("Call after ten", fnScalar(fx.strDb, "SELECT note FROM AddressBook WHERE ID=@p0", intID))
 
         subOnForm(fr, Sub() fr.TabControl.SelectedTab = fr.TabPage2)
         subClick(fr, "btNewGroup")
