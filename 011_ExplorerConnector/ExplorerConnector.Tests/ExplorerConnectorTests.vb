@@ -87,6 +87,22 @@ Public Class ExplorerConnectorTests
         Return CInt(strMsg.Split(" "c).Last)
     End Function
 
+    ''' <summary>The third tab: the card of this ID found and the file added to it (zipped or not); the connector then ends.</summary>
+    Private Sub subAddToCard(ByVal strFile As String, ByVal id As Integer, ByVal bolZip As Boolean)
+        Dim t As Thread = Nothing
+        Dim f As frExplorerConnector = fnStartConnector(t, strFile)
+        subOnForm(f, Sub()
+                         f.chkZip.Checked = bolZip
+                         f.TabControl1.SelectedTab = f.TabPage3
+                         f.txtCardID.Text = CStr(id)
+                         f.btCardID.PerformClick()
+                         f.opInternal.Checked = True
+                     End Sub)
+        subClick(f, "btAddToExistinCard")
+        Assert.StartsWith("Adding to CyraNia completed successfully", fnAnswerMessageBox())
+        Assert.True(t.Join(60000), "the connector did not end")
+    End Sub
+
     Private Function fnCount(ByVal strSql As String, ByVal ParamArray values() As Object) As Integer
         Return CInt(fnScalar(db.strDb, "SELECT COUNT(*) FROM " & strSql, values))
     End Function
@@ -161,7 +177,8 @@ Public Class ExplorerConnectorTests
     <Fact>
     Public Sub FilesAFileZipped()
         Dim t As Thread = Nothing
-        Dim f As frExplorerConnector = fnStartConnector(t, fnNewFile("Drawing.dwg", "lines"))
+        Dim strFile As String = fnNewFile("Drawing.dwg", "lines")
+        Dim f As frExplorerConnector = fnStartConnector(t, strFile)
         subOnForm(f, Sub() f.chkZip.Checked = True)
         Dim id As Integer = fnAddToCyraNia(f, t)
 
@@ -169,6 +186,22 @@ Public Class ExplorerConnectorTests
             Assert.Equal("Drawing.dwg", zip.Entries.Single.FullName)
             Assert.Equal("lines", New StreamReader(zip.Entries.Single.Open).ReadToEnd)
         End Using
+        ' Added to the card again, zipped: its first version.
+        subAddToCard(strFile, id, True)
+        Using zip As ZipArchive = ZipFile.OpenRead(Path.Combine(db.strLib, id & "MT1.zip"))
+            Assert.Equal("Drawing.dwg", zip.Entries.Single.FullName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FilesAFileWithoutExtensionAndAddsItAgainAsTheCardsNextVersion()
+        Dim strFile As String = fnNewFile("Readme", "read me")
+        Dim t As Thread = Nothing
+        Dim id As Integer = fnAddToCyraNia(fnStartConnector(t, strFile), t)
+        Assert.Equal("read me", File.ReadAllText(Path.Combine(db.strLib, id & "M.xxx")))
+
+        subAddToCard(strFile, id, False)
+        Assert.Equal("read me", File.ReadAllText(Path.Combine(db.strLib, id & "MT1")))
     End Sub
 
     <Fact>
