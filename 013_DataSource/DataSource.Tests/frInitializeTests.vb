@@ -98,15 +98,23 @@ Public Class frInitializeTests
         Assert.Equal(1, CInt(Scalar(Db(name), "SELECT COUNT(*) FROM section WHERE SectionID=1")))
     End Sub
 
-    ''' <summary>Import from Access: the letters of a post_db.mdb, read through Jet, arrive with their dates.</summary>
+    ''' <summary>
+    ''' Import from Access: the letters of a post_db.mdb, read through Jet, arrive with their dates; each
+    ''' row keeps its own fields, and the rows the database held give way to the imported ones.
+    ''' </summary>
     <Fact>
     Public Sub Import_from_Access_stores_the_letters_with_their_dates()
         Dim name = NewDatabase("DsImport")
+        Exec(Db(name), "SET IDENTITY_INSERT [addressee] ON INSERT INTO [addressee] (id,LetterID,addressee) VALUES (3,1,'Old') SET IDENTITY_INSERT [addressee] OFF")
         Dim mdb = Path.Combine(Path.GetTempPath, name & "post_db.mdb")
         Dim outHeader = "id|date|classification|reference|writer|file|section|project|header|comments|template|LibCode|FolderID|CodeType"
         File.WriteAllText(mdb, String.Join(vbLf, {
             "[section]", "SectionID|SectionDescription", "1|General",
             "[out letters]", outHeader, "5|2023-04-05|General|R-5|Dana|5R.doc|1||1||1|Lib1|1|2",
+            "8|2023-04-08|General||Dana|8R.doc|1||1||1|Lib1|1|2",
+            "[addressee]", "id|LetterID|addressee|FullAddress|email", "3|5|Omer Katz|1 Main St|omer@example.com",
+            "[tbSharedFolders]", "SectionID|FileID|PermissionType", "1|1|-1",
+            "[tbFavoriteFolder]", "FolderID|UserName|Lock|DateStamp", "1|dana|0|2023-04-08 13:30",
             "[out letters nail]", outHeader, "6|2023-04-06 10:30:00|General|M-6|Dana|6M.doc|1||1||1|Lib1|1|4",
             "[in letters]", "id|sending date|letter date|care of date|classification|subject|writer|file|section|reference|comments|care of|LibCode|FolderID|CodeType",
             "7|2023-04-07|2023-04-01|2023-04-09|General|Offer|Lee|7RR.pdf|1|X-7|||Lib1|1|1"}).Replace("|", vbTab))
@@ -118,6 +126,10 @@ Public Class frInitializeTests
         Assert.Equal(#4/6/2023#, Scalar(Db(name), "SELECT [date] FROM [out letters nail] WHERE id=6"))
         Assert.Equal(1, CInt(Scalar(Db(name), "SELECT COUNT(*) FROM [in letters] WHERE id=7 AND [sending date]=@p0 AND [letter date]=@p1 AND [care of date]=@p2",
                                     #4/7/2023#, #4/1/2023#, #4/9/2023#)))
+        Assert.Equal("", Scalar(Db(name), "SELECT reference FROM [out letters] WHERE id=8"))
+        Assert.Equal("Omer Katz", Scalar(Db(name), "SELECT addressee FROM [addressee] WHERE id=3"))
+        Assert.Equal(1, CInt(Scalar(Db(name), "SELECT COUNT(*) FROM [tbSharedFolders]")))
+        Assert.Equal(#4/8/2023 1:30:00 PM#, Scalar(Db(name), "SELECT DateStamp FROM [tbFavoriteFolder] WHERE FolderID=1"))
     End Sub
 
     <Fact>
