@@ -225,12 +225,19 @@ Public Class AddInTests
                            End Sub)
         subClick(frTasks, "btApplyTask")
         subWaitClosed(frTasks)
+        ' The dialog opened again, and the text typed and applied again.
+        subClick(frIn, "btTasks")
+        frTasks = fnWaitForForm(Of OutlookConnector.frTasks)()
+        subOnForm(frTasks, Sub() frTasks.txtMessage.Text = "Please pay")
+        subClick(frTasks, "btApplyTask")
+        subWaitClosed(frTasks)
         subFile(frIn)
 
         Dim id As Integer = fnCardID("in letters", "subject", "Invoice 14")
         Dim objAlert As Object = (From o As Object In New Outlook.Application().Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts).Items Where o.Subject = "Invoice 14 (IN_" & id & ")").Single
         Assert.Equal("dana@example.com", objAlert.To)
         Assert.Contains("Please pay<p>", objAlert.HTMLBody)
+        Assert.Equal(1, Split(objAlert.HTMLBody, "Please pay").Length - 1)
         Assert.Contains("href='" & fx.strLib & "\" & id & "RR.html'", objAlert.HTMLBody)
         Assert.Contains(Path.Combine(fx.strLib, id & "RRT1.txt") & "'>Invoice14.txt</a>", objAlert.HTMLBody)
     End Sub
