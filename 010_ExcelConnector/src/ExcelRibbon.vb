@@ -129,9 +129,12 @@ Public Class ExcelRibbon
                 subFormInitialize()
             Else
                 frMain.Close()
+                Exit Sub
             End If
 
             subFormInitialize()
+            ' A user without permission to file was told so, and the form is not shown.
+            If objUserAccounts.UserID(UserID).SecurityLevel = 1 Then Exit Sub
             subSetupForm()
             frMain.ShowDialog()
         Catch ex As Exception
