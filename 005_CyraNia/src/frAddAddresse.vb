@@ -41,15 +41,15 @@ Public Class frAddAddresse
         " WHERE ID=@@IDENTITY"
 
         Try
-        sqlConn.Open()
-        Dim sqlCmd As New SqlCommand(sqlStr, sqlConn)
-        ' frOutletter must already show a saved letter, since its ID text becomes the LetterID.
-        sqlCmd.Parameters.AddWithValue("@LetterID", frOutletter.txtID.Text)
-        sqlCmd.Parameters.AddWithValue("@addressee", addresseeName)
-        sqlCmd.Parameters.AddWithValue("@email", txtEmail.Text)
-        sqlCmd.Parameters.AddWithValue("@FullAddress", fullAddress)
-        Dim lgID As Integer
-        lgID = sqlCmd.ExecuteScalar
+            sqlConn.Open()
+            Dim sqlCmd As New SqlCommand(sqlStr, sqlConn)
+            ' frOutletter must already show a saved letter, since its ID text becomes the LetterID.
+            sqlCmd.Parameters.AddWithValue("@LetterID", frOutletter.txtID.Text)
+            sqlCmd.Parameters.AddWithValue("@addressee", addresseeName)
+            sqlCmd.Parameters.AddWithValue("@email", txtEmail.Text)
+            sqlCmd.Parameters.AddWithValue("@FullAddress", fullAddress)
+            Dim lgID As Integer
+            lgID = sqlCmd.ExecuteScalar
 
         Finally
             sqlConn.Close()

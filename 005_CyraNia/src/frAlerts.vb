@@ -109,71 +109,71 @@ Public Class frAlerts
                 .BeginUpdate()
                 Try
 
-                For Each User In objUserAccounts
+                    For Each User In objUserAccounts
 
-                    User = CType(User, UserAccount)
+                        User = CType(User, UserAccount)
 
-                    objUser = User
-                    ' Only VER 2 and VER 3 add users; any other value leaves the list empty.
-                    Select Case VER
-                        Case 2
-
-
-                            ' VER 2 lists only active users of section 1 whose security level is
-                            ' above 1.
-                            If objUser.Section = 1 And objUser.Active = True And objUser.SecurityLevel > 1 Then
-                                .Items.Add(objUser.FullName)
-                            End If
+                        objUser = User
+                        ' Only VER 2 and VER 3 add users; any other value leaves the list empty.
+                        Select Case VER
+                            Case 2
 
 
-                        Case 3
-
-                            ' Both flags are reset for each user so one user's permission never
-                            ' carries over to the next.
-                            LibPermission = False
-
-                            SectionPermission = False
-                            If objUser.Active = True And objUser.SecurityLevel > 1 Then
-                                ' A current user in the general section sees every active user
-                                ' above security level 1, with no library or section checks.
-                                If UserSection = CONST_GENERAL_SECTION Then
+                                ' VER 2 lists only active users of section 1 whose security level is
+                                ' above 1.
+                                If objUser.Section = 1 And objUser.Active = True And objUser.SecurityLevel > 1 Then
                                     .Items.Add(objUser.FullName)
-                                Else
-
-                                    ' Single quotes in the library code are doubled so the value
-                                    ' stays inside its SQL string literal.
-                                    If fnLookup("UserID", "tbDocLibPermissions", "UserID =" & objUser.ID & " AND LibCode='" & Replace(LibCode, "'", "''") & "'") = objUser.ID Then
-                                        LibPermission = True
-                                    End If
-
-                                    ' Apart from the general section, a user is listed only with
-                                    ' permission on this library and either the card's section or
-                                    ' a section permission.
-                                    If LibPermission = True Then
-                                        If objUser.Section = SectionID Then
-                                            .Items.Add(objUser.FullName)
-                                        End If
-
-                                    End If
-
-
-                                    '----check section permission--------------------------
-                                    If fnLookup("PermissionType", "tbUsersPermissions", "EmployeeID =" & objUser.ID & " AND SectionID =" & SectionID.ToString) = "-1" Then
-                                        SectionPermission = True
-                                    End If
-
-                                    If LibPermission = True Then
-                                        If SectionPermission = True And objUser.Section <> SectionID Then
-                                            .Items.Add(objUser.FullName)
-                                        End If
-                                    End If
                                 End If
 
-                            End If
 
-                    End Select
+                            Case 3
 
-                Next
+                                ' Both flags are reset for each user so one user's permission never
+                                ' carries over to the next.
+                                LibPermission = False
+
+                                SectionPermission = False
+                                If objUser.Active = True And objUser.SecurityLevel > 1 Then
+                                    ' A current user in the general section sees every active user
+                                    ' above security level 1, with no library or section checks.
+                                    If UserSection = CONST_GENERAL_SECTION Then
+                                        .Items.Add(objUser.FullName)
+                                    Else
+
+                                        ' Single quotes in the library code are doubled so the value
+                                        ' stays inside its SQL string literal.
+                                        If fnLookup("UserID", "tbDocLibPermissions", "UserID =" & objUser.ID & " AND LibCode='" & Replace(LibCode, "'", "''") & "'") = objUser.ID Then
+                                            LibPermission = True
+                                        End If
+
+                                        ' Apart from the general section, a user is listed only with
+                                        ' permission on this library and either the card's section or
+                                        ' a section permission.
+                                        If LibPermission = True Then
+                                            If objUser.Section = SectionID Then
+                                                .Items.Add(objUser.FullName)
+                                            End If
+
+                                        End If
+
+
+                                        '----check section permission--------------------------
+                                        If fnLookup("PermissionType", "tbUsersPermissions", "EmployeeID =" & objUser.ID & " AND SectionID =" & SectionID.ToString) = "-1" Then
+                                            SectionPermission = True
+                                        End If
+
+                                        If LibPermission = True Then
+                                            If SectionPermission = True And objUser.Section <> SectionID Then
+                                                .Items.Add(objUser.FullName)
+                                            End If
+                                        End If
+                                    End If
+
+                                End If
+
+                        End Select
+
+                    Next
                 Finally
                     .EndUpdate()
                 End Try

@@ -164,12 +164,12 @@ Public Class frDocLib
                 Return False
             End If
             Using sqlConnection
-            sqlConnection.Open()
-            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-            sqlCmd.Parameters.AddWithValue("@NewValue", If(strNewValue, ""))
-            sqlCmd.Parameters.AddWithValue("@Criteria", If(Criteria, ""))
-            sqlCmd.ExecuteScalar()
-            sqlConnection.Close()
+                sqlConnection.Open()
+                sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+                sqlCmd.Parameters.AddWithValue("@NewValue", If(strNewValue, ""))
+                sqlCmd.Parameters.AddWithValue("@Criteria", If(Criteria, ""))
+                sqlCmd.ExecuteScalar()
+                sqlConnection.Close()
             End Using
             ' The collection is rebuilt after every write, because the LibName lookups in this
             ' form find codes by the current description.
@@ -188,11 +188,11 @@ Public Class frDocLib
             ' LIKE matches patterns, so a code holding % or _ can delete more than one library.
             Dim sqlQuery = "DELETE FROM [DocLib] WHERE LibCode LIKE @Criteria"
             Using sqlConnection
-            sqlConnection.Open()
-            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-            sqlCmd.Parameters.AddWithValue("@Criteria", If(Criteria, ""))
-            sqlCmd.ExecuteScalar()
-            sqlConnection.Close()
+                sqlConnection.Open()
+                sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+                sqlCmd.Parameters.AddWithValue("@Criteria", If(Criteria, ""))
+                sqlCmd.ExecuteScalar()
+                sqlConnection.Close()
             End Using
             fnCreateDocLibCollection("0000")
             Return True
@@ -241,32 +241,32 @@ Public Class frDocLib
             Dim sqlQuery As String
             Dim iNext As Integer = 0
             Using sqlConnection
-            sqlConnection.Open()
-            ' LIKE treats % and _ in the code as wildcards, so a code holding them can match other
-            ' libraries' rows.
-            sqlQuery = "SELECT TOP(1) [LibCode] FROM [in letters] WHERE [LibCode] LIKE @LibCode"
-            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-            sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
-            ' ExecuteScalar gives Nothing when TOP(1) finds no row, so any returned row means the
-            ' library is in use.
-            If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
+                sqlConnection.Open()
+                ' LIKE treats % and _ in the code as wildcards, so a code holding them can match other
+                ' libraries' rows.
+                sqlQuery = "SELECT TOP(1) [LibCode] FROM [in letters] WHERE [LibCode] LIKE @LibCode"
+                sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+                sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
+                ' ExecuteScalar gives Nothing when TOP(1) finds no row, so any returned row means the
+                ' library is in use.
+                If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
 
-            sqlQuery = "SELECT TOP(1) [LibCode] FROM [out letters] WHERE [LibCode] LIKE @LibCode"
-            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-            sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
-            If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
+                sqlQuery = "SELECT TOP(1) [LibCode] FROM [out letters] WHERE [LibCode] LIKE @LibCode"
+                sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+                sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
+                If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
 
-            sqlQuery = "SELECT  TOP(1) [LibCode] FROM [out letters nail] WHERE [LibCode] LIKE @LibCode"
-            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-            sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
-            If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
+                sqlQuery = "SELECT  TOP(1) [LibCode] FROM [out letters nail] WHERE [LibCode] LIKE @LibCode"
+                sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+                sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
+                If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
 
-            sqlQuery = "SELECT  TOP(1) [LibCode] FROM [in letters nail] WHERE [LibCode] LIKE @LibCode"
-            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-            sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
-            If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
+                sqlQuery = "SELECT  TOP(1) [LibCode] FROM [in letters nail] WHERE [LibCode] LIKE @LibCode"
+                sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+                sqlCmd.Parameters.AddWithValue("@LibCode", LibCode)
+                If Not IsNothing(sqlCmd.ExecuteScalar) Then iNext = 1
 
-            sqlConnection.Close()
+                sqlConnection.Close()
             End Using
             Return iNext
         Catch exception As Exception
@@ -422,25 +422,25 @@ Public Class frDocLib
         Dim iCount As Integer = 0
         Dim Files As Integer = 0
         Using sqlConnection
-        sqlConnection.Open()
-        ' The four counts are added together. For example, 3 + 0 + 2 + 1 gives "Cards  6".
-        sqlQuery = "select count(*) from [in letters] where LibCode=@LibCode"
-        sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-        sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
-        iCount += sqlCmd.ExecuteScalar
-        sqlQuery = "select count(*) from [in letters nail] where LibCode=@LibCode"
-        sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-        sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
-        iCount += sqlCmd.ExecuteScalar
-        sqlQuery = "select count(*) from [out letters] where LibCode=@LibCode"
-        sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-        sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
-        iCount += sqlCmd.ExecuteScalar
-        sqlQuery = "select count(*) from [out letters nail] where LibCode=@LibCode"
-        sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
-        sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
-        iCount += sqlCmd.ExecuteScalar
-        sqlConnection.Close()
+            sqlConnection.Open()
+            ' The four counts are added together. For example, 3 + 0 + 2 + 1 gives "Cards  6".
+            sqlQuery = "select count(*) from [in letters] where LibCode=@LibCode"
+            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+            sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
+            iCount += sqlCmd.ExecuteScalar
+            sqlQuery = "select count(*) from [in letters nail] where LibCode=@LibCode"
+            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+            sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
+            iCount += sqlCmd.ExecuteScalar
+            sqlQuery = "select count(*) from [out letters] where LibCode=@LibCode"
+            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+            sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
+            iCount += sqlCmd.ExecuteScalar
+            sqlQuery = "select count(*) from [out letters nail] where LibCode=@LibCode"
+            sqlCmd = New SqlCommand(sqlQuery, sqlConnection)
+            sqlCmd.Parameters.AddWithValue("@LibCode", If(strLibCode, ""))
+            iCount += sqlCmd.ExecuteScalar
+            sqlConnection.Close()
         End Using
         Dim strPath As String = objDocLibCollection(strLibCode).FullPath
         ' GetFiles counts only files directly in the folder, not those in subfolders.

@@ -123,15 +123,15 @@ Public Class frDocTemplateCategories
             If fnMessageBox(fnGetMsg(17), "CyraNia", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 Dim cmd As SqlCommand
                 Using conn As SqlConnection = New SqlConnection(connStr)
-                'declare command
-                conn.Open()
-                ' LibID is the one recorded in RowEnter for the selected row.
-                Dim strSQL As String = "DELETE FROM [TemplateLib] WHERE LibID = " & LibID.ToString
+                    'declare command
+                    conn.Open()
+                    ' LibID is the one recorded in RowEnter for the selected row.
+                    Dim strSQL As String = "DELETE FROM [TemplateLib] WHERE LibID = " & LibID.ToString
 
-                cmd = New SqlCommand(strSQL, conn)
+                    cmd = New SqlCommand(strSQL, conn)
 
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
                 End Using
                 ' The collection is rebuilt before the grid reloads, because RowEnter and
                 ' CellBeginEdit map names to IDs through it.
@@ -209,14 +209,14 @@ Public Class frDocTemplateCategories
             'declare command
             Dim cmd As SqlCommand
             Using conn As SqlConnection = New SqlConnection(connStr)
-            conn.Open()
-            Dim strSQL As String = "INSERT INTO TemplateLib(libDescription) VALUES (@libDescription)"
+                conn.Open()
+                Dim strSQL As String = "INSERT INTO TemplateLib(libDescription) VALUES (@libDescription)"
 
-            cmd = New SqlCommand(strSQL, conn)
-            cmd.Parameters.AddWithValue("@libDescription", strNew)
+                cmd = New SqlCommand(strSQL, conn)
+                cmd.Parameters.AddWithValue("@libDescription", strNew)
 
-            cmd.ExecuteNonQuery()
-            conn.Close()
+                cmd.ExecuteNonQuery()
+                conn.Close()
             End Using
             fnCreateTemplateLibCollection("")
             Return True
@@ -240,14 +240,14 @@ Public Class frDocTemplateCategories
             'declare command
             Dim cmd As SqlCommand
             Using conn As SqlConnection = New SqlConnection(connStr)
-            conn.Open()
-            Dim strSQL As String = "UPDATE [TemplateLib] SET [libDescription] = @libDescription WHERE LibID = " & LibID.ToString
+                conn.Open()
+                Dim strSQL As String = "UPDATE [TemplateLib] SET [libDescription] = @libDescription WHERE LibID = " & LibID.ToString
 
-            cmd = New SqlCommand(strSQL, conn)
-            cmd.Parameters.AddWithValue("@libDescription", strNew)
+                cmd = New SqlCommand(strSQL, conn)
+                cmd.Parameters.AddWithValue("@libDescription", strNew)
 
-            cmd.ExecuteNonQuery()
-            conn.Close()
+                cmd.ExecuteNonQuery()
+                conn.Close()
             End Using
             fnCreateTemplateLibCollection("")
             ' The templates screen is reloaded so that its rows show the new category name.

@@ -148,13 +148,13 @@ Public Class frKeywordsSelect
                 txtBox.Text = strKeywords
             Case Else
                 If txtBox IsNot Nothing Then
-                strKeywords = fnParseKeywords(ID, ActiveCard)
-                txtBox.Text = strKeywords
-                subAddParsedKeywords(ID, ActiveCard, strKeywords)
-                ' The parent form is marked dirty only when the keyword text differs from the
-                ' value stored for this card.
-                If txtBox.Text <> oldKEYWORDS(ActiveCard) Then
-                    bolDirty = True
+                    strKeywords = fnParseKeywords(ID, ActiveCard)
+                    txtBox.Text = strKeywords
+                    subAddParsedKeywords(ID, ActiveCard, strKeywords)
+                    ' The parent form is marked dirty only when the keyword text differs from the
+                    ' value stored for this card.
+                    If txtBox.Text <> oldKEYWORDS(ActiveCard) Then
+                        bolDirty = True
                 End If
                 End If
         End Select

@@ -9,141 +9,141 @@ Public Class frNewFolder
         Cursor = Cursors.WaitCursor
         Try
 
-        ' check if it is a cabinet, folder or shared folder
-        Select Case intNewFolder
+            ' check if it is a cabinet, folder or shared folder
+            Select Case intNewFolder
 
-            ' cabinet
-            Case 1
+                ' cabinet
+                Case 1
 
-                If txtNewNode.Text <> "" Then
+                    If txtNewNode.Text <> "" Then
 
-                    If fnAddNewCabinet(txtNewNode.Text, txtDescription.Text, connStr) Then
+                        If fnAddNewCabinet(txtNewNode.Text, txtDescription.Text, connStr) Then
 
-                        ' A new cabinet also gets a root folder; for "Invoices" its path is
-                        ' "Invoices / " followed by caption 225, with "." as description.
-                        fnAddNewFolder(txtNewNode.Text, txtNewNode.Text & _
-                                       " / " & arCaptions(225), _
-                                       ".", SectionID,
-                                       -1,
-                                       connStr)
+                            ' A new cabinet also gets a root folder; for "Invoices" its path is
+                            ' "Invoices / " followed by caption 225, with "." as description.
+                            fnAddNewFolder(txtNewNode.Text, txtNewNode.Text & _
+                                           " / " & arCaptions(225), _
+                                           ".", SectionID,
+                                           -1,
+                                           connStr)
+
+                            Dim drNode As TreeNode
+
+                            drNode = frCabinetsAndFolders.tvCabinets.Nodes.Add(txtNewNode.Text)
+
+                            drNode.ForeColor = Color.DarkViolet
+
+                            ' Sorting moves the node, so the selection below uses the drNode
+                            ' reference, not an index.
+                            frCabinetsAndFolders.tvCabinets.Sort()
+
+                            ' Clearing and refocusing keeps the dialog open for the next entry.
+                            txtNewNode.Text = ""
+                            txtDescription.Text = ""
+                            txtNewNode.Focus()
+
+                            frCabinetsAndFolders.tvCabinets.SelectedNode = drNode
+
+                        End If
+
+                    Else
+
+                        fnMessageBox(arCaptions(250), _
+                                   "CyraNia", _
+                                   MessageBoxButtons.OK, _
+                                   MessageBoxIcon.Error, _
+                                   MessageBoxDefaultButton.Button1)
+                        Exit Sub
+                    End If
+
+                    ' folder
+                Case 2
+
+                    If txtNewNode.Text <> "" Then
+                        ' Needs a selected node in both tvFolders and tvCabinets; with none, FullPath
+                        ' throws.
+                        Dim baseNode As TreeNode = frCabinetsAndFolders.tvFolders.SelectedNode
+                        ' A top-level parent "Invoices" and the name "Paid" give "Invoices / Paid".
+                        Dim newFullPath As String = frCabinetsAndFolders.tvFolders.SelectedNode.FullPath & " / " & txtNewNode.Text
+                        If fnAddNewFolder(frCabinetsAndFolders.tvCabinets.SelectedNode.FullPath,
+                                          newFullPath,
+                                          txtDescription.Text,
+                                          SectionID,
+                                          -1,
+                                          connStr) Then
+
+                            Dim drNode As TreeNode
+                            ' baseNode was captured before the insert, so the child goes under the
+                            ' folder selected when OK was clicked.
+                            drNode = baseNode.Nodes.Add(txtNewNode.Text)
+                            drNode.ForeColor = Color.DarkViolet
+                            baseNode.Expand()
+
+                            txtNewNode.Text = ""
+                            txtDescription.Text = ""
+                            txtNewNode.Focus()
+
+                            ' Not converts the setting to a number, so the default "-1" keeps the
+                            ' parent selected and "0" moves the selection to the new folder.
+                            If Not GetSetting("cyrania14", "defaults", "NewFolder", "-1") Then _
+                                      frCabinetsAndFolders.tvFolders.SelectedNode = drNode
+
+                        Else
+                            txtNewNode.Focus()
+                            Exit Sub
+                        End If
+                    Else
+
+                        fnMessageBox(arCaptions(251), _
+                                   "CyraNia", _
+                                   MessageBoxButtons.OK, _
+                                   MessageBoxIcon.Error, _
+                                   MessageBoxDefaultButton.Button1)
+                        Exit Sub
+                    End If
+
+                    ' shared area
+                Case 3
+
+                    If txtNewNode.Text <> "" Then
+
+                        ' A False result stops here with nothing added to the tree.
+                        If Not fnDuplicateCabinet(
+                            frCabinetsAndFolders.tvCabinets.SelectedNode.FullPath,
+                            txtNewNode.Text,
+                            txtDescription.Text) Then Exit Sub
+
+                        ' create shared folder collection
+                        fnCreateSharedFolderCollection(SectionID)
 
                         Dim drNode As TreeNode
-
                         drNode = frCabinetsAndFolders.tvCabinets.Nodes.Add(txtNewNode.Text)
-
                         drNode.ForeColor = Color.DarkViolet
-
-                        ' Sorting moves the node, so the selection below uses the drNode
-                        ' reference, not an index.
                         frCabinetsAndFolders.tvCabinets.Sort()
 
-                        ' Clearing and refocusing keeps the dialog open for the next entry.
                         txtNewNode.Text = ""
                         txtDescription.Text = ""
                         txtNewNode.Focus()
 
                         frCabinetsAndFolders.tvCabinets.SelectedNode = drNode
 
-                    End If
-
-                Else
-
-                    fnMessageBox(arCaptions(250), _
-                               "CyraNia", _
-                               MessageBoxButtons.OK, _
-                               MessageBoxIcon.Error, _
-                               MessageBoxDefaultButton.Button1)
-                    Exit Sub
-                End If
-
-                ' folder
-            Case 2
-
-                If txtNewNode.Text <> "" Then
-                    ' Needs a selected node in both tvFolders and tvCabinets; with none, FullPath
-                    ' throws.
-                    Dim baseNode As TreeNode = frCabinetsAndFolders.tvFolders.SelectedNode
-                    ' A top-level parent "Invoices" and the name "Paid" give "Invoices / Paid".
-                    Dim newFullPath As String = frCabinetsAndFolders.tvFolders.SelectedNode.FullPath & " / " & txtNewNode.Text
-                    If fnAddNewFolder(frCabinetsAndFolders.tvCabinets.SelectedNode.FullPath,
-                                      newFullPath,
-                                      txtDescription.Text,
-                                      SectionID,
-                                      -1,
-                                      connStr) Then
-
-                        Dim drNode As TreeNode
-                        ' baseNode was captured before the insert, so the child goes under the
-                        ' folder selected when OK was clicked.
-                        drNode = baseNode.Nodes.Add(txtNewNode.Text)
-                        drNode.ForeColor = Color.DarkViolet
-                        baseNode.Expand()
-
-                        txtNewNode.Text = ""
-                        txtDescription.Text = ""
-                        txtNewNode.Focus()
-
-                        ' Not converts the setting to a number, so the default "-1" keeps the
-                        ' parent selected and "0" moves the selection to the new folder.
-                        If Not GetSetting("cyrania14", "defaults", "NewFolder", "-1") Then _
-                                  frCabinetsAndFolders.tvFolders.SelectedNode = drNode
+                        ' Unlike cabinets and folders, the dialog closes after one shared area. The
+                        ' result ends ShowDialog: under Mono, Dispose alone leaves the caller's modal
+                        ' loop running.
+                        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                        Me.Dispose()
 
                     Else
-                        txtNewNode.Focus()
+
+                        fnMessageBox(arCaptions(250), _
+                                   "CyraNia", _
+                                   MessageBoxButtons.OK, _
+                                   MessageBoxIcon.Error, _
+                                   MessageBoxDefaultButton.Button1)
                         Exit Sub
                     End If
-                Else
 
-                    fnMessageBox(arCaptions(251), _
-                               "CyraNia", _
-                               MessageBoxButtons.OK, _
-                               MessageBoxIcon.Error, _
-                               MessageBoxDefaultButton.Button1)
-                    Exit Sub
-                End If
-
-                ' shared area
-            Case 3
-
-                If txtNewNode.Text <> "" Then
-
-                    ' A False result stops here with nothing added to the tree.
-                    If Not fnDuplicateCabinet(
-                        frCabinetsAndFolders.tvCabinets.SelectedNode.FullPath,
-                        txtNewNode.Text,
-                        txtDescription.Text) Then Exit Sub
-
-                    ' create shared folder collection
-                    fnCreateSharedFolderCollection(SectionID)
-
-                    Dim drNode As TreeNode
-                    drNode = frCabinetsAndFolders.tvCabinets.Nodes.Add(txtNewNode.Text)
-                    drNode.ForeColor = Color.DarkViolet
-                    frCabinetsAndFolders.tvCabinets.Sort()
-
-                    txtNewNode.Text = ""
-                    txtDescription.Text = ""
-                    txtNewNode.Focus()
-
-                    frCabinetsAndFolders.tvCabinets.SelectedNode = drNode
-
-                    ' Unlike cabinets and folders, the dialog closes after one shared area. The
-                    ' result ends ShowDialog: under Mono, Dispose alone leaves the caller's modal
-                    ' loop running.
-                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
-                    Me.Dispose()
-
-                Else
-
-                    fnMessageBox(arCaptions(250), _
-                               "CyraNia", _
-                               MessageBoxButtons.OK, _
-                               MessageBoxIcon.Error, _
-                               MessageBoxDefaultButton.Button1)
-                    Exit Sub
-                End If
-
-        End Select
+            End Select
 
         Finally
             Cursor = Cursors.Default

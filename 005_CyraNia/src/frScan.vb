@@ -530,74 +530,74 @@ L1:
         objSqlConnection.Open()
         Try
 
-        ' Checkbox values go through CInt, so checked is stored as -1 and unchecked as 0. CBool at
-        ' load reads -1 back as True.
-        Dim DPI As Integer = CInt(cmbResolution.Text)
-        Dim PixelType As PixelType = objPixelTypeCollection(cmbPixelType.Text)
-        Dim intPixelType As Integer = PixelType.ID
-        Dim PageSize As PageSize = objPageSizeCollection.PageSize(cmbPageSize.Text)
-        Dim Pagesize_ As Integer = PageSize.ID
-        Dim strSql As String
-        Dim strSqlCount, strSqlInsertValues, strSqlUpdateValues As String
+            ' Checkbox values go through CInt, so checked is stored as -1 and unchecked as 0. CBool at
+            ' load reads -1 back as True.
+            Dim DPI As Integer = CInt(cmbResolution.Text)
+            Dim PixelType As PixelType = objPixelTypeCollection(cmbPixelType.Text)
+            Dim intPixelType As Integer = PixelType.ID
+            Dim PageSize As PageSize = objPageSizeCollection.PageSize(cmbPageSize.Text)
+            Dim Pagesize_ As Integer = PageSize.ID
+            Dim strSql As String
+            Dim strSqlCount, strSqlInsertValues, strSqlUpdateValues As String
 
-        strSqlCount = "SELECT COUNT(*) FROM  (" & _
-                        "SELECT UserID FROM tbScanOptionsCyrania WHERE UserID=@UserID" & _
-                        ") AS TB1"
+            strSqlCount = "SELECT COUNT(*) FROM  (" & _
+                            "SELECT UserID FROM tbScanOptionsCyrania WHERE UserID=@UserID" & _
+                            ") AS TB1"
 
-        strSqlInsertValues = "INSERT INTO tbScanOptionsCyrania(UserID) VALUES (@UserID)"
+            strSqlInsertValues = "INSERT INTO tbScanOptionsCyrania(UserID) VALUES (@UserID)"
 
-        strSqlUpdateValues = "UPDATE [tbScanOptionsCyrania] SET " & _
-                        "DPI=" & "" & CStr(DPI) & "" & _
-                        ",Pixel=" & "" & CStr(intPixelType) & "" & _
-                        ", PageSize=" & "" & CStr(Pagesize_) & "" & _
-                        ",Rotation=@Rotation" & _
-                        ", MaxPages=@MaxPages" & _
-                        ", Duplex=" & CInt(chkDuplex.Checked) & "" & _
-                        ", Pdf=" & CInt(chkPDF.Checked) & "" & _
-                        ", Stamp=" & CInt(chkStamp.Checked) & "" & _
-                        ", WhitePage=" & CInt(chkWhitPage.Checked) & "" & _
-                        ", WhitePageTreshold=@WhitePageTreshold" & _
-                        ", UI=" & CInt(chkUI.Checked) & "" & _
-                        ", ADF=" & CInt(chkADF.Checked) & "" & _
-                        ", Invert=" & CInt(chkInvert.Checked) & "" & _
-                        " WHERE UserID=@UserID"
+            strSqlUpdateValues = "UPDATE [tbScanOptionsCyrania] SET " & _
+                            "DPI=" & "" & CStr(DPI) & "" & _
+                            ",Pixel=" & "" & CStr(intPixelType) & "" & _
+                            ", PageSize=" & "" & CStr(Pagesize_) & "" & _
+                            ",Rotation=@Rotation" & _
+                            ", MaxPages=@MaxPages" & _
+                            ", Duplex=" & CInt(chkDuplex.Checked) & "" & _
+                            ", Pdf=" & CInt(chkPDF.Checked) & "" & _
+                            ", Stamp=" & CInt(chkStamp.Checked) & "" & _
+                            ", WhitePage=" & CInt(chkWhitPage.Checked) & "" & _
+                            ", WhitePageTreshold=@WhitePageTreshold" & _
+                            ", UI=" & CInt(chkUI.Checked) & "" & _
+                            ", ADF=" & CInt(chkADF.Checked) & "" & _
+                            ", Invert=" & CInt(chkInvert.Checked) & "" & _
+                            " WHERE UserID=@UserID"
 
-        Dim objSqlCommand As New SqlCommand(strSqlCount, objSqlConnection)
-        objSqlCommand.Parameters.AddWithValue("@UserID", If(EmployeeID, ""))
+            Dim objSqlCommand As New SqlCommand(strSqlCount, objSqlConnection)
+            objSqlCommand.Parameters.AddWithValue("@UserID", If(EmployeeID, ""))
 
-        ' When the user has no row yet, the insert creates it and the same UPDATE in the batch
-        ' fills the columns, so both cases end with one fully written row.
-        If objSqlCommand.ExecuteScalar > 0 Then
-            strSql = strSqlUpdateValues
-        Else
-            strSql = strSqlInsertValues & ";" & strSqlUpdateValues
-        End If
+            ' When the user has no row yet, the insert creates it and the same UPDATE in the batch
+            ' fills the columns, so both cases end with one fully written row.
+            If objSqlCommand.ExecuteScalar > 0 Then
+                strSql = strSqlUpdateValues
+            Else
+                strSql = strSqlInsertValues & ";" & strSqlUpdateValues
+            End If
 
 
-        objSqlCommand = New SqlCommand(strSql, objSqlConnection)
-        objSqlCommand.Parameters.AddWithValue("@Rotation", cmbRotation.Text)
-        objSqlCommand.Parameters.AddWithValue("@MaxPages", txtMaxPages.Text)
-        objSqlCommand.Parameters.AddWithValue("@WhitePageTreshold", txtWhiteTreshold.Text)
-        objSqlCommand.Parameters.AddWithValue("@UserID", If(EmployeeID, ""))
-        objSqlCommand.ExecuteNonQuery()
-
-        'For output measure
-        PageSize = objPageSizeCollection.PageSize(cmbPageSize.Text)
-        ' Size 15 is the only one whose width and height fields are editable, see fnPagesize. Its
-        ' values are written back and the collection is reloaded so the new size is used at once.
-        If PageSize.ID = 15 Then
-
-            strSql = "UPDATE [tbScanSize] SET " & _
-                                        "ScanRight=@ScanRight" & _
-                                        ",ScanBottom=@ScanBottom" & _
-                                        " WHERE ID=15"
             objSqlCommand = New SqlCommand(strSql, objSqlConnection)
-            objSqlCommand.Parameters.AddWithValue("@ScanRight", CStr(txtWidth.Text))
-            objSqlCommand.Parameters.AddWithValue("@ScanBottom", CStr(txtHight.Text))
+            objSqlCommand.Parameters.AddWithValue("@Rotation", cmbRotation.Text)
+            objSqlCommand.Parameters.AddWithValue("@MaxPages", txtMaxPages.Text)
+            objSqlCommand.Parameters.AddWithValue("@WhitePageTreshold", txtWhiteTreshold.Text)
+            objSqlCommand.Parameters.AddWithValue("@UserID", If(EmployeeID, ""))
             objSqlCommand.ExecuteNonQuery()
-            fnCreatePageSizeCollection()
 
-        End If
+            'For output measure
+            PageSize = objPageSizeCollection.PageSize(cmbPageSize.Text)
+            ' Size 15 is the only one whose width and height fields are editable, see fnPagesize. Its
+            ' values are written back and the collection is reloaded so the new size is used at once.
+            If PageSize.ID = 15 Then
+
+                strSql = "UPDATE [tbScanSize] SET " & _
+                                            "ScanRight=@ScanRight" & _
+                                            ",ScanBottom=@ScanBottom" & _
+                                            " WHERE ID=15"
+                objSqlCommand = New SqlCommand(strSql, objSqlConnection)
+                objSqlCommand.Parameters.AddWithValue("@ScanRight", CStr(txtWidth.Text))
+                objSqlCommand.Parameters.AddWithValue("@ScanBottom", CStr(txtHight.Text))
+                objSqlCommand.ExecuteNonQuery()
+                fnCreatePageSizeCollection()
+
+            End If
 
         Finally
             objSqlConnection.Close()

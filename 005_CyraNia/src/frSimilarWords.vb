@@ -113,30 +113,30 @@ Public Class frSimilarWords
         Try
             If TmpWord <> "" Then
                 Using dbConn As New SqlClient.SqlConnection(connStr)
-                Dim sqlStr As String = "INSERT INTO Keywords (Keyword) VALUES(@Keyword)"
-                Dim sqlCommand As New SqlClient.SqlCommand(sqlStr, dbConn)
-                sqlCommand.Parameters.AddWithValue("@Keyword", TmpWord)
-                dbConn.Open()
-                sqlCommand.ExecuteScalar()
-                dbConn.Close()
-                ' The grid is reloaded and the new row is selected by its text, because the KeyID
-                ' for the second insert is read from the selected row.
-                fnGetDataWord()
-                For Each dr As DataGridViewRow In dgWord.Rows
-                    If dr.Cells(0).Value = TmpWord Then
-                        dgWord.Rows(dr.Index).Selected = True
-                    End If
-                Next
+                    Dim sqlStr As String = "INSERT INTO Keywords (Keyword) VALUES(@Keyword)"
+                    Dim sqlCommand As New SqlClient.SqlCommand(sqlStr, dbConn)
+                    sqlCommand.Parameters.AddWithValue("@Keyword", TmpWord)
+                    dbConn.Open()
+                    sqlCommand.ExecuteScalar()
+                    dbConn.Close()
+                    ' The grid is reloaded and the new row is selected by its text, because the KeyID
+                    ' for the second insert is read from the selected row.
+                    fnGetDataWord()
+                    For Each dr As DataGridViewRow In dgWord.Rows
+                        If dr.Cells(0).Value = TmpWord Then
+                            dgWord.Rows(dr.Index).Selected = True
+                        End If
+                    Next
 
-                ' Stores the keyword as its own similar word as well. fnGetDataWSimilarWords hides
-                ' that row.
-                sqlStr = "INSERT INTO KeywordsSimilar (SimilarWord,KeyID) VALUES(@SimilarWord,@KeyID)"
-                sqlCommand = New SqlClient.SqlCommand(sqlStr, dbConn)
-                sqlCommand.Parameters.AddWithValue("@SimilarWord", TmpWord)
-                sqlCommand.Parameters.AddWithValue("@KeyID", dgWord.SelectedRows(0).Cells(1).Value)
-                dbConn.Open()
-                sqlCommand.ExecuteScalar()
-                dbConn.Close()
+                    ' Stores the keyword as its own similar word as well. fnGetDataWSimilarWords hides
+                    ' that row.
+                    sqlStr = "INSERT INTO KeywordsSimilar (SimilarWord,KeyID) VALUES(@SimilarWord,@KeyID)"
+                    sqlCommand = New SqlClient.SqlCommand(sqlStr, dbConn)
+                    sqlCommand.Parameters.AddWithValue("@SimilarWord", TmpWord)
+                    sqlCommand.Parameters.AddWithValue("@KeyID", dgWord.SelectedRows(0).Cells(1).Value)
+                    dbConn.Open()
+                    sqlCommand.ExecuteScalar()
+                    dbConn.Close()
                 End Using
             End If
         Catch ex As Exception
@@ -157,13 +157,13 @@ Public Class frSimilarWords
                 TmpWord = Replace(TmpWord, "'", "")
                 If TmpWord <> "" Then
                     Using dbConn As New SqlClient.SqlConnection(connStr)
-                    Dim sqlStr As String = "INSERT INTO KeywordsSimilar (SimilarWord,KeyID) VALUES(@SimilarWord,@KeyID)"
-                    Dim sqlCommand As New SqlClient.SqlCommand(sqlStr, dbConn)
-                    sqlCommand.Parameters.AddWithValue("@SimilarWord", TmpWord)
-                    sqlCommand.Parameters.AddWithValue("@KeyID", dgWord.SelectedRows(0).Cells(1).Value)
-                    dbConn.Open()
-                    sqlCommand.ExecuteScalar()
-                    dbConn.Close()
+                        Dim sqlStr As String = "INSERT INTO KeywordsSimilar (SimilarWord,KeyID) VALUES(@SimilarWord,@KeyID)"
+                        Dim sqlCommand As New SqlClient.SqlCommand(sqlStr, dbConn)
+                        sqlCommand.Parameters.AddWithValue("@SimilarWord", TmpWord)
+                        sqlCommand.Parameters.AddWithValue("@KeyID", dgWord.SelectedRows(0).Cells(1).Value)
+                        dbConn.Open()
+                        sqlCommand.ExecuteScalar()
+                        dbConn.Close()
                     End Using
                     fnGetDataWSimilarWords()
 

@@ -104,71 +104,71 @@ Public Class frTALVENOR
             ' flag, so the next Deactivate saves nothing, not even fields changed earlier.
             If bolDirty Then
                 Using myConnection As New System.Data.SqlClient.SqlConnection(connStr)
-                Dim myCommand As New System.Data.SqlClient.SqlCommand
+                    Dim myCommand As New System.Data.SqlClient.SqlCommand
 
-                'Take all parameters
-                intSupplier = objTALVENORCollection.Description(cmbSupplier.Text).ID
-                intBudget = objTALVENORCollection.Description(cmbBudget.Text).ID
-                intFirst = objTALVENORCollection.Description(cmbFirstDomain.Text).ID
-                intSecond = objTALVENORCollection.Description(cmbSecondDomain.Text).ID
-                intInitiator = objTALVENORCollection.Description(cmbInitiator.Text).ID
-                ' Each combo's text is looked up by description to get its ID. An exception here
-                ' or in the update goes to the Catch, and bolDirty stays set for the next
-                ' Deactivate.
-                strCombos = "intSupplier=" & intSupplier & "," & _
-                            "intBudget=" & intBudget & "," & _
-                            "intMajor=" & intFirst & "," & _
-                            "intMinor=" & intSecond & "," & _
-                            "intInitiator=" & intInitiator & ","
+                    'Take all parameters
+                    intSupplier = objTALVENORCollection.Description(cmbSupplier.Text).ID
+                    intBudget = objTALVENORCollection.Description(cmbBudget.Text).ID
+                    intFirst = objTALVENORCollection.Description(cmbFirstDomain.Text).ID
+                    intSecond = objTALVENORCollection.Description(cmbSecondDomain.Text).ID
+                    intInitiator = objTALVENORCollection.Description(cmbInitiator.Text).ID
+                    ' Each combo's text is looked up by description to get its ID. An exception here
+                    ' or in the update goes to the Catch, and bolDirty stays set for the next
+                    ' Deactivate.
+                    strCombos = "intSupplier=" & intSupplier & "," & _
+                                "intBudget=" & intBudget & "," & _
+                                "intMajor=" & intFirst & "," & _
+                                "intMinor=" & intSecond & "," & _
+                                "intInitiator=" & intInitiator & ","
 
-                If txtInvoiceSum.Text = "" Then
-                    strInvoiceSum = "NULL"
-                Else
-                    ' CDec turns the formatted text back into a bare number for the SQL text, so
-                    ' "1,234.50" is written as 1234.5. An empty box is written as NULL.
-                    strInvoiceSum = CDec(txtInvoiceSum.Text)
-                End If
+                    If txtInvoiceSum.Text = "" Then
+                        strInvoiceSum = "NULL"
+                    Else
+                        ' CDec turns the formatted text back into a bare number for the SQL text, so
+                        ' "1,234.50" is written as 1234.5. An empty box is written as NULL.
+                        strInvoiceSum = CDec(txtInvoiceSum.Text)
+                    End If
 
-                If txtMaintennance.Text = "" Then
-                    strMaintenance = "NULL"
-                Else
-                    strMaintenance = CSng(txtMaintennance.Text)
-                End If
-                If txtDolarRate.Text = "" Then
-                    strDolar = "NULL"
-                Else
-                    strDolar = CSng(txtDolarRate.Text)
-                End If
+                    If txtMaintennance.Text = "" Then
+                        strMaintenance = "NULL"
+                    Else
+                        strMaintenance = CSng(txtMaintennance.Text)
+                    End If
+                    If txtDolarRate.Text = "" Then
+                        strDolar = "NULL"
+                    Else
+                        strDolar = CSng(txtDolarRate.Text)
+                    End If
 
-                ' The code treats "  /" as the date box with no digits typed. That state is saved
-                ' as NULL.
-                If txtExpirayDate.Text = "  /" Then
-                    strExpiray = "NULL"
-                Else
-                    ' A day of 01 is put in front of MM/yyyy so CDate gets a full date. For
-                    ' example, "03/2024" becomes "01/03/2024", is parsed with the current culture,
-                    ' and is written as the SQL literal yyyy-MM-dd.
-                    strFinalExpiray = "01/" & txtExpirayDate.Text
-                    strExpiray = "'" & Format(CDate(strFinalExpiray), "yyyy-MM-dd") & "'"
-                End If
+                    ' The code treats "  /" as the date box with no digits typed. That state is saved
+                    ' as NULL.
+                    If txtExpirayDate.Text = "  /" Then
+                        strExpiray = "NULL"
+                    Else
+                        ' A day of 01 is put in front of MM/yyyy so CDate gets a full date. For
+                        ' example, "03/2024" becomes "01/03/2024", is parsed with the current culture,
+                        ' and is written as the SQL literal yyyy-MM-dd.
+                        strFinalExpiray = "01/" & txtExpirayDate.Text
+                        strExpiray = "'" & Format(CDate(strFinalExpiray), "yyyy-MM-dd") & "'"
+                    End If
 
-                strSql = "UPDATE [out letters nail] SET " & strCombos _
-                & " intInvoiceSum=" & strInvoiceSum _
-                & ",intCost=" & strMaintenance _
-                & ",intUSDRate=" & strDolar _
-                & ",varComissionDate=" & strExpiray & "" _
-                & "  WHERE ID=@ID"
+                    strSql = "UPDATE [out letters nail] SET " & strCombos _
+                    & " intInvoiceSum=" & strInvoiceSum _
+                    & ",intCost=" & strMaintenance _
+                    & ",intUSDRate=" & strDolar _
+                    & ",varComissionDate=" & strExpiray & "" _
+                    & "  WHERE ID=@ID"
 
-                myConnection.Open()
+                    myConnection.Open()
 
-                myCommand = New System.Data.SqlClient.SqlCommand(strSql, myConnection)
-                myCommand.Parameters.AddWithValue("@ID", Me.txtCardID.Text.ToString)
-                myCommand.ExecuteScalar()
-                myConnection.Close()
+                    myCommand = New System.Data.SqlClient.SqlCommand(strSql, myConnection)
+                    myCommand.Parameters.AddWithValue("@ID", Me.txtCardID.Text.ToString)
+                    myCommand.ExecuteScalar()
+                    myConnection.Close()
 
-                ' The flag is cleared only after the update succeeds.
-                bolDirty = False
-                Beep()
+                    ' The flag is cleared only after the update succeeds.
+                    bolDirty = False
+                    Beep()
                 End Using
             End If
         Catch ex As Exception

@@ -263,31 +263,31 @@ Partial Public Class frWorkgroupPermissions
             ' the box is ticked; entered without the mouse, the box is set to the stored value (a
             ' click into the box turns it itself).
             Try
-            intWrgrpIndex = dgWrgrp.Rows(e.RowIndex).Cells(1).Value
-            If intWrgrpIndex = 0 Then
-                intWrgrpIndex = True
-            Else
-                intWrgrpIndex = False
-            End If
+                intWrgrpIndex = dgWrgrp.Rows(e.RowIndex).Cells(1).Value
+                If intWrgrpIndex = 0 Then
+                    intWrgrpIndex = True
+                Else
+                    intWrgrpIndex = False
+                End If
 
-            Dim section As Section
-            section = objSectionCollection.SectionName(CStr(dgWrgrp.Rows(e.RowIndex).Cells(0).Value))
-            lngSectionID = section.ID
+                Dim section As Section
+                section = objSectionCollection.SectionName(CStr(dgWrgrp.Rows(e.RowIndex).Cells(0).Value))
+                lngSectionID = section.ID
 
            
-            myConnection = New SqlClient.SqlConnection(connStr)
+                myConnection = New SqlClient.SqlConnection(connStr)
 
-            strSql = "UPDATE [tbUsersPermissions] SET [PermissionType] =" & intWrgrpIndex & " WHERE EmployeeID=@EmployeeID AND SectionID=" & lngSectionID
+                strSql = "UPDATE [tbUsersPermissions] SET [PermissionType] =" & intWrgrpIndex & " WHERE EmployeeID=@EmployeeID AND SectionID=" & lngSectionID
 
-            mycmd = New SqlClient.SqlCommand(strSql, myConnection)
-            mycmd.Parameters.AddWithValue("@EmployeeID", frUsers.txtID.Text)
-            myConnection.Open()
+                mycmd = New SqlClient.SqlCommand(strSql, myConnection)
+                mycmd.Parameters.AddWithValue("@EmployeeID", frUsers.txtID.Text)
+                myConnection.Open()
 
-            mycmd.ExecuteNonQuery()
+                mycmd.ExecuteNonQuery()
 
-            myConnection.Close()
+                myConnection.Close()
 
-            If Control.MouseButtons = MouseButtons.None Then dgWrgrp.Rows(e.RowIndex).Cells(1).Value = CBool(intWrgrpIndex)
+                If Control.MouseButtons = MouseButtons.None Then dgWrgrp.Rows(e.RowIndex).Cells(1).Value = CBool(intWrgrpIndex)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally

@@ -20,37 +20,37 @@ Module modAddressees
             sqlCmd = New SqlCommand(tmpCmd, sqlConn)
             '
             Try
-            sqlConn.Open()
-            '
-            sqlr = sqlCmd.ExecuteReader(CommandBehavior.CloseConnection)
-            '
-            Do While sqlr.Read = True
+                sqlConn.Open()
                 '
-                tmpAddressee.ID = sqlr.Item("ID")
+                sqlr = sqlCmd.ExecuteReader(CommandBehavior.CloseConnection)
+                '
+                Do While sqlr.Read = True
+                    '
+                    tmpAddressee.ID = sqlr.Item("ID")
 
-                ' A NULL column becomes an empty string, because assigning DBNull to a String
-                ' field would throw.
-                If IsDBNull(sqlr.Item("addressee")) = True Then
-                    tmpAddressee.Name = ""
-                Else
-                    tmpAddressee.Name = sqlr.Item("addressee")
-                End If
+                    ' A NULL column becomes an empty string, because assigning DBNull to a String
+                    ' field would throw.
+                    If IsDBNull(sqlr.Item("addressee")) = True Then
+                        tmpAddressee.Name = ""
+                    Else
+                        tmpAddressee.Name = sqlr.Item("addressee")
+                    End If
+                    '
+                    If IsDBNull(sqlr.Item("email")) = True Then
+                        tmpAddressee.Email = ""
+                    Else
+                        tmpAddressee.Email = sqlr.Item("email")
+                    End If
+                    '
+                    If IsDBNull(sqlr.Item("FullAddress")) = True Then
+                        tmpAddressee.FullAddress = ""
+                    Else
+                        tmpAddressee.FullAddress = sqlr.Item("FullAddress")
+                    End If
+                    '
+                    frOutletter.lbAddressees.Items.Add(New MyList(tmpAddressee.Name, tmpAddressee.ID))
+                Loop
                 '
-                If IsDBNull(sqlr.Item("email")) = True Then
-                    tmpAddressee.Email = ""
-                Else
-                    tmpAddressee.Email = sqlr.Item("email")
-                End If
-                '
-                If IsDBNull(sqlr.Item("FullAddress")) = True Then
-                    tmpAddressee.FullAddress = ""
-                Else
-                    tmpAddressee.FullAddress = sqlr.Item("FullAddress")
-                End If
-                '
-                frOutletter.lbAddressees.Items.Add(New MyList(tmpAddressee.Name, tmpAddressee.ID))
-            Loop
-            '
             Finally
                 If sqlr IsNot Nothing Then sqlr.Close()
                 sqlConn.Close()

@@ -47,64 +47,64 @@ Module modKeywords
         Dim strUpdateSQL As String
 
         Try
-        'in
-        strSQL = "SELECT ID FROM [in letters]"
-        Cursor.Current = Cursors.WaitCursor
-        dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
-        dbConn.Open()
-        drConn = dbComm.ExecuteReader(CommandBehavior.CloseConnection)
+            'in
+            strSQL = "SELECT ID FROM [in letters]"
+            Cursor.Current = Cursors.WaitCursor
+            dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
+            dbConn.Open()
+            drConn = dbComm.ExecuteReader(CommandBehavior.CloseConnection)
 
-        Do While drConn.Read
-            ' The reader's ID is used both to build the list and to target the update, so each row
-            ' gets its own keywords.
-            strList = fnParseKeywords(drConn("ID"), enumDocType.In)
-            strUpdateSQL = "UPDATE [in letters] SET Keywords=@Keywords WHERE id=" & drConn("ID").ToString
-            dbConn2.Open()
-            dbComm2 = New SqlClient.SqlCommand(strUpdateSQL, dbConn2)
-            dbComm2.Parameters.AddWithValue("@Keywords", If(strList, String.Empty))
-            dbComm2.ExecuteNonQuery()
-            dbConn2.Close()
-        Loop
-        ' dbConn must be closed here because the next table's pass reopens the same connection
-        ' object.
-        dbConn.Close()
-        Cursor.Current = Cursors.Default
-        'out
-        strSQL = "SELECT ID FROM [out letters]"
-        Cursor.Current = Cursors.WaitCursor
-        dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
-        dbConn.Open()
-        drConn = dbComm.ExecuteReader(CommandBehavior.CloseConnection)
+            Do While drConn.Read
+                ' The reader's ID is used both to build the list and to target the update, so each row
+                ' gets its own keywords.
+                strList = fnParseKeywords(drConn("ID"), enumDocType.In)
+                strUpdateSQL = "UPDATE [in letters] SET Keywords=@Keywords WHERE id=" & drConn("ID").ToString
+                dbConn2.Open()
+                dbComm2 = New SqlClient.SqlCommand(strUpdateSQL, dbConn2)
+                dbComm2.Parameters.AddWithValue("@Keywords", If(strList, String.Empty))
+                dbComm2.ExecuteNonQuery()
+                dbConn2.Close()
+            Loop
+            ' dbConn must be closed here because the next table's pass reopens the same connection
+            ' object.
+            dbConn.Close()
+            Cursor.Current = Cursors.Default
+            'out
+            strSQL = "SELECT ID FROM [out letters]"
+            Cursor.Current = Cursors.WaitCursor
+            dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
+            dbConn.Open()
+            drConn = dbComm.ExecuteReader(CommandBehavior.CloseConnection)
 
-        Do While drConn.Read
-            strList = fnParseKeywords(drConn("ID"), enumDocType.Out)
-            strUpdateSQL = "UPDATE [out letters] SET Keywords=@Keywords WHERE id=" & drConn("ID").ToString
-            dbConn2.Open()
-            dbComm2 = New SqlClient.SqlCommand(strUpdateSQL, dbConn2)
-            dbComm2.Parameters.AddWithValue("@Keywords", If(strList, String.Empty))
-            dbComm2.ExecuteNonQuery()
-            dbConn2.Close()
-        Loop
-        dbConn.Close()
-        Cursor.Current = Cursors.Default
-        'out nail
-        strSQL = "SELECT ID FROM [out letters nail]"
-        Cursor.Current = Cursors.WaitCursor
-        dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
-        dbConn.Open()
-        drConn = dbComm.ExecuteReader(CommandBehavior.CloseConnection)
+            Do While drConn.Read
+                strList = fnParseKeywords(drConn("ID"), enumDocType.Out)
+                strUpdateSQL = "UPDATE [out letters] SET Keywords=@Keywords WHERE id=" & drConn("ID").ToString
+                dbConn2.Open()
+                dbComm2 = New SqlClient.SqlCommand(strUpdateSQL, dbConn2)
+                dbComm2.Parameters.AddWithValue("@Keywords", If(strList, String.Empty))
+                dbComm2.ExecuteNonQuery()
+                dbConn2.Close()
+            Loop
+            dbConn.Close()
+            Cursor.Current = Cursors.Default
+            'out nail
+            strSQL = "SELECT ID FROM [out letters nail]"
+            Cursor.Current = Cursors.WaitCursor
+            dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
+            dbConn.Open()
+            drConn = dbComm.ExecuteReader(CommandBehavior.CloseConnection)
 
-        Do While drConn.Read
-            strList = fnParseKeywords(drConn("ID"), enumDocType.OutNail)
-            strUpdateSQL = "UPDATE [out letters nail] SET Keywords=@Keywords WHERE id=" & drConn("ID").ToString
-            dbConn2.Open()
-            dbComm2 = New SqlClient.SqlCommand(strUpdateSQL, dbConn2)
-            dbComm2.Parameters.AddWithValue("@Keywords", If(strList, String.Empty))
-            dbComm2.ExecuteNonQuery()
-            dbConn2.Close()
-        Loop
-        dbConn.Close()
-        Cursor.Current = Cursors.Default
+            Do While drConn.Read
+                strList = fnParseKeywords(drConn("ID"), enumDocType.OutNail)
+                strUpdateSQL = "UPDATE [out letters nail] SET Keywords=@Keywords WHERE id=" & drConn("ID").ToString
+                dbConn2.Open()
+                dbComm2 = New SqlClient.SqlCommand(strUpdateSQL, dbConn2)
+                dbComm2.Parameters.AddWithValue("@Keywords", If(strList, String.Empty))
+                dbComm2.ExecuteNonQuery()
+                dbConn2.Close()
+            Loop
+            dbConn.Close()
+            Cursor.Current = Cursors.Default
         Finally
             If drConn IsNot Nothing Then drConn.Close()
             dbConn2.Close()

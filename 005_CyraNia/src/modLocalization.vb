@@ -63,18 +63,18 @@ Module modLocalization
         conn.Open()
         Try
 
-        ' read the result of sql
-        Dim reader As SqlDataReader = cmd.ExecuteReader()
+            ' read the result of sql
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
 
-        ' loop until end of data, fetching into our arrays.
-        Dim intKey As Integer
-        While reader.Read()
-            ' ID is used directly as the array index, so every ID must lie within arCaptions
-            ' bounds. A repeated ID keeps the last row read.
-            intKey = reader.Item("ID")
-            arCaptions(intKey) = reader("strCaption").ToString()
-        End While
-        reader.Close()
+            ' loop until end of data, fetching into our arrays.
+            Dim intKey As Integer
+            While reader.Read()
+                ' ID is used directly as the array index, so every ID must lie within arCaptions
+                ' bounds. A repeated ID keeps the last row read.
+                intKey = reader.Item("ID")
+                arCaptions(intKey) = reader("strCaption").ToString()
+            End While
+            reader.Close()
         Finally
             conn.Close()
         End Try

@@ -68,66 +68,66 @@ Module modTALVENOR
             ' opens and closes on every pass, so the Close at the end of each pass is required
             ' before the next Open.
             Try
-            For Each row As DataGridViewRow In frFoldersSearch.dgView.SelectedRows
-                intID = row.Cells(0).Value
-                strSQL = "SELECT * FROM [out letters nail] WHERE ID=" & intID
-                dbConn.Open()
-                dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
-                drConn = dbComm.ExecuteReader()
+                For Each row As DataGridViewRow In frFoldersSearch.dgView.SelectedRows
+                    intID = row.Cells(0).Value
+                    strSQL = "SELECT * FROM [out letters nail] WHERE ID=" & intID
+                    dbConn.Open()
+                    dbComm = New SqlClient.SqlCommand(strSQL, dbConn)
+                    drConn = dbComm.ExecuteReader()
 
-                ' intStartRow advances only after this loop, so all rows returned for one ID land
-                ' on the same sheet row. An ID with no record leaves its row blank.
-                Do While drConn.Read()
-                    WS.Cells(intStartRow, 1) = drConn("ID")
-                    WS.Cells(intStartRow, 2) = drConn("date")
-                    WS.Cells(intStartRow, 3) = drConn("reference")
-                    WS.Cells(intStartRow, 4) = fnParseKeywords(intID, 4)
-                    WS.Cells(intStartRow, 5) = drConn("comments")
-                    ' A null lookup column becomes an empty cell. Non-null values are used as keys
-                    ' into objTALVENORCollection, and their Description is written.
-                    If IsDBNull(drConn("intSupplier")) = True Then
-                        WS.Cells(intStartRow, 6) = ""
-                    Else
-                        WS.Cells(intStartRow, 6) = objTALVENORCollection(drConn("intSupplier")).Description
-                    End If
-                    If IsDBNull(drConn("intBudget")) = True Then
-                        WS.Cells(intStartRow, 7) = ""
-                    Else
-                        WS.Cells(intStartRow, 7) = objTALVENORCollection(drConn("intBudget")).Description
-                    End If
-                    If IsDBNull(drConn("intMajor")) = True Then
-                        WS.Cells(intStartRow, 8) = ""
-                    Else
-                        WS.Cells(intStartRow, 8) = objTALVENORCollection(drConn("intMajor")).Description
-                    End If
-                    If IsDBNull(drConn("intMinor")) = True Then
-                        WS.Cells(intStartRow, 9) = ""
-                    Else
-                        WS.Cells(intStartRow, 9) = objTALVENORCollection(drConn("intMinor")).Description
-                    End If
-                    If IsDBNull(drConn("intInitiator")) = True Then
-                        WS.Cells(intStartRow, 10) = ""
-                    Else
-                        WS.Cells(intStartRow, 10) = objTALVENORCollection(drConn("intInitiator")).Description
-                    End If
-                    ' These four columns are written as stored, without the formatting the card
-                    ' applies.
-                    WS.Cells(intStartRow, 11) = drConn("intInvoiceSum")
-                    WS.Cells(intStartRow, 12) = drConn("intCost")
-                    WS.Cells(intStartRow, 13) = drConn("intUSDRate")
-                    WS.Cells(intStartRow, 14) = drConn("varComissionDate")
-                Loop
-                drConn = Nothing
-                dbConn.Close()
+                    ' intStartRow advances only after this loop, so all rows returned for one ID land
+                    ' on the same sheet row. An ID with no record leaves its row blank.
+                    Do While drConn.Read()
+                        WS.Cells(intStartRow, 1) = drConn("ID")
+                        WS.Cells(intStartRow, 2) = drConn("date")
+                        WS.Cells(intStartRow, 3) = drConn("reference")
+                        WS.Cells(intStartRow, 4) = fnParseKeywords(intID, 4)
+                        WS.Cells(intStartRow, 5) = drConn("comments")
+                        ' A null lookup column becomes an empty cell. Non-null values are used as keys
+                        ' into objTALVENORCollection, and their Description is written.
+                        If IsDBNull(drConn("intSupplier")) = True Then
+                            WS.Cells(intStartRow, 6) = ""
+                        Else
+                            WS.Cells(intStartRow, 6) = objTALVENORCollection(drConn("intSupplier")).Description
+                        End If
+                        If IsDBNull(drConn("intBudget")) = True Then
+                            WS.Cells(intStartRow, 7) = ""
+                        Else
+                            WS.Cells(intStartRow, 7) = objTALVENORCollection(drConn("intBudget")).Description
+                        End If
+                        If IsDBNull(drConn("intMajor")) = True Then
+                            WS.Cells(intStartRow, 8) = ""
+                        Else
+                            WS.Cells(intStartRow, 8) = objTALVENORCollection(drConn("intMajor")).Description
+                        End If
+                        If IsDBNull(drConn("intMinor")) = True Then
+                            WS.Cells(intStartRow, 9) = ""
+                        Else
+                            WS.Cells(intStartRow, 9) = objTALVENORCollection(drConn("intMinor")).Description
+                        End If
+                        If IsDBNull(drConn("intInitiator")) = True Then
+                            WS.Cells(intStartRow, 10) = ""
+                        Else
+                            WS.Cells(intStartRow, 10) = objTALVENORCollection(drConn("intInitiator")).Description
+                        End If
+                        ' These four columns are written as stored, without the formatting the card
+                        ' applies.
+                        WS.Cells(intStartRow, 11) = drConn("intInvoiceSum")
+                        WS.Cells(intStartRow, 12) = drConn("intCost")
+                        WS.Cells(intStartRow, 13) = drConn("intUSDRate")
+                        WS.Cells(intStartRow, 14) = drConn("varComissionDate")
+                    Loop
+                    drConn = Nothing
+                    dbConn.Close()
 
-                intStartRow += 1
-            Next
+                    intStartRow += 1
+                Next
 
-            Dim strFilePath As String = Path.Combine(objDocLibCollection("lib1").FullPath, "TALVENOR_Excel")
-            If (Directory.Exists(strFilePath) = False) Then Directory.CreateDirectory(strFilePath)
-            strXlsFileName = (Path.Combine(strFilePath, Format(Now, "dd_MM_yyyy_HH_mm_ss"))).ToString()
+                Dim strFilePath As String = Path.Combine(objDocLibCollection("lib1").FullPath, "TALVENOR_Excel")
+                If (Directory.Exists(strFilePath) = False) Then Directory.CreateDirectory(strFilePath)
+                strXlsFileName = (Path.Combine(strFilePath, Format(Now, "dd_MM_yyyy_HH_mm_ss"))).ToString()
 
-            WS.SaveAs(strXlsFileName)
+                WS.SaveAs(strXlsFileName)
             Catch
                 dbConn.Close()
                 WB.Close(False)

@@ -24,15 +24,15 @@ Module modCaptions
         cmdCaption = New SqlClient.SqlCommand(strSQL, cnCaption)
         cnCaption.Open()
         Try
-        rsCaption = cmdCaption.ExecuteReader()
-        Do While rsCaption.Read()
+            rsCaption = cmdCaption.ExecuteReader()
+            Do While rsCaption.Read()
 
-            iID = CInt(rsCaption.Item("ID"))
-            ' Each row's ID is its slot in arCaptions. If an ID repeats, the later row overwrites
-            ' the earlier one.
-            arCaptions(iID) = rsCaption.Item("strCaption").ToString
+                iID = CInt(rsCaption.Item("ID"))
+                ' Each row's ID is its slot in arCaptions. If an ID repeats, the later row overwrites
+                ' the earlier one.
+                arCaptions(iID) = rsCaption.Item("strCaption").ToString
 
-        Loop
+            Loop
 
         Finally
             If rsCaption IsNot Nothing Then rsCaption.Close()

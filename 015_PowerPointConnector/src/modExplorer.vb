@@ -91,23 +91,23 @@ Module modExplorer
             cmd = New SqlCommand(strSql, conn)
             conn.Open()
             Try
-            reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            While reader.Read()
-                objUser.ID = reader.Item("ID").ToString
-                objUser.UserName = reader.Item("Username").ToString
-                objUser.FName = reader.Item("FName").ToString
-                objUser.LName = reader.Item("LName").ToString
-                objUser.Active = reader.Item("position").ToString
-                objUser.Email = reader.Item("Email").ToString
-                objUser.Role = reader.Item("Role").ToString
-                objUser.Section = reader.Item("Section").ToString
-                objUser.Title = reader.Item("Title").ToString
-                objUser.SecurityLevel = reader.Item("SecurityLevel").ToString
-                objUser.PW = reader.Item("PW").ToString
-                objUserAccounts.Add(objUser)
-            End While
+                reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+                While reader.Read()
+                    objUser.ID = reader.Item("ID").ToString
+                    objUser.UserName = reader.Item("Username").ToString
+                    objUser.FName = reader.Item("FName").ToString
+                    objUser.LName = reader.Item("LName").ToString
+                    objUser.Active = reader.Item("position").ToString
+                    objUser.Email = reader.Item("Email").ToString
+                    objUser.Role = reader.Item("Role").ToString
+                    objUser.Section = reader.Item("Section").ToString
+                    objUser.Title = reader.Item("Title").ToString
+                    objUser.SecurityLevel = reader.Item("SecurityLevel").ToString
+                    objUser.PW = reader.Item("PW").ToString
+                    objUserAccounts.Add(objUser)
+                End While
             Finally
-            conn.Close()
+                conn.Close()
             End Try
             Return True
 

@@ -54,33 +54,33 @@ Module modKeywords
         ' --------------------------------------------------------------------------------
         Try
             Using cn As New SqlConnection(connStr)
-            Dim cmd As New SqlCommand
-            Dim DocKeywordID As Integer
-            Dim strKeywordsList As String = ""
-            Dim myReader As SqlDataReader
-            cmd.CommandType = CommandType.StoredProcedure
-            cmd.CommandText = "spParseKeywords14"
-            cmd.Connection = cn
-            ' Create the parameters
-            cmd.Parameters.AddWithValue("@ID", ID)
-            cmd.Parameters.AddWithValue("@DocType", DocType)
-            cn.Open()
-            'execute the sproc
-            myReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            While myReader.Read
-                DocKeywordID = myReader("DocKeywordID")
+                Dim cmd As New SqlCommand
+                Dim DocKeywordID As Integer
+                Dim strKeywordsList As String = ""
+                Dim myReader As SqlDataReader
+                cmd.CommandType = CommandType.StoredProcedure
+                cmd.CommandText = "spParseKeywords14"
+                cmd.Connection = cn
+                ' Create the parameters
+                cmd.Parameters.AddWithValue("@ID", ID)
+                cmd.Parameters.AddWithValue("@DocType", DocType)
+                cn.Open()
+                'execute the sproc
+                myReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+                While myReader.Read
+                    DocKeywordID = myReader("DocKeywordID")
 
-                strKeywordsList = strKeywordsList & objKeywords.KeywordID(DocKeywordID).Keyword & ", "
-            End While
+                    strKeywordsList = strKeywordsList & objKeywords.KeywordID(DocKeywordID).Keyword & ", "
+                End While
 
-            cn.Close()
+                cn.Close()
 
-            If Not strKeywordsList = "" Then
-                ' Drops the trailing ", ", so "Tax, Audit, " becomes "Tax, Audit".
-                fnParseKeywords = Left(strKeywordsList, Len(strKeywordsList) - 2)
-            Else
-                fnParseKeywords = strKeywordsList
-            End If
+                If Not strKeywordsList = "" Then
+                    ' Drops the trailing ", ", so "Tax, Audit, " becomes "Tax, Audit".
+                    fnParseKeywords = Left(strKeywordsList, Len(strKeywordsList) - 2)
+                Else
+                    fnParseKeywords = strKeywordsList
+                End If
             End Using
 
         Catch ex As Exception

@@ -149,27 +149,27 @@ Module modExplorer
 
             cnUsers.Open()
             Try
-            myReader = cmdUsers.ExecuteReader(CommandBehavior.CloseConnection)
+                myReader = cmdUsers.ExecuteReader(CommandBehavior.CloseConnection)
 
-            While myReader.Read
-                With objUserAccount
-                    .ID = myReader("ID").ToString
-                    .UserName = myReader("Username").ToString
-                    .FName = myReader("FName").ToString
-                    .LName = myReader("LName").ToString
-                    .Active = myReader("position").ToString
-                    .Email = myReader("Email").ToString
-                    .Role = myReader("Role").ToString
-                    .Section = myReader("Section").ToString
-                    .Title = myReader("Title").ToString
-                    .SecurityLevel = myReader("SecurityLevel").ToString
-                    .PW = myReader("PW").ToString
-                End With
-                objUserAccounts.Add(objUserAccount)
+                While myReader.Read
+                    With objUserAccount
+                        .ID = myReader("ID").ToString
+                        .UserName = myReader("Username").ToString
+                        .FName = myReader("FName").ToString
+                        .LName = myReader("LName").ToString
+                        .Active = myReader("position").ToString
+                        .Email = myReader("Email").ToString
+                        .Role = myReader("Role").ToString
+                        .Section = myReader("Section").ToString
+                        .Title = myReader("Title").ToString
+                        .SecurityLevel = myReader("SecurityLevel").ToString
+                        .PW = myReader("PW").ToString
+                    End With
+                    objUserAccounts.Add(objUserAccount)
 
-            End While
+                End While
             Finally
-            cnUsers.Close()
+                cnUsers.Close()
             End Try
             Return True
         Catch ex As Exception
