@@ -43,7 +43,7 @@ Module modGdPDF
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         Try
-            Using GdPatent As New GdPictureImaging
+            Using GdImaging As New GdPictureImaging
                 Using myPdf As New GdPicturePDF
                     Dim gst As GdPictureStatus = GdPictureStatus.OK
 
@@ -52,25 +52,25 @@ Module modGdPDF
 
                     ' False opens multipage TIFFs read-only rather than for editing. The source
                     ' file is deleted further down once the PDF exists.
-                    GdPatent.TiffOpenMultiPageForWrite(False)
+                    GdImaging.TiffOpenMultiPageForWrite(False)
 
-                    Dim imgTiff As Integer = GdPatent.CreateGdPictureImageFromFile(ImageFullPath)
+                    Dim imgTiff As Integer = GdImaging.CreateGdPictureImageFromFile(ImageFullPath)
 
                     ' A handle of 0 means the load failed; GetStat holds the reason.
                     If imgTiff = 0 Then
-                        MessageBox.Show(GdPatent.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        GdPatent.ReleaseGdPictureImage(imgTiff)
+                        MessageBox.Show(GdImaging.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        GdImaging.ReleaseGdPictureImage(imgTiff)
                         strResult = ""
                     Else
                         myPdf.NewPDF()
 
-                        If GdPatent.TiffIsMultiPage(imgTiff) = False Then
+                        If GdImaging.TiffIsMultiPage(imgTiff) = False Then
                             myPdf.AddImageFromGdPictureImage(imgTiff, False, True)
 
                             If myPdf.GetStat <> GdPictureStatus.OK Then
                                 MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 myPdf.CloseDocument()
-                                GdPatent.ReleaseGdPictureImage(imgTiff)
+                                GdImaging.ReleaseGdPictureImage(imgTiff)
                                 strResult = ""
                             Else
                                 Application.DoEvents()
@@ -83,7 +83,7 @@ Module modGdPDF
                                 End If
 
                                 myPdf.CloseDocument()
-                                GdPatent.ReleaseGdPictureImage(imgTiff)
+                                GdImaging.ReleaseGdPictureImage(imgTiff)
 
                                 ' Success needs an OK save status and the PDF being on disk,
                                 ' and this check overwrites the "" set above. The source
@@ -97,16 +97,16 @@ Module modGdPDF
                             End If
                         Else 'is multipage
                             Dim blnPageFailed As Boolean = False
-                            Dim numPages As Integer = GdPatent.TiffGetPageCount(imgTiff)
+                            Dim numPages As Integer = GdImaging.TiffGetPageCount(imgTiff)
                             ' Pages are numbered from 1. TiffSelectPage makes a page current, so
                             ' the next AddImageFromGdPictureImage takes that page.
                             For currentPage As Integer = 1 To numPages
-                                GdPatent.TiffSelectPage(imgTiff, currentPage)
+                                GdImaging.TiffSelectPage(imgTiff, currentPage)
                                 myPdf.AddImageFromGdPictureImage(imgTiff, False, True)
                                 If myPdf.GetStat <> GdPictureStatus.OK Then
                                     MessageBox.Show(myPdf.GetStat().ToString())
                                     myPdf.CloseDocument()
-                                    GdPatent.ReleaseGdPictureImage(imgTiff)
+                                    GdImaging.ReleaseGdPictureImage(imgTiff)
                                     strResult = ""
                                     ' The document is already closed. The flag stops a partial PDF
                                     ' from being saved and the source from being deleted.
@@ -121,7 +121,7 @@ Module modGdPDF
                                     MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End If
                                 myPdf.CloseDocument()
-                                GdPatent.ReleaseGdPictureImage(imgTiff)
+                                GdImaging.ReleaseGdPictureImage(imgTiff)
                                 If gst = GdPictureStatus.OK AndAlso Dir(strPdfName) <> "" Then
                                     Kill(ImageFullPath)
                                     strResult = strPdfName
@@ -177,24 +177,24 @@ Module modGdPDF
 
         Try
             Dim strResult As String
-            Using GdPatent As New GdPictureImaging
+            Using GdImaging As New GdPictureImaging
                 Dim imgTiff As Integer
-                GdPatent.TiffOpenMultiPageForWrite(False)
-                imgTiff = GdPatent.CreateGdPictureImageFromFile(ImageFullPath)
+                GdImaging.TiffOpenMultiPageForWrite(False)
+                imgTiff = GdImaging.CreateGdPictureImageFromFile(ImageFullPath)
                 ' 0 is GdPictureStatus.OK. Here the load is judged by status, not by the handle as
                 ' in the other functions.
-                If GdPatent.GetStat = 0 Then
-                    If GdPatent.TiffIsMultiPage(imgTiff) = True Then
+                If GdImaging.GetStat = 0 Then
+                    If GdImaging.TiffIsMultiPage(imgTiff) = True Then
                         ' Multipage and single-page sources go through different OCR calls, but
                         ' both receive the same fixed metadata arguments.
-                        GdPatent.PdfOCRCreateFromMultipageTIFF(imgTiff, Dict, strTessDir, "", strPdfName, True, "A PDF/OCR by CyraNia", "-", "-", "-", "-")
+                        GdImaging.PdfOCRCreateFromMultipageTIFF(imgTiff, Dict, strTessDir, "", strPdfName, True, "A PDF/OCR by CyraNia", "-", "-", "-", "-")
                     Else
-                        GdPatent.SaveAsPDFOCR(imgTiff, strPdfName, Dict, strTessDir, "", True, "A PDF/OCR by CyraNia", "-", "-", "-", "-")
+                        GdImaging.SaveAsPDFOCR(imgTiff, strPdfName, Dict, strTessDir, "", True, "A PDF/OCR by CyraNia", "-", "-", "-", "-")
                     End If
 
                     ' The status is read before ReleaseGdPictureImage, which would replace it.
-                    GstImg = GdPatent.GetStat()
-                    GdPatent.ReleaseGdPictureImage(imgTiff)
+                    GstImg = GdImaging.GetStat()
+                    GdImaging.ReleaseGdPictureImage(imgTiff)
 
                     If GstImg = GdPictureStatus.OK Then
                         If Dir(strPdfName) <> "" Then
@@ -353,31 +353,31 @@ Module modGdPDF
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         Try
-            Using GdPatent As New GdPictureImaging
+            Using GdImaging As New GdPictureImaging
                 Using myPdf As New GdPicturePDF
                     Dim gst As GdPictureStatus = GdPictureStatus.OK
 
                     strPdfName = IO.Path.Combine(Path.GetDirectoryName(ImageFullPath), Path.GetFileNameWithoutExtension(ImageFullPath) & ".pdf")
 
-                    GdPatent.TiffOpenMultiPageForWrite(False)
+                    GdImaging.TiffOpenMultiPageForWrite(False)
 
-                    Dim imgTiff As Integer = GdPatent.CreateGdPictureImageFromFile(ImageFullPath)
+                    Dim imgTiff As Integer = GdImaging.CreateGdPictureImageFromFile(ImageFullPath)
 
                     ' A handle of 0 means the load failed; GetStat holds the reason.
                     If imgTiff = 0 Then
-                        MessageBox.Show(GdPatent.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        GdPatent.ReleaseGdPictureImage(imgTiff)
+                        MessageBox.Show(GdImaging.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        GdImaging.ReleaseGdPictureImage(imgTiff)
                         strResult = ""
                     Else
                         myPdf.NewPDF()
 
-                        If GdPatent.TiffIsMultiPage(imgTiff) = False Then
+                        If GdImaging.TiffIsMultiPage(imgTiff) = False Then
                             myPdf.AddImageFromGdPictureImage(imgTiff, False, True)
 
                             If myPdf.GetStat <> GdPictureStatus.OK Then
                                 MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 myPdf.CloseDocument()
-                                GdPatent.ReleaseGdPictureImage(imgTiff)
+                                GdImaging.ReleaseGdPictureImage(imgTiff)
                                 strResult = ""
                             Else
                                 Application.DoEvents()
@@ -390,7 +390,7 @@ Module modGdPDF
                                 End If
 
                                 myPdf.CloseDocument()
-                                GdPatent.ReleaseGdPictureImage(imgTiff)
+                                GdImaging.ReleaseGdPictureImage(imgTiff)
 
                                 ' Success needs an OK save status and the PDF being on disk.
                                 ' The source TIFF is deleted only here.
@@ -403,14 +403,14 @@ Module modGdPDF
                             End If
                         Else 'is multipage
                             Dim blnPageFailed As Boolean = False
-                            Dim numPages As Integer = GdPatent.TiffGetPageCount(imgTiff)
+                            Dim numPages As Integer = GdImaging.TiffGetPageCount(imgTiff)
                             For currentPage As Integer = 1 To numPages
-                                GdPatent.TiffSelectPage(imgTiff, currentPage)
+                                GdImaging.TiffSelectPage(imgTiff, currentPage)
                                 myPdf.AddImageFromGdPictureImage(imgTiff, False, True)
                                 If myPdf.GetStat <> GdPictureStatus.OK Then
                                     MessageBox.Show(myPdf.GetStat().ToString())
                                     myPdf.CloseDocument()
-                                    GdPatent.ReleaseGdPictureImage(imgTiff)
+                                    GdImaging.ReleaseGdPictureImage(imgTiff)
                                     strResult = ""
                                     ' The flag stops a partial PDF from being saved and the source
                                     ' from being deleted.
@@ -425,7 +425,7 @@ Module modGdPDF
                                     MessageBox.Show(myPdf.GetStat().ToString(), "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End If
                                 myPdf.CloseDocument()
-                                GdPatent.ReleaseGdPictureImage(imgTiff)
+                                GdImaging.ReleaseGdPictureImage(imgTiff)
                                 If gst = GdPictureStatus.OK AndAlso Dir(strPdfName) <> "" Then
                                     Kill(ImageFullPath)
                                     strResult = strPdfName

@@ -101,7 +101,7 @@ Module modOutlook
         Dim objMail As Outlook.MailItem
         Dim strMsgBody As String
         Dim strAlertMsg As String
-        Dim stryears As String
+        Dim strAddress As String
         Dim objDocLib As CyraNia.DocLib
         Dim strLibCode As String
         Dim objMyConnection As SqlClient.SqlConnection
@@ -183,9 +183,9 @@ Module modOutlook
                     'Loops through all the Users in the users list
                     For Each sInnerText In frAlerts.lstUsers.SelectedItems
                         'Fetches the Email address of the user
-                        stryears = objUserAccounts.UserFullName(sInnerText).Email & ";"
+                        strAddress = objUserAccounts.UserFullName(sInnerText).Email & ";"
                         'Adds email to the recipients line
-                        strRecipientAddress = strRecipientAddress & stryears
+                        strRecipientAddress = strRecipientAddress & strAddress
                     Next
                     ' Drops the trailing ";". With no user selected the length is 0, Left gets -1
                     ' and throws, so the catch shows the message and no mail is displayed.
@@ -212,8 +212,8 @@ Module modOutlook
                         ' added. Each one gets its date written before the mail is displayed, so
                         ' the date is logged even if the user then discards the mail.
                         If strUserName <> "" And lstItem.Cells(1).Value = "" Then
-                            stryears = strUserName & ";"
-                            strRecipientAddress = strRecipientAddress + stryears
+                            strAddress = strUserName & ";"
+                            strRecipientAddress = strRecipientAddress + strAddress
 
                             'Insert date of sent into the data base
                             sSQlstring = "UPDATE [send to] SET [date]= @SendDate WHERE ID=@ID"
