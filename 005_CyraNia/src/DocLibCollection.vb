@@ -19,18 +19,7 @@ Public Class DocLibCollection
         ' All three keys share the table, so a Code equal to any Name or FullPath, even of the
         ' same library, makes a later Add throw; the keys added before it are taken out again and
         ' the list is left as it was.
-        Dim strKeys() As String = {newDocLib.Code.ToLower(), newDocLib.Name.ToLower(), newDocLib.FullPath.ToLower()}
-        Dim i As Integer
-        Try
-            For i = 0 To strKeys.Length - 1
-                HT.Add(strKeys(i), newDocLib)
-            Next
-        Catch
-            For j As Integer = 0 To i - 1
-                HT.Remove(strKeys(j))
-            Next
-            Throw
-        End Try
+        subAddKeys(HT, newDocLib, newDocLib.Code.ToLower(), newDocLib.Name.ToLower(), newDocLib.FullPath.ToLower())
         List.Add(newDocLib)
     End Sub
 

@@ -14,15 +14,9 @@ Public Class KeywordCategoriesCollection
     End Property
 
     Sub Add(ByVal newKeywordCategory As KeywordCategories)
-        KeywordCategoriesHashtable.Add(newKeywordCategory.Name.ToLower(), newKeywordCategory)
         ' The name key goes in first, so a duplicate ID throws after the name key is taken out
         ' again, and the list does not hold the category.
-        Try
-            KeywordCategoriesHashtable.Add(newKeywordCategory.ID, newKeywordCategory)
-        Catch
-            KeywordCategoriesHashtable.Remove(newKeywordCategory.Name.ToLower())
-            Throw
-        End Try
+        subAddKeys(KeywordCategoriesHashtable, newKeywordCategory, newKeywordCategory.Name.ToLower(), newKeywordCategory.ID)
         List.Add(newKeywordCategory)
     End Sub
 
@@ -79,14 +73,8 @@ Public Class KeywordCollection
     End Property
 
     Sub Add(ByVal newKeyword As KeyWord)
-        KeywordHashtable.Add(newKeyword.Keyword.ToLower(), newKeyword)
         ' Integer and String keys never collide, so keyword "12" and ID 12 can both be present.
-        Try
-            KeywordHashtable.Add(newKeyword.ID, newKeyword)
-        Catch
-            KeywordHashtable.Remove(newKeyword.Keyword.ToLower())
-            Throw
-        End Try
+        subAddKeys(KeywordHashtable, newKeyword, newKeyword.Keyword.ToLower(), newKeyword.ID)
         List.Add(newKeyword)
     End Sub
 

@@ -51,19 +51,7 @@ Public Class UserAcountCollection
     ''' </summary>
     Public Sub Add(ByVal newUser As UserAccount)
 
-        Dim keys() As String = {newUser.ID.ToLower, newUser.FullName.ToLower, newUser.UserName.ToLower}
-        Dim added As Integer = 0
-        Try
-            For Each key As String In keys
-                UserIDHashtable.Add(key, newUser)
-                added += 1
-            Next
-        Catch
-            For i As Integer = 0 To added - 1
-                UserIDHashtable.Remove(keys(i))
-            Next
-            Throw
-        End Try
+        subAddKeys(UserIDHashtable, newUser, newUser.ID.ToLower, newUser.FullName.ToLower, newUser.UserName.ToLower)
         List.Add(newUser)
     End Sub
     ''' <summary>

@@ -87,6 +87,24 @@ Module modTools
         Return CType(row.DataBoundItem, DataRowView)(row.DataGridView.Columns(intColumn).DataPropertyName)
     End Function
     ''' <summary>
+    ''' Stores a collection's item in its table under each of these keys. A key already stored, even
+    ''' an earlier key of the same item, throws after the keys added before it are taken out again,
+    ''' so a collection that adds the item to its list afterwards keeps its list and table alike.
+    ''' </summary>
+    Sub subAddKeys(ByVal HT As Collections.Hashtable, ByVal item As Object, ByVal ParamArray keys() As Object)
+        Dim i As Integer
+        Try
+            For i = 0 To keys.Length - 1
+                HT.Add(keys(i), item)
+            Next
+        Catch
+            For j As Integer = 0 To i - 1
+                HT.Remove(keys(j))
+            Next
+            Throw
+        End Try
+    End Sub
+    ''' <summary>
     ''' Lets go of the grid's new row before its list is bound again. Mono's grid keeps a new row that
     ''' was entered (typed into, or only clicked) as a row being added (its field new_row_editing) and
     ''' then shows the last row of the next list as its new row; the field is cleared first. While a
