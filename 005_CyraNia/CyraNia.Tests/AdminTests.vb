@@ -354,11 +354,19 @@ Public Class AdminTests
 
     <Fact>
     Public Sub CabinetsAndFolders_Delete()
-        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Old", "Misc", "Misc / Notes")
+        Dim fr As CyraNia.frCabinetsAndFolders = fnNewCabinet("Old", "Misc", "Misc / Notes", "A_B", "AxB")
         subSelectNode(fr, fr.tvFolders, "Old / Misc")
         subClick(fr, "btDeleteFolder")
         fnAnswerMessageBox("Yes")
         Assert.Equal(0, fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName LIKE 'Old / Misc%'"))
+        ' The "_" of a name is no wildcard: "A_B" goes, "AxB" stays.
+        For Each strFolder As String In {"A_B", "AxB"}
+            subSelectNode(fr, fr.tvFolders, "Old / " & strFolder)
+            subClick(fr, "btDeleteFolder")
+            fnAnswerMessageBox("Yes")
+            subWaitRows(strDb, 0, "SELECT COUNT(*) FROM files WHERE FileName=@p0", "Old / " & strFolder)
+            Assert.Equal(If(strFolder = "A_B", 1, 0), fnCount(strDb, "SELECT COUNT(*) FROM files WHERE FileName='Old / AxB'"))
+        Next
         subSelectNode(fr, fr.tvCabinets, "Old")
         subClick(fr, "btDeleteCabinet")
         fnAnswerMessageBox("Yes")

@@ -330,6 +330,38 @@ Public Class CardTests
     End Sub
 
     <Fact>
+    Public Sub AnAddresseeTakenFromTheContactsIsRemovedAgain()
+        ' Rows of other letters under the contacts' own IDs.
+        subExec(fx.strDb, "INSERT INTO addressee(LetterID, addressee) SELECT 0, [name] FROM AddressBook")
+        Dim intID As Integer
+        Dim f As frOutletter = fnNewOutLetter("Reminder", intID)
+        subOnForm(f, Sub()
+                         f.chkAddresseeList.Checked = True
+                         f.TabControl.SelectedTab = f.TabPage3
+                         f.lbContacts.SelectedIndex = f.lbContacts.FindStringExact("Alice Buyer")
+                     End Sub)
+        subClick(f, "btAddToAddressee")
+        subOnForm(f, Sub() f.lbAddressees.SelectedIndex = 0)
+        subClick(f, "btRemoveAddressee")
+        subOnForm(f, Sub() Assert.Equal(0, f.lbAddressees.Items.Count))
+        Assert.Equal(0, CInt(fnScalar(fx.strDb, "SELECT COUNT(*) FROM addressee WHERE LetterID=@p0 AND addressee='Alice Buyer'", intID)))
+        subCloseCard(f)
+    End Sub
+
+    <Fact>
+    Public Sub AWriterChosenByTheKeyboardIsKeptOnTheNewCard()
+        Dim f As frOutletter = fnOpen(Of frOutletter)("btOutLetter")
+        subOnForm(f, Sub()
+                         f.cmbWriter.Focus()
+                         f.cmbWriter.SelectedItem = "Dana Writer"
+                     End Sub)
+        Dim intID As Integer = fnNewCard(f, "Chosen by the keyboard")
+        subOnForm(f, Sub() Assert.Equal("Dana Writer", f.cmbWriter.Text))
+        subCloseCard(f)
+        Assert.Equal("Chosen by the keyboard", fnRow("SELECT reference FROM [out letters] WHERE id=@p0", intID))
+    End Sub
+
+    <Fact>
     Public Sub TheMoreFieldsAreSavedWithTheCard()
         Dim intID As Integer
         Dim f As frOutletter = fnNewOutLetter("Lease", intID)
@@ -343,6 +375,11 @@ Public Class CardTests
 
         Assert.Equal("Book 17|Shelf B|Lease" & vbCrLf & "# | Book 17 | Shelf B | #",
             fnRow("SELECT TXT_1+'|'+TXT_3+'|'+reference FROM [out letters] WHERE id=@p0", intID))
+        ' The card window moves with the panel open after New has emptied the ID.
+        subOnForm(f, Sub()
+                         f.btNew.PerformClick()
+                         f.Left += 8
+                     End Sub)
         subCloseCard(f)
     End Sub
 
@@ -381,6 +418,11 @@ Public Class CardTests
         Dim intID As Integer
         Dim f As frOutletter = fnOutLetterWithDocuments("Contract draft", intID)
         Dim d As frDocVersions = fnClickFor(Of frDocVersions)(f, "btRevisions")
+        ' Open with no version chosen opens nothing.
+        subOnForm(d, Sub()
+                         d.dgDocVersions.ClearSelection()
+                         d.btOpen.PerformClick()
+                     End Sub)
         subOnForm(d, Sub()
                          d.TabControl.SelectedTab = d.TabPage2
                          d.rb1.Checked = True

@@ -260,6 +260,14 @@ Public Class KeywordTests
         subClick(frCopy, "btClose")
         subWaitClosed(frCopy)
         subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND Description=@p1 AND TemplateDot=@p2", intID + 1, "Offer-" & (intID + 1), intID + 1 & ".dotx")
+        ' A copy made with OK alone gets a copy of the file too.
+        subSelectRow(fr.dgDocTemplates, "Offer", 1)
+        subClick(fr, "btDuplicate")
+        frCopy = fnWaitForForm(Of CyraNia.frDocTemplateUpdate)()
+        subClick(frCopy, "btClose")
+        subWaitClosed(frCopy)
+        subWaitRows(fx.strDb, 1, "SELECT COUNT(*) FROM Templates WHERE ID=@p0 AND TemplateDot=@p1", intID + 2, intID + 2 & ".dotx")
+        Assert.True(File.Exists(Path.Combine(strTemplates, intID + 2 & ".dotx")))
 
         subSelectRow(fr.dgDocTemplates, "Offer-" & (intID + 1), 1)
         subClick(fr, "btDelete")
@@ -296,10 +304,10 @@ Public Class KeywordTests
         End Using
     End Sub
 
-    ''' <summary>A Word file imported as a template (its bookmarks made before OK): copied in as the new ID's .dot, listed under its name.</summary>
+    ''' <summary>A Word file (its extension in capitals) imported as a template (its bookmarks made before OK): copied in as the new ID's .dot, listed under its name.</summary>
     <Fact>
     Public Sub Templates_Import()
-        Dim strFile As String = Path.Combine(fx.strWork, "Minutes.docx")
+        Dim strFile As String = Path.Combine(fx.strWork, "Minutes.DOCX")
         subWordFile(strFile, "Minutes of bmSubject")
         Dim intID As Integer = fnCount(fx.strDb, "SELECT MAX(ID) FROM Templates") + 1
         Dim fr As CyraNia.frDocTemplates = fnOpen(Of CyraNia.frDocTemplates)(fx.frMain, "tsDoctemplates")

@@ -61,12 +61,12 @@ Public Class FolderCollection
 
     Public Overloads ReadOnly Property CabinetID(ByVal S As String) As Folders
         Get
-            Dim obj As Object = objHT(S.ToLower)
-            If obj Is Nothing Then
-                Return Nothing
-            Else
-                Return CType(obj, Folders)
-            End If
+            ' The table holds no cabinet keys, so the first folder of this cabinet is found in the
+            ' list, ignoring letter case.
+            For Each obj As Folders In List
+                If String.Compare(obj.CabinetID, S, True) = 0 Then Return obj
+            Next
+            Return Nothing
         End Get
     End Property
 

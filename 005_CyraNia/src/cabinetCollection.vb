@@ -63,7 +63,10 @@ Public Class cabinetCollection
             End If
         End Get
         Set(ByVal Value As Cabinets)
+            ' The replaced cabinet's name key goes, and the new cabinet's is added.
+            HT.Remove(CType(List(index), Cabinets).CabinetName.ToLower())
             List(index) = Value
+            HT.Add(Value.CabinetName.ToLower(), Value)
         End Set
     End Property
 End Class

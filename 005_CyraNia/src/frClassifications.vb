@@ -368,13 +368,17 @@ Public Class frClassifications
             ' Every change of selection writes at once to the row with the current ID.
             intSectionID = objSectionCollection.SectionName(cmbSection.Text).ID
 
-            connection.Open()
+            Try
+                connection.Open()
 
-            mstrSql = "UPDATE [classification] SET [SectionID] =" & intSectionID & " WHERE ID = " & ID.ToString
-            cmd = New SqlClient.SqlCommand(mstrSql, connection)
-            cmd.ExecuteNonQuery()
-
-            connection.Close()
+                mstrSql = "UPDATE [classification] SET [SectionID] =" & intSectionID & " WHERE ID = " & ID.ToString
+                cmd = New SqlClient.SqlCommand(mstrSql, connection)
+                cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                connection.Close()
+            End Try
 
             dgClassifications.Focus()
 

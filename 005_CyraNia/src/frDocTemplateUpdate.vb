@@ -119,7 +119,7 @@ Public Class frDocTemplateUpdate
                     ' All four extensions of a family are stored under one fixed extension named
                     ' by the ID, e.g. report.docx becomes 42.dot. An extension outside these lists
                     ' leaves strDestFile empty, and File.Copy then throws.
-                    Select Case Path.GetExtension(strPath)
+                    Select Case Path.GetExtension(strPath).ToLower()
                         Case ".doc", ".docx", ".dot", ".dotx"
                             strDestFile = strDocLibPath & "\templates\" & inTemplateID & ".dot"
                         Case ".xls", ".xlsx", ".xlt", ".xltx"
@@ -238,6 +238,8 @@ Public Class frDocTemplateUpdate
                 If txtTemplateName.Text = "" Then
                     txtTemplateName.Text = inTemplateID
                 End If
+                ' Without a click on Open the source's file is copied here.
+                If strFileName = "" AndAlso Not IsDBNull(frDocTemplates.dgDocTemplates.SelectedRows(0).Cells(3).Value) Then subDuplicateTemplate()
                 strSQL = "INSERT INTO Templates (ID, TemplateLib, strDateFormat, Description, TemplateDot) VALUES(@ID, @TemplateLib, @DateFormat, @Description, @TemplateDot)"
                 objSQLConnection.Open()
                 objSQLCommand = New System.Data.SqlClient.SqlCommand(strSQL, objSQLConnection)

@@ -155,10 +155,11 @@ Public Class frDocVersions
 
     ''' <summary>
     ''' Also runs on grid double-click. MultiSelect is off, so SelectedRows(0) is the single
-    ''' selected row; with no selection it throws.
+    ''' selected row; with no selection (or no versions) nothing is opened.
     ''' </summary>
     Private Sub btOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgDocVersions.DoubleClick, btOpen.Click
         Dim SourceFullPath As String
+        If dgDocVersions.SelectedRows.Count = 0 Then Exit Sub
         Dim objdocversion As DocVersion = objDocVersionsCollection.verID(CInt(dgDocVersions.SelectedRows(0).Cells(0).Value))
         SourceFullPath = objdocversion.FullPath
         Call subOpenFile(SourceFullPath, intCurrentDocType)

@@ -475,7 +475,7 @@ Public Class frInLetter
     End Sub
     Private Sub frInLetter_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         If fnIsFormOpen("frMore") = True Then
-            subManageMoreForm(CInt(txtID.Text), intDocType)
+            subManageMoreForm(fnGetID(txtID.Text), intDocType)
         End If
     End Sub
     ''' <summary>

@@ -357,16 +357,19 @@ Public Class frInternalDoc
         subOpenDoc(Me, intCardID, objDocLibCollection.LibName(cmbDocLib.Text).Code, intDocType, txtSubject.Text)
     End Sub
     ''' <summary>
-    ''' Entering the subject creates a card only when both writer and ID are empty. This mirrors
-    ''' cmbWriter_Click.
+    ''' Entering the subject creates a card when the ID is empty, as cmbWriter_Click does. The last
+    ''' writer is filled in only when no writer was chosen.
     ''' </summary>
     Private Sub txtSubject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.Enter
-        If cmbWriter.Text = "" And txtID.Text = "" Then
-            Dim strWriter As String = GetSetting("cyrania14", "defaults", "LastWriter", "NA")
-            If strWriter = "NA" Or strWriter = "" Then
-                cmbWriter.Text = cmbWriter.Items(0)
-            Else
-                cmbWriter.Text = strWriter
+        If txtID.Text = "" Then
+            ' A writer already chosen (by the keyboard too) is kept.
+            If cmbWriter.Text = "" Then
+                Dim strWriter As String = GetSetting("cyrania14", "defaults", "LastWriter", "NA")
+                If strWriter = "NA" Or strWriter = "" Then
+                    cmbWriter.Text = cmbWriter.Items(0)
+                Else
+                    cmbWriter.Text = strWriter
+                End If
             End If
             txtID.Text = fnCreateNewCard(intDocType)
             txtRef.Text = txtFolder.Text & " / " & txtID.Text
@@ -515,7 +518,7 @@ Public Class frInternalDoc
     ''' </summary>
     Private Sub frInternalDoc_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         If fnIsFormOpen("frMore") = True Then
-            subManageMoreForm(CInt(txtID.Text), intDocType)
+            subManageMoreForm(fnGetID(txtID.Text), intDocType)
         End If
         If fnIsFormOpen("frTALVENOR") = True Then subManageTalvenorForm(Me)
     End Sub

@@ -379,16 +379,19 @@ Public Class frOutletter
         subOpenDoc(Me, intCardID, objDocLibCollection.LibName(cmbDocLib.Text).Code, intDocType, txtSubject.Text)
     End Sub
     ''' <summary>
-    ''' Entering the subject creates a card only when both writer and ID are empty. This mirrors
-    ''' cmbWriter_Click.
+    ''' Entering the subject creates a card when the ID is empty, as cmbWriter_Click does. The last
+    ''' writer is filled in only when no writer was chosen.
     ''' </summary>
     Private Sub txtSubject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.Enter
-        If cmbWriter.Text = "" And txtID.Text = "" Then
-            Dim strWriter As String = GetSetting("cyrania14", "defaults", "LastWriter", "NA")
-            If strWriter = "NA" Or strWriter = "" Then
-                cmbWriter.Text = cmbWriter.Items(0)
-            Else
-                cmbWriter.Text = strWriter
+        If txtID.Text = "" Then
+            ' A writer already chosen (by the keyboard too) is kept.
+            If cmbWriter.Text = "" Then
+                Dim strWriter As String = GetSetting("cyrania14", "defaults", "LastWriter", "NA")
+                If strWriter = "NA" Or strWriter = "" Then
+                    cmbWriter.Text = cmbWriter.Items(0)
+                Else
+                    cmbWriter.Text = strWriter
+                End If
             End If
             txtID.Text = fnCreateNewCard(intDocType)
             txtRef.Text = txtFolder.Text & " / " & txtID.Text
@@ -594,7 +597,6 @@ Public Class frOutletter
                 cmd.ExecuteNonQuery()
             End If
             For Each Item In lbContacts.SelectedItems
-                lbAddressees.Items.Add(Item)
                 txtAddressee.Text = Item.Name
                 txtAddress.Text = objContactCollection(Item.ItemData).FullAddress
                 txtEmail.Text = objContactCollection(Item.ItemData).Email
@@ -607,6 +609,8 @@ Public Class frOutletter
                 cmd.Parameters.AddWithValue("@email", txtEmail.Text)
                 cmd.Parameters.AddWithValue("@FullAddress", FullAddress)
                 txtAddresseeID.Text = cmd.ExecuteScalar
+                ' The list item carries the addressee row's ID, which the remove button deletes.
+                lbAddressees.Items.Add(New MyList(Item.Name, CInt(txtAddresseeID.Text)))
             Next
             cnn.Close()
             ' A double-click in list mode stays on the contacts tab so more can be added. The
@@ -717,33 +721,50 @@ Public Class frOutletter
         Dim cmd As SqlClient.SqlCommand
         Dim strAddressee, strFullAddress As String
         Dim objAddressee As Addressee
-        If sender.Equals(txtAddressee) Then
-            ' With no stored ID this is a new addressee. A blank name deletes the stored row and
-            ' clears the other boxes. Any other name updates the row in place.
-            If txtAddresseeID.Text = "" Then
-                strAddressee = txtAddressee.Text
-                strFullAddress = txtAddress.Text
-                strSQL = "INSERT INTO addressee(LetterID,addressee,email,FullAddress) VALUES(@LetterID,@addressee,@email,@FullAddress); SELECT ID FROM addressee WHERE ID=@@IDENTITY"
-                cnn.Open()
-                cmd = New SqlClient.SqlCommand(strSQL, cnn)
-                cmd.Parameters.AddWithValue("@LetterID", txtID.Text)
-                cmd.Parameters.AddWithValue("@addressee", strAddressee)
-                cmd.Parameters.AddWithValue("@email", txtEmail.Text)
-                cmd.Parameters.AddWithValue("@FullAddress", strFullAddress)
-                txtAddresseeID.Text = cmd.ExecuteScalar
-                cnn.Close()
-            ElseIf txtAddressee.Text = "" Then
-                'Delete record from database
-                strSQL = "DELETE FROM addressee WHERE ID=@ID"
-                cmd = New SqlClient.SqlCommand(strSQL, cnn)
-                cmd.Parameters.AddWithValue("@ID", txtAddresseeID.Text)
-                txtAddress.Text = ""
-                txtEmail.Text = ""
-                txtAddresseeID.Text = ""
-                cnn.Open()
-                cmd.ExecuteNonQuery()
-                cnn.Close()
+        Try
+            If sender.Equals(txtAddressee) Then
+                ' With no stored ID this is a new addressee. A blank name deletes the stored row and
+                ' clears the other boxes. Any other name updates the row in place.
+                If txtAddresseeID.Text = "" Then
+                    strAddressee = txtAddressee.Text
+                    strFullAddress = txtAddress.Text
+                    strSQL = "INSERT INTO addressee(LetterID,addressee,email,FullAddress) VALUES(@LetterID,@addressee,@email,@FullAddress); SELECT ID FROM addressee WHERE ID=@@IDENTITY"
+                    cnn.Open()
+                    cmd = New SqlClient.SqlCommand(strSQL, cnn)
+                    cmd.Parameters.AddWithValue("@LetterID", txtID.Text)
+                    cmd.Parameters.AddWithValue("@addressee", strAddressee)
+                    cmd.Parameters.AddWithValue("@email", txtEmail.Text)
+                    cmd.Parameters.AddWithValue("@FullAddress", strFullAddress)
+                    txtAddresseeID.Text = cmd.ExecuteScalar
+                    cnn.Close()
+                ElseIf txtAddressee.Text = "" Then
+                    'Delete record from database
+                    strSQL = "DELETE FROM addressee WHERE ID=@ID"
+                    cmd = New SqlClient.SqlCommand(strSQL, cnn)
+                    cmd.Parameters.AddWithValue("@ID", txtAddresseeID.Text)
+                    txtAddress.Text = ""
+                    txtEmail.Text = ""
+                    txtAddresseeID.Text = ""
+                    cnn.Open()
+                    cmd.ExecuteNonQuery()
+                    cnn.Close()
+                Else
+                    'update addressee
+                    Dim strUpdateName As String = txtAddressee.Text
+                    Dim strUpdateFullAddress As String = txtAddress.Text
+                    strSQL = "UPDATE  addressee SET addressee=@addressee,FullAddress=@FullAddress, email=@email WHERE ID=@ID"
+                    cnn.Open()
+                    cmd = New SqlClient.SqlCommand(strSQL, cnn)
+                    cmd.Parameters.AddWithValue("@addressee", strUpdateName)
+                    cmd.Parameters.AddWithValue("@FullAddress", strUpdateFullAddress)
+                    cmd.Parameters.AddWithValue("@email", txtEmail.Text)
+                    cmd.Parameters.AddWithValue("@ID", txtAddresseeID.Text)
+                    cmd.ExecuteNonQuery()
+                    cnn.Close()
+                End If
             Else
+                ' Address or email edits are written only once a row exists.
+                If txtAddresseeID.Text = "" Then Exit Sub
                 'update addressee
                 Dim strUpdateName As String = txtAddressee.Text
                 Dim strUpdateFullAddress As String = txtAddress.Text
@@ -757,22 +778,11 @@ Public Class frOutletter
                 cmd.ExecuteNonQuery()
                 cnn.Close()
             End If
-        Else
-            ' Address or email edits are written only once a row exists.
-            If txtAddresseeID.Text = "" Then Exit Sub
-            'update addressee
-            Dim strUpdateName As String = txtAddressee.Text
-            Dim strUpdateFullAddress As String = txtAddress.Text
-            strSQL = "UPDATE  addressee SET addressee=@addressee,FullAddress=@FullAddress, email=@email WHERE ID=@ID"
-            cnn.Open()
-            cmd = New SqlClient.SqlCommand(strSQL, cnn)
-            cmd.Parameters.AddWithValue("@addressee", strUpdateName)
-            cmd.Parameters.AddWithValue("@FullAddress", strUpdateFullAddress)
-            cmd.Parameters.AddWithValue("@email", txtEmail.Text)
-            cmd.Parameters.AddWithValue("@ID", txtAddresseeID.Text)
-            cmd.ExecuteNonQuery()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "CyraNia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
             cnn.Close()
-        End If
+        End Try
         ' The list is always rebuilt from the database, so it shows what was stored rather than
         ' what was typed.
         lbAddressees.Items.Clear()
@@ -858,7 +868,7 @@ Public Class frOutletter
     End Sub
     Private Sub frOutletter_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         If fnIsFormOpen("frMore") = True Then
-            subManageMoreForm(CInt(txtID.Text), intDocType)
+            subManageMoreForm(fnGetID(txtID.Text), intDocType)
         End If
     End Sub
     ''' <summary>

@@ -831,16 +831,17 @@ L0:
             Dim strCmdString As String
             Dim intAffectedRecords As Integer
 
-            strPath1 = strFullPath
-            strPath2 = strFullPath & " /%"
+            ' The folder name's own \, %, _ and [ are matched as themselves (escaped by \).
+            strPath1 = Replace(Replace(Replace(Replace(strFullPath, "\", "\\"), "%", "\%"), "_", "\_"), "[", "\[")
+            strPath2 = strPath1 & " /%"
             cnDeleteFolder.Open()
 
-            strCmdString = "DELETE FROM [files] WHERE FileName LIKE @Path"
+            strCmdString = "DELETE FROM [files] WHERE FileName LIKE @Path ESCAPE '\'"
             cmd = New SqlCommand(strCmdString, cnDeleteFolder)
             cmd.Parameters.AddWithValue("@Path", strPath2)
             intAffectedRecords = cmd.ExecuteNonQuery()
 
-            strCmdString = "DELETE FROM [files] WHERE FileName LIKE @Path"
+            strCmdString = "DELETE FROM [files] WHERE FileName LIKE @Path ESCAPE '\'"
             cmd = New SqlCommand(strCmdString, cnDeleteFolder)
             cmd.Parameters.AddWithValue("@Path", If(strPath1, ""))
             intAffectedRecords = cmd.ExecuteNonQuery()

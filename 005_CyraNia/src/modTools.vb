@@ -780,6 +780,8 @@ Module modTools
         If Result Then
 
             Dim value As Integer = fnLookup("AuditPeriod", "employees", "ID=0000") * -1
+            ' A period that can't be read would leave 0 months, and the whole log would go.
+            If Err.Number <> 0 Then Exit Sub
             'Start deleting old docs
             object2 = New SqlConnection(connStr)
             strSQL = "DELETE FROM  tbTraceLog where varDate < DATEADD(m," & value.ToString & ",GETDATE())"

@@ -152,6 +152,7 @@ Public Class ExplorerConnectorTests
     Public Sub AUserFilesTheChosenKeywords()
         ' The user CyraNia last logged in: Dana Levi of workgroup 1.
         SaveSetting("cyrania14", "defaults", "EmployeeID", "0001")
+        Dim intVer As Integer = VER
         Try
             Dim t As Thread = Nothing
             Dim f As frExplorerConnector = fnStartConnector(t, fnNewFile("Tax return.txt", "tax"))
@@ -163,6 +164,17 @@ Public Class ExplorerConnectorTests
                          End Sub)
             subClick(f, "btAdd")
             subOnForm(f, Sub() Assert.Equal({"Tax"}, f.lstDocKeywords.Items.Cast(Of String)))
+            ' In the workgroups' editions the user's folders are shown as the user's workgroup's.
+            VER = 2
+            subOnForm(f, Sub() f.TabControl1.SelectedTab = f.TabPage1)
+            subClick(f, "btFolder")
+            Dim frChoose As frFolders = fnWaitForForm(Of frFolders)()
+            subOnForm(frChoose, Sub()
+                                    frChoose.lstCabinets.SelectedItem = "Projects"
+                                    Assert.All(frChoose.tvFolders.Nodes(0).Nodes.Cast(Of TreeNode), Sub(n) Assert.Equal(Drawing.Color.Black, n.ForeColor))
+                                End Sub)
+            subClick(frChoose, "btClose")
+            subWaitClosed(frChoose)
             Dim id As Integer = fnAddToCyraNia(f, t)
 
             Dim intTax As Integer = CInt(fnScalar(db.strDb, "SELECT DocKeywordID FROM tbDocKeywordList WHERE Keyword='Tax'"))
@@ -170,6 +182,7 @@ Public Class ExplorerConnectorTests
             Assert.Equal(1, fnCount("tbDocKeywords WHERE DocID=@p0 AND DocType=4 AND DocKeywordID=@p1", id, intTax))
             Assert.Equal(1, fnCount("tbPersonalKeywords WHERE UserName='dana' AND DocKeywordID=@p0", intTax))
         Finally
+            VER = intVer
             SaveSetting("cyrania14", "defaults", "EmployeeID", "0000")
         End Try
     End Sub

@@ -60,9 +60,12 @@ Public Class FolderCollection
 
     Public ReadOnly Property CabinetID(ByVal S As String) As Folders
         Get
-            Dim obj As Object = objHT.Item(S.ToLower)
-            If obj Is Nothing Then Return Nothing
-            Return DirectCast(obj, Folders)
+            ' The table holds no cabinet keys, so the first folder of this cabinet is found in the
+            ' list, ignoring letter case.
+            For Each obj As Folders In List
+                If String.Compare(obj.CabinetID, S, True) = 0 Then Return obj
+            Next
+            Return Nothing
         End Get
     End Property
 

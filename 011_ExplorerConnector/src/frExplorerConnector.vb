@@ -117,6 +117,9 @@ Public Class frExplorerConnector
                 cmbWriter.Text = oUserAccount.FullName
                 lblHeader.Text = lblHeader.Text & " - " & oUserAccount.FullName
             End If
+            ' The folders shared with the user's workgroup, now that it is known: fnCreateTree
+            ' reads each folder's sharing from them.
+            fnCreateSharedFolderCollection(SectionID)
             cmbDocLib.Items.Clear()
             For Each oUserAccount In objUserAccounts
                 If oUserAccount.Section = SectionID And oUserAccount.Active = True Then

@@ -97,6 +97,8 @@ Module modFolders
                 ' 2020" in cabinet "Legal" becomes "Tax / 2020".
                 strFolderName = Trim(Replace(dr("FileName").ToString, strCabinet & " / ", "", 1, 1, CompareMethod.Text))
                 fnPopulateFolderTreeArray(strFolderName, count)
+                ' fnCreateTree finds the folder's sharing by this ID.
+                arFolderTree(6, count) = dr("FileID").ToString
                 count += 1
             End While
 

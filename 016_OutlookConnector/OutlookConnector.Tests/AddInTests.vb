@@ -283,6 +283,18 @@ Public Class AddInTests
     End Sub
 
     <Fact>
+    Public Sub APostBeingWrittenIsNotFiledAsSentMail()
+        subOnForm(fx.frHost, Sub()
+                                 Dim objPost As Outlook.PostItem = objOutlook.CreateItem(Outlook.OlItemType.olPostItem)
+                                 objPost.Subject = "Notice 18"
+                                 objPost.Display()
+                                 subClickRibbon(subLoadRibbon("RibbonInspectorCompose"))
+                             End Sub)
+        Assert.False(fnOpenForms().OfType(Of OutlookConnector.frIn).Any(Function(f) f.Visible))
+        Assert.Equal(0, CInt(fnScalar(strDb, "SELECT COUNT(*) FROM [out letters] WHERE reference='Notice 18'")))
+    End Sub
+
+    <Fact>
     Public Sub AComposedMailWithoutSubjectOrAddresseeIsNotFiled()
         For Each strTo As String In {"omer@example.com", ""}
             subOnForm(fx.frHost, Sub()

@@ -13,6 +13,8 @@ Public Class RibbonInspectorCompose
     End Sub
 
     Private Sub btCyraNia_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btCyrania.Click
+        ' A post being written is no mail: it has no addressee to file it as sent mail.
+        If Not TypeOf objOutlook.ActiveInspector().CurrentItem Is Outlook.MailItem Then Exit Sub
         SendStatus = True
         Dim mailItem As Outlook.MailItem = objOutlook.ActiveInspector().CurrentItem
         ' The draft is saved before its fields are read, and it stays saved even if a check below
