@@ -77,7 +77,6 @@ Public Class frExplorerConnector
 
         fnCreateFolderCollection("")
         fnCreateSectionCollection("")
-        fnCreateSharedFolderCollection(SectionID)
 
         Dim oUserAccount As UserAccount
         Dim oDocLib As DocLib
@@ -117,7 +116,7 @@ Public Class frExplorerConnector
                 cmbWriter.Text = oUserAccount.FullName
                 lblHeader.Text = lblHeader.Text & " - " & oUserAccount.FullName
             End If
-            ' The folders shared with the user's workgroup, now that it is known: fnCreateTree
+            ' The folders shared with the user's workgroup are read once it is known: fnCreateTree
             ' reads each folder's sharing from them.
             fnCreateSharedFolderCollection(SectionID)
             cmbDocLib.Items.Clear()
